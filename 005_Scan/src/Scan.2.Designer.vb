@@ -1,0 +1,66 @@
+Partial Class Scan
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button主图像设置 As System.Windows.Forms.Button
+    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents 删除ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 打开ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 复制ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 重命名ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents 属性ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents ToolStripButton放大1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton缩小1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton退出全屏 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton右旋1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Timer连拍 As System.Windows.Forms.Timer
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents Timer_CheckDev As System.Windows.Forms.Timer
+    Friend WithEvents ToolStripButton左旋1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents Button12 As System.Windows.Forms.Button
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents Panel8 As System.Windows.Forms.Panel
+    Friend WithEvents CheckBox水平 As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox垂直 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox图像合并 As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripButton放大 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton缩小 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton右旋 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton左旋 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton实际像素 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton全屏 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton裁剪 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TextBox文件目录 As System.Windows.Forms.TextBox
+    Friend WithEvents Button退出 As System.Windows.Forms.Button
+    Friend WithEvents Button定时连拍 As System.Windows.Forms.Button
+    Friend WithEvents Button主头拍照 As System.Windows.Forms.Button
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Button浏览 As System.Windows.Forms.Button
+    Friend WithEvents Button命名规则 As System.Windows.Forms.Button
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBox自动纠偏 As System.Windows.Forms.CheckBox
+    Friend WithEvents ComboBox主头分辨率 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox主摄像头 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button配水印 As System.Windows.Forms.Button
+    Friend WithEvents CheckBox打水印 As System.Windows.Forms.CheckBox
+    Friend WithEvents Panel10 As System.Windows.Forms.Panel
+    Friend WithEvents Panel11 As System.Windows.Forms.Panel
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+
+End Class
