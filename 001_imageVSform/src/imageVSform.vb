@@ -406,6 +406,12 @@ Public Class imageVSform
         G4.Dispose()
     End Sub
 
+    Private Sub imageVSform_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    End Sub
+
+    Private Sub imageVSform_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    End Sub
+
     Private Sub imageVSform_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         isDown = False
         If mIsPaint Then
