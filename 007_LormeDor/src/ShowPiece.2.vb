@@ -13,7 +13,7 @@ Partial Public Class ShowPiece
         ' BeginInvoke posts 主头数据处理 to the form's UI thread and returns at once. It throws if the
         ' form's window handle does not exist yet.
         If goflag = True Then
-            Me.BeginInvoke(New System.EventHandler(AddressOf 主头数据处理), Nothing)
+            Me.BeginInvoke(New System.EventHandler(AddressOf 主头数据处理))
         End If
     End Sub
     Public Sub 主头数据处理(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -30,7 +30,7 @@ Partial Public Class ShowPiece
         If 翻转角度2 = 180 Then rora180(ptr2, ww, hh, bufo2)
         If 翻转角度2 = 270 Then rora270(ptr2, ww, hh, bufo2)
         If goflag2 = True Then
-            Me.BeginInvoke(New System.EventHandler(AddressOf 副头数据处理), Nothing)
+            Me.BeginInvoke(New System.EventHandler(AddressOf 副头数据处理))
 
         End If
     End Sub
@@ -88,7 +88,7 @@ Partial Public Class ShowPiece
     End Sub
 
 
-    Private Sub Panel1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Panel1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseDown
         HidePanel()
     End Sub
 

@@ -13,6 +13,8 @@ Partial Public Class ShowPiece
         Dim temp_counter As Integer = 0
         Dim ps As Process
         For Each ps In System.Diagnostics.Process.GetProcesses
+            ' A process that ends during the scan has no name any more.
+            Try
             If ps.ProcessName = "NimoShow" Then
                 temp_counter = temp_counter + 1
             End If
@@ -24,15 +26,20 @@ Partial Public Class ShowPiece
             If ps.ProcessName = "NimoScan_Window_2010" Then
                 ps.CloseMainWindow()
             End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
         ' When another copy is running, only the first NimoShow process found in the list is
         ' killed, and the search then stops.
         If temp_counter > 1 Then
             For Each ps In System.Diagnostics.Process.GetProcesses
+                Try
                 If ps.ProcessName = "NimoShow" Then
                     ps.Kill()
                     Exit For
                 End If
+                Catch ex As InvalidOperationException
+                End Try
             Next
         End If
         initdll()
@@ -465,11 +472,11 @@ Partial Public Class ShowPiece
 #End Region
 #Region "事件 imply key tools"
 
-    Private Sub PictureBox移动_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox移动_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox移动.MouseEnter
         PictureBox移动.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox移动_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox移动_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox移动.MouseLeave
         ' While the move tool is active its highlight stays on. It is cleared on leave only when a
         ' drawing tool is active.
         If ispaint = True Then
@@ -481,7 +488,7 @@ Partial Public Class ShowPiece
     ''' Selecting move clears every tool flag and stops painting, so the AssignObj methods and
     ''' CheckShape find no selected tool.
     ''' </summary>
-    Private Sub PictureBox移动_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox移动_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox移动.Click
         PictureBox移动.BackColor = Color.LightGreen
         PictureBox画笔1.BackColor = Color.Transparent
         PictureBox画笔2.BackColor = Color.Transparent
@@ -500,11 +507,11 @@ Partial Public Class ShowPiece
     End Sub
 
 
-    Private Sub PictureBox画笔1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔1.MouseEnter
         PictureBox画笔1.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox画笔1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔1.MouseLeave
         ' The highlight stays on a tool that is currently selected.
         If 画笔对象1.chageBackColor = False Then
             PictureBox画笔1.BackColor = Color.Transparent
@@ -515,7 +522,7 @@ Partial Public Class ShowPiece
     ''' The selection flags must be set before painting(), because CheckShape reads them to pick the
     ''' active tool.
     ''' </summary>
-    Private Sub PictureBox画笔1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔1.Click
         PictureBox画笔1.BackColor = Color.LightGreen
         PictureBox画笔2.BackColor = Color.Transparent
         PictureBox画笔3.BackColor = Color.Transparent
@@ -535,17 +542,17 @@ Partial Public Class ShowPiece
         getShapeAndPen()
     End Sub
 
-    Private Sub PictureBox画笔2_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔2_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔2.MouseEnter
         PictureBox画笔2.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox画笔2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔2.MouseLeave
         If 画笔对象2.chageBackColor = False Then
             PictureBox画笔2.BackColor = Color.Transparent
         End If
     End Sub
 
-    Private Sub PictureBox画笔2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔2.Click
         PictureBox画笔2.BackColor = Color.LightGreen
         PictureBox画笔1.BackColor = Color.Transparent
         PictureBox画笔3.BackColor = Color.Transparent
@@ -565,17 +572,17 @@ Partial Public Class ShowPiece
         getShapeAndPen()
     End Sub
 
-    Private Sub PictureBox画笔3_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔3_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔3.MouseEnter
         PictureBox画笔3.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox画笔3_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔3_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔3.MouseLeave
         If 画笔对象3.chageBackColor = False Then
             PictureBox画笔3.BackColor = Color.Transparent
         End If
     End Sub
 
-    Private Sub PictureBox画笔3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox画笔3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox画笔3.Click
         PictureBox画笔3.BackColor = Color.LightGreen
         PictureBox画笔2.BackColor = Color.Transparent
         PictureBox画笔1.BackColor = Color.Transparent
@@ -595,17 +602,17 @@ Partial Public Class ShowPiece
         getShapeAndPen()
     End Sub
 
-    Private Sub PictureBox荧光笔_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox荧光笔_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox荧光笔.MouseEnter
         PictureBox荧光笔.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox荧光笔_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox荧光笔_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox荧光笔.MouseLeave
         If 荧光笔对象.chageBackColor = False Then
             PictureBox荧光笔.BackColor = Color.Transparent
         End If
     End Sub
 
-    Private Sub PictureBox荧光笔_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox荧光笔_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox荧光笔.Click
         PictureBox荧光笔.BackColor = Color.LightGreen
         PictureBox画笔3.BackColor = Color.Transparent
         PictureBox画笔2.BackColor = Color.Transparent
@@ -626,17 +633,17 @@ Partial Public Class ShowPiece
     End Sub
 
 
-    Private Sub PictureBox橡皮刷_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox橡皮刷_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox橡皮刷.MouseEnter
         PictureBox橡皮刷.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox橡皮刷_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox橡皮刷_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox橡皮刷.MouseLeave
         If 橡皮刷对象.chageBackColor = False Then
             PictureBox橡皮刷.BackColor = Color.Transparent
         End If
     End Sub
 
-    Private Sub PictureBox橡皮刷_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox橡皮刷_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox橡皮刷.Click
         PictureBox橡皮刷.BackColor = Color.LightGreen
         PictureBox画笔3.BackColor = Color.Transparent
         PictureBox画笔2.BackColor = Color.Transparent
@@ -656,17 +663,17 @@ Partial Public Class ShowPiece
         getShapeAndPen()
     End Sub
 
-    Private Sub PictureBox图形_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox图形_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox图形.MouseEnter
         PictureBox图形.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox图形_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox图形_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox图形.MouseLeave
         If 图形对象.chageBackColor = False Then
             PictureBox图形.BackColor = Color.Transparent
         End If
     End Sub
 
-    Private Sub PictureBox图形_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox图形_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox图形.Click
         ' Places the shape panel just to the right of Panel1, 200 pixels below its top. It is the
         ' only option panel left visible.
         Panel图形.Top = Panel1.Top + 200
@@ -721,17 +728,17 @@ Partial Public Class ShowPiece
         End Select
     End Sub
 
-    Private Sub PictureBox三角_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox三角_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox三角.MouseEnter
         PictureBox三角.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox三角_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox三角_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox三角.MouseLeave
         ' The highlight is cleared even when this is the selected shape. check_geometric restores
         ' it the next time the panel opens.
         PictureBox三角.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox三角_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox三角_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox三角.Click
         PictureBox三角.BackColor = Color.LightGreen
         PictureBox圆形.BackColor = Color.Transparent
         PictureBox矩形.BackColor = Color.Transparent
@@ -741,11 +748,11 @@ Partial Public Class ShowPiece
         painting()
     End Sub
 
-    Private Sub PictureBox圆形_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox圆形_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox圆形.MouseEnter
         PictureBox圆形.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox圆形_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox圆形_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox圆形.MouseLeave
         PictureBox圆形.BackColor = Color.Transparent
     End Sub
 

@@ -12,41 +12,41 @@ Partial Public Class ShowPiece
     ''' <summary>
     ''' The chosen shape button stays green while the other two are cleared. The panel then closes.
     ''' </summary>
-    Private Sub PictureBox圆形_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox圆形_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox圆形.Click
         PictureBox三角.BackColor = Color.Transparent
         PictureBox圆形.BackColor = Color.LightGreen
         PictureBox矩形.BackColor = Color.Transparent
-        图形对象.形状 = 图形.画椭圆
+        图形对象.形状 = shape.圆形
         Panel图形.Visible = False
         painting()
     End Sub
 
-    Private Sub PictureBox矩形_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox矩形_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox矩形.MouseEnter
         PictureBox矩形.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox矩形_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox矩形_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox矩形.MouseLeave
         PictureBox矩形.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox矩形_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox矩形_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox矩形.Click
         PictureBox三角.BackColor = Color.Transparent
         PictureBox圆形.BackColor = Color.Transparent
         PictureBox矩形.BackColor = Color.LightGreen
-        图形对象.形状 = 图形.画矩形
+        图形对象.形状 = shape.矩形
         Panel图形.Visible = False
         painting()
     End Sub
 
-    Private Sub PictureBox删除_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox删除_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox删除.MouseEnter
         PictureBox删除.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox删除_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox删除_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox删除.MouseLeave
         PictureBox删除.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox删除_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox删除_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox删除.Click
         HidePanel()
         If isOpenMainCam = True Then
             ' The markings are cleared by replacing the paint bitmap with a new blank one at one
@@ -80,15 +80,15 @@ Partial Public Class ShowPiece
 #End Region
 #Region "线宽画笔绘制函数及其事件处理"
 
-    Private Sub PictureBox线宽_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox线宽_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox线宽.MouseEnter
         PictureBox线宽.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox线宽_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox线宽_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox线宽.MouseLeave
         PictureBox线宽.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox线宽_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox线宽_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox线宽.Click
         ' Each pop-up opens one pixel past Panel1's width, at its own offset below Panel1's top.
         ' The other pop-ups are hidden so only one shows at a time.
         Panel线宽.Top = Panel1.Top + 57
@@ -234,21 +234,21 @@ Partial Public Class ShowPiece
 
     End Sub
 
-    Private Sub Panel线宽_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel线宽_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel线宽.Paint
         showLineWidthPanel()
     End Sub
 
 #End Region
 #Region "线型选择画笔绘制函数及其事件处理"
-    Private Sub PictureBox线型_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox线型_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox线型.MouseEnter
         PictureBox线型.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox线型_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox线型_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox线型.MouseLeave
         PictureBox线型.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox线型_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox线型_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox线型.Click
         Panel线型.Top = Panel1.Top + 110
         Panel线型.Left = Panel1.Width + 1
         Panel线型.Visible = True
@@ -348,20 +348,20 @@ Partial Public Class ShowPiece
         AddHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
 
     End Sub
-    Private Sub PictureBox线型_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub PictureBox线型_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox线型.Paint
         showLineTypePanel()
     End Sub
 #End Region
 #Region "画笔颜色选择的事件处理"
-    Private Sub PictureBox颜色_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox颜色_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox颜色.MouseEnter
         PictureBox颜色.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox颜色_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox颜色_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox颜色.MouseLeave
         PictureBox颜色.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox颜色_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox颜色_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox颜色.Click
         Panel颜色.Top = Panel1.Top + 150
         Panel颜色.Left = Panel1.Width + 1
         Panel颜色.Visible = True
@@ -570,21 +570,21 @@ Partial Public Class ShowPiece
 
 
     End Sub
-    Private Sub Panel颜色_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel颜色_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel颜色.Paint
         showColorPanel()
     End Sub
 #End Region
 #Region "线型透明度的事件处理及其函数"
 
-    Private Sub PictureBox透明度_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox透明度_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox透明度.MouseEnter
         PictureBox透明度.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox透明度_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox透明度_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox透明度.MouseLeave
         PictureBox透明度.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox透明度_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox透明度_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox透明度.Click
         ' This uses the same offset as the line type panel. Opening either one hides the other, so
         ' they never overlap.
         Panel透明度.Top = Panel1.Top + 110
@@ -661,7 +661,7 @@ Partial Public Class ShowPiece
     End Sub
 
 
-    Private Sub VTrackBar1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub VTrackBar1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles VTrackBar1.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If VTrackBar1.isScroll Then
                 ' The alpha value is not offset by minValue, so this is only right while minValue
@@ -681,7 +681,7 @@ Partial Public Class ShowPiece
     ''' The tool's transparency is committed only on release. MouseMove changes only the preview
     ''' swatch and label.
     ''' </summary>
-    Private Sub VTrackBar1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub VTrackBar1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles VTrackBar1.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If VTrackBar1.isScroll Then
                 VTrackBar1.isScroll = False
@@ -690,7 +690,7 @@ Partial Public Class ShowPiece
         End If
     End Sub
 
-    Private Sub Panel透明度_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel透明度_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel透明度.Paint
         ' Skipping InitTrans during a drag keeps a repaint from snapping the bar back to the
         ' tool's stored transparency.
         If Not VTrackBar1.isScroll Then
@@ -705,15 +705,15 @@ Partial Public Class ShowPiece
 
 #End Region
 
-    Private Sub PictureBox保存_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox保存_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox保存.MouseEnter
         PictureBox保存.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox保存_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox保存_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox保存.MouseLeave
         PictureBox保存.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox保存_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox保存_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox保存.Click
         HidePanel()
         ' This only raises isSaveBmp. The file itself is written in 保存绘图. Nothing is flagged while
         ' the main camera is off.

@@ -4,7 +4,7 @@ Partial Public Class ShowPiece
 
 #Region "设置条设置---------------------------------------------------------------------"
 
-    Private Sub Panel设置_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel设置_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel设置.Paint
         ' Config values are pushed into a slider only while it is not being dragged, so a repaint
         ' does not fight the user's drag.
         If HTrackBar亮度.isScroll = False Then
@@ -202,7 +202,7 @@ Partial Public Class ShowPiece
 #Region "设置按钮---------------------------------------------------------------------"
 
 
-    Private Sub PictureBox设置_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox设置_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox设置.Click
         ' The settings panel opens only while the main camera is open, and PanelSetInit runs
         ' before the panel is positioned.
         If isOpenMainCam = True Then
@@ -220,12 +220,12 @@ Partial Public Class ShowPiece
 
     End Sub
 
-    Private Sub PictureBox设置_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox设置_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox设置.MouseEnter
         PictureBox设置.BackColor = Color.LightGreen
 
     End Sub
 
-    Private Sub PictureBox设置_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox设置_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox设置.MouseLeave
 
         PictureBox设置.BackColor = Color.Transparent
 
@@ -317,7 +317,7 @@ Partial Public Class ShowPiece
 
 #Region "开启辅助摄像头----------------------------------------------------------------"
 
-    Private Sub PictureBox开启辅助_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PictureBox开启辅助_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PictureBox开启辅助.Click
         ' With no secondary camera found, a message is shown instead of the panel.
         If SecCamCount = 0 Then
             HideAllPanel()
@@ -340,12 +340,12 @@ Partial Public Class ShowPiece
 
     End Sub
 
-    Private Sub PictureBox开启辅助_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PictureBox开启辅助_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles PictureBox开启辅助.MouseEnter
         PictureBox开启辅助.BackColor = Color.LightGreen
 
     End Sub
 
-    Private Sub PictureBox开启辅助_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PictureBox开启辅助_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles PictureBox开启辅助.MouseLeave
         PictureBox开启辅助.BackColor = Color.Transparent
 
     End Sub
@@ -369,7 +369,7 @@ Partial Public Class ShowPiece
     End Sub
 
 #Region "放大按钮--------------------------------------------------------------------"
-    Private Sub PictureBox放大_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox放大_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox放大.Click
         shapeState = 0
         ' HideAllPanel runs even when the camera is closed, so clicking the button always
         ' dismisses open panels.
@@ -379,18 +379,18 @@ Partial Public Class ShowPiece
         HideAllPanel()
     End Sub
 
-    Private Sub PictureBox放大_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox放大_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox放大.MouseEnter
         PictureBox放大.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox放大_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox放大_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox放大.MouseLeave
         PictureBox放大.BackColor = Color.Transparent
     End Sub
 
 #End Region
 
 #Region "缩小按钮--------------------------------------------------------------------"
-    Private Sub PictureBox缩小_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox缩小_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox缩小.Click
         shapeState = 0
         If isOpenMainCam = True Then
             ZoomIn()
@@ -398,18 +398,18 @@ Partial Public Class ShowPiece
         HideAllPanel()
     End Sub
 
-    Private Sub PictureBox缩小_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox缩小_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox缩小.MouseEnter
         PictureBox缩小.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox缩小_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox缩小_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox缩小.MouseLeave
         PictureBox缩小.BackColor = Color.Transparent
     End Sub
 
 #End Region
 
 #Region "实际像素--------------------------------------------------------------------"
-    Private Sub PictureBox实际像素_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox实际像素_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox实际像素.Click
         shapeState = 0
         If isOpenMainCam = True Then
             RealitySize()
@@ -417,28 +417,28 @@ Partial Public Class ShowPiece
         HideAllPanel()
     End Sub
 
-    Private Sub PictureBox实际像素_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox实际像素_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox实际像素.MouseEnter
         PictureBox实际像素.BackColor = Color.LightGreen
     End Sub
-    Private Sub PictureBox实际像素_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox实际像素_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox实际像素.MouseLeave
         PictureBox实际像素.BackColor = Color.Transparent
     End Sub
 #End Region
 
 
 #Region "适合屏幕--------------------------------------------------------------------"
-    Private Sub PictureBox适合屏幕_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox适合屏幕_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox适合屏幕.Click
         shapeState = 0
         If isOpenMainCam = True Then
             SuitableSize()
         End If
         HideAllPanel()
     End Sub
-    Private Sub PictureBox适合屏幕_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox适合屏幕_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox适合屏幕.MouseEnter
         PictureBox适合屏幕.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox适合屏幕_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox适合屏幕_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox适合屏幕.MouseLeave
         PictureBox适合屏幕.BackColor = Color.Transparent
     End Sub
 
@@ -447,7 +447,7 @@ Partial Public Class ShowPiece
 #Region "交换分辨率--------------------------------------------------------------------"
 
 
-    Private Sub PictureBox高速_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox高速_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox高速.Click
         shapeState = 0
         Dim i As Integer
         If isOpenMainCam = True Then
@@ -522,17 +522,17 @@ Partial Public Class ShowPiece
         HideAllPanel()
     End Sub
 
-    Private Sub PictureBox高速_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox高速_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox高速.MouseEnter
 
         PictureBox高速.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox高速_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox高速_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox高速.MouseLeave
 
         PictureBox高速.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox高质_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox高质_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox高质.Click
         shapeState = 0
         Dim i As Integer
         Dim maxWidth As Integer
@@ -602,18 +602,18 @@ Partial Public Class ShowPiece
         HideAllPanel()
     End Sub
 
-    Private Sub PictureBox高质_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox高质_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox高质.MouseEnter
         PictureBox高质.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub PictureBox高质_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox高质_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox高质.MouseLeave
         PictureBox高质.BackColor = Color.Transparent
     End Sub
 
 #End Region
 
 #Region "分辨率设置默认--------------------------------------------------------------------"
-    Private Sub Panel分辨率_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Panel分辨率_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel分辨率.Click
         If isOpenMainCam = True Then
             ' Old items are removed before the rebuild, so reopening the panel does not stack
             ' duplicate controls.
@@ -732,11 +732,11 @@ Partial Public Class ShowPiece
         End If
     End Sub
 
-    Private Sub Panel分辨率_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Panel分辨率_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel分辨率.MouseEnter
         Panel分辨率.BackColor = Color.LightGreen
     End Sub
 
-    Private Sub Panel分辨率_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Panel分辨率_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel分辨率.MouseLeave
         Panel分辨率.BackColor = Color.Transparent
     End Sub
 

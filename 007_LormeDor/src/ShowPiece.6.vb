@@ -5,16 +5,16 @@ Imports Microsoft.Win32
 Partial Public Class ShowPiece
     Inherits System.Windows.Forms.Form
 
-    Private Sub Label分辨率_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label分辨率_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label分辨率.Click
         Panel分辨率_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub Label分辨率_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label分辨率_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label分辨率.MouseEnter
         Panel分辨率.BackColor = System.Drawing.Color.LightGreen
     End Sub
 
 
-    Private Sub Label分辨率_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label分辨率_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label分辨率.MouseLeave
         Panel分辨率.BackColor = Color.Transparent
     End Sub
 
@@ -38,7 +38,7 @@ Partial Public Class ShowPiece
     End Sub
 
 
-    Private Sub PictureBox左旋_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox左旋_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox左旋.Click
         '使用Rec选择图形，状态设置为0，不然当输入文字的时候，还处于画图状态
         shapeState = 0
         If isOpenMainCam = True Then
@@ -49,15 +49,15 @@ Partial Public Class ShowPiece
         HideAllPanel()
     End Sub
 
-    Private Sub PictureBox左旋_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox左旋_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox左旋.MouseEnter
         PictureBox左旋.BackColor = System.Drawing.Color.LightGreen
     End Sub
 
-    Private Sub PictureBox左旋_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox左旋_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox左旋.MouseLeave
         PictureBox左旋.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox右旋_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox右旋_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox右旋.Click
         '使用Rec选择图形，状态设置为0，不然当输入文字的时候，还处于画图状态
         shapeState = 0
         If isOpenMainCam = True Then
@@ -67,15 +67,15 @@ Partial Public Class ShowPiece
         HideAllPanel()
     End Sub
 
-    Private Sub PictureBox右旋_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox右旋_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox右旋.MouseEnter
         PictureBox右旋.BackColor = System.Drawing.Color.LightGreen
     End Sub
 
-    Private Sub PictureBox右旋_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox右旋_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox右旋.MouseLeave
         PictureBox右旋.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox图像比较_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox图像比较_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox图像比较.Click
         Dim ss As String
         ' This expects the executable beside this program. If it is missing, Process.Start throws
         ' and the form stays open.
@@ -85,11 +85,11 @@ Partial Public Class ShowPiece
         Me.Close()
     End Sub
 
-    Private Sub PictureBox图像比较_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox图像比较_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox图像比较.MouseEnter
         PictureBox图像比较.BackColor = System.Drawing.Color.LightGreen
     End Sub
 
-    Private Sub PictureBox图像比较_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox图像比较_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox图像比较.MouseLeave
         PictureBox图像比较.BackColor = Color.Transparent
     End Sub
 
@@ -131,23 +131,23 @@ Partial Public Class ShowPiece
         GetBmp.Dispose()
     End Sub
 
-    Private Sub PictureBox拍照_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox拍照_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox拍照.Click
         If isOpenMainCam = True Then
             ' Only a flag is set here; this handler never calls 拍照 directly.
             isGetBmp = True
         End If
     End Sub
 
-    Private Sub PictureBox拍照_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox拍照_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox拍照.MouseEnter
         PictureBox拍照.BackColor = System.Drawing.Color.LightGreen
 
     End Sub
 
-    Private Sub PictureBox拍照_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox拍照_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox拍照.MouseLeave
         PictureBox拍照.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox录像_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox录像_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox录像.Click
         '打开录像，调用其他exe
         If isOpenRecord = False Then
             '打开录像
@@ -191,28 +191,28 @@ Partial Public Class ShowPiece
         HideAllPanel()
     End Sub
 
-    Private Sub PictureBox录像_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox录像_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox录像.MouseEnter
         PictureBox录像.BackColor = System.Drawing.Color.LightGreen
 
     End Sub
 
-    Private Sub PictureBox录像_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox录像_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox录像.MouseLeave
         PictureBox录像.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox最小化_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox最小化_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox最小化.Click
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
-    Private Sub PictureBox最小化_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox最小化_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox最小化.MouseEnter
         PictureBox最小化.BackColor = System.Drawing.Color.LightGreen
     End Sub
 
-    Private Sub PictureBox最小化_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox最小化_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox最小化.MouseLeave
         PictureBox最小化.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox全屏_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox全屏_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox全屏.Click
 
         If isFullScreen = False Then
             isFullScreen = True
@@ -247,15 +247,15 @@ Partial Public Class ShowPiece
 
     End Sub
 
-    Private Sub PictureBox全屏_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox全屏_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox全屏.MouseEnter
         PictureBox全屏.BackColor = System.Drawing.Color.LightGreen
     End Sub
 
-    Private Sub PictureBox全屏_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox全屏_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox全屏.MouseLeave
         PictureBox全屏.BackColor = Color.Transparent
     End Sub
 
-    Private Sub PictureBox退出_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox退出_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox退出.Click
         ' isClose is set before Me.Close, so it is already true while the form closes.
         isClose = True
         ' Closing the form asks the first NimoScreen process to close as well.
@@ -268,15 +268,15 @@ Partial Public Class ShowPiece
         Me.Close()
     End Sub
 
-    Private Sub PictureBox退出_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox退出_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox退出.MouseEnter
         PictureBox退出.BackColor = System.Drawing.Color.LightGreen
     End Sub
 
-    Private Sub PictureBox退出_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox退出_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox退出.MouseLeave
         PictureBox退出.BackColor = Color.Transparent
     End Sub
 
-    Private Sub HTrackBar亮度_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub HTrackBar亮度_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles HTrackBar亮度.MouseMove
 
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If HTrackBar亮度.isScroll = True Then
@@ -292,7 +292,7 @@ Partial Public Class ShowPiece
         End If
     End Sub
 
-    Private Sub HTrackBar亮度_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub HTrackBar亮度_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles HTrackBar亮度.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If HTrackBar亮度.isScroll = True Then
                 ''拖动并设定某个值''
@@ -401,7 +401,7 @@ Partial Public Class ShowPiece
         End Select
     End Sub
 
-    Private Sub Panel_Btools_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Panel_Btools_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel_Btools.Click
         HideAllPanel()
     End Sub
 

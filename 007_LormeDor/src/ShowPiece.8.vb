@@ -8,7 +8,7 @@ Partial Public Class ShowPiece
     Private Sub ChangCursor(ByVal mObject As pObject)
         ' The cursor changes only in paint mode. Otherwise it is left as it is.
         If ispaint Then
-            If mObject.形状 = pObject.Shape.橡皮 Then
+            If mObject.形状 = shape.橡皮刷 Then
                 Dim mIcon As IntPtr
                 Dim mSize As System.Drawing.Size
                 Dim mBitmap As Bitmap
@@ -400,6 +400,9 @@ Partial Public Class ShowPiece
     Public Sub TakePhoto() '更新摇杆截图
         Me.Invoke(New System.EventHandler(AddressOf DoTakePhoto))
     End Sub
+    Private Sub DoTakePhoto(ByVal sender As Object, ByVal e As System.EventArgs)
+        拍照()
+    End Sub
     Private Sub CloseCamera() '关闭摄像头
         CloseDeviceA()
     End Sub
@@ -484,14 +487,14 @@ Partial Public Class ShowPiece
                     gr_paint.Dispose()
                     ' The paint layers are a third of the frame per side. Example: 640x480 gives
                     ' 213x160.
-                    bm_缓存 = New Bitmap(ImgWidth / 3, ImgHeight / 3)
-                    bm_paint = New Bitmap(ImgWidth / 3, ImgHeight / 3)
-                    ygbmp = New Bitmap(ImgWidth / 3, ImgHeight / 3)
-                    gr_paint = Graphics.FromImage(bm_paint)
-                    gr_paint.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
+                    bm_缓存 = New Bitmap(CInt(ImgWidth / 3), CInt(ImgHeight / 3))
+                    bm_paint = New Bitmap(CInt(ImgWidth / 3), CInt(ImgHeight / 3))
+                    ygbmp = New Bitmap(CInt(ImgWidth / 3), CInt(ImgHeight / 3))
                     ' The new blank layer is made transparent before the old strokes go on, so
                     ' only strokes cover the video.
                     bm_paint.MakeTransparent()
+                    gr_paint = Graphics.FromImage(bm_paint)
+                    gr_paint.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
                     gr_paint.DrawImage(hxb, 0, 0)
                     hxb.Dispose()
                 ElseIf RoateCount = 1 Or RoateCount = 3 Then
@@ -513,12 +516,12 @@ Partial Public Class ShowPiece
                     bm_paint.Dispose()
                     gr_paint.Dispose()
 
-                    bm_缓存 = New Bitmap(ImgHeight / 3, ImgWidth / 3)
-                    bm_paint = New Bitmap(ImgHeight / 3, ImgWidth / 3)
-                    ygbmp = New Bitmap(ImgHeight / 3, ImgWidth / 3)
+                    bm_缓存 = New Bitmap(CInt(ImgHeight / 3), CInt(ImgWidth / 3))
+                    bm_paint = New Bitmap(CInt(ImgHeight / 3), CInt(ImgWidth / 3))
+                    ygbmp = New Bitmap(CInt(ImgHeight / 3), CInt(ImgWidth / 3))
+                    bm_paint.MakeTransparent()
                     gr_paint = Graphics.FromImage(bm_paint)
                     gr_paint.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
-                    bm_paint.MakeTransparent()
                     gr_paint.DrawImage(hxb, 0, 0)
                     hxb.Dispose()
                 End If
@@ -535,11 +538,11 @@ Partial Public Class ShowPiece
                     g.Dispose()
                     bm_paint.Dispose()
                     gr_paint.Dispose()
-                    bm_paint = New Bitmap(ImgWidth / 3, ImgHeight / 3)
+                    bm_paint = New Bitmap(CInt(ImgWidth / 3), CInt(ImgHeight / 3))
+                    bm_paint.MakeTransparent()
                     gr_paint = Graphics.FromImage(bm_paint)
                     gr_paint.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
-                    bm_paint.MakeTransparent()
-                    ygbmp = New Bitmap(ImgWidth / 3, ImgHeight / 3)
+                    ygbmp = New Bitmap(CInt(ImgWidth / 3), CInt(ImgHeight / 3))
                     gr_paint.DrawImage(hxb, 0, 0, bm_paint.Width, bm_paint.Height)
                     hxb.Dispose()
                 End If
@@ -552,11 +555,11 @@ Partial Public Class ShowPiece
                     g.Dispose()
                     bm_paint.Dispose()
                     gr_paint.Dispose()
-                    bm_paint = New Bitmap(ImgHeight / 3, ImgWidth / 3)
+                    bm_paint = New Bitmap(CInt(ImgHeight / 3), CInt(ImgWidth / 3))
+                    bm_paint.MakeTransparent()
                     gr_paint = Graphics.FromImage(bm_paint)
                     gr_paint.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
-                    bm_paint.MakeTransparent()
-                    ygbmp = New Bitmap(ImgHeight / 3, ImgWidth / 3)
+                    ygbmp = New Bitmap(CInt(ImgHeight / 3), CInt(ImgWidth / 3))
                     gr_paint.DrawImage(hxb, 0, 0, bm_paint.Width, bm_paint.Height)
                     hxb.Dispose()
                 End If
