@@ -764,7 +764,7 @@ Partial Public Class ShowPiece
         imgName = "Pic_" & Format(Now(), "yyyyMMddHHmmss") & ".jpg"
         ' TipSavePath exposes the full path of the last saved file.
         TipSavePath = SavePath & "\" & imgName
-        GetBmp.Save(SavePath & "\" & imgName, System.Drawing.Imaging.ImageFormat.Jpeg)
+        GetBmp.Save((SavePath & "\" & imgName).Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
         ' GetBmp is unusable after this. A new bitmap must be assigned before the next call.
         GetBmp.Dispose()
 

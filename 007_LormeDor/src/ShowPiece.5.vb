@@ -272,7 +272,7 @@ Partial Public Class ShowPiece
     Private Sub PictureBox饱和默认_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox饱和默认.Click
         If isOpenMainCam = True Then
             Config.饱和度 = 饱和默认值
-            CAM_ProSetA(1, Config.饱和度, 2)
+            CAM_ProSetA(2, Config.饱和度, 2)
             Label饱和度.Text = CStr(饱和默认值)
         End If
     End Sub

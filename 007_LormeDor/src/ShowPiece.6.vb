@@ -118,7 +118,7 @@ Partial Public Class ShowPiece
             ' same second use the same file name.
             Dim file As String = "Pic_" & Format(Now, "yyyyMMddHHmmss") & ".jpg"
             TipSavePath = SavePath & "\" & file
-            SavePathBmp.Save(SavePath & "\" & file, ImageFormat.Jpeg)
+            SavePathBmp.Save((SavePath & "\" & file).Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
             ' The sound plays only after a successful save. A save error skips it, and the empty
             ' Catch drops any error silently.
             My.Computer.Audio.Play(My.Application.Info.DirectoryPath & "\" & "snap.wav")

@@ -433,6 +433,25 @@ Partial Public Class ShowPiece
         Return streamhander
     End Function
 
+    ''' <summary>
+    ''' Copies a w x h BGR24 frame (stride w * 3) at ptr into old when it has that size, else into
+    ''' a new bitmap, so the picture is held by the runtime and not read in place from the buffer.
+    ''' </summary>
+    Private Function 帧位图(ByVal old As Bitmap, ByVal w As Integer, ByVal h As Integer, ByVal ptr As IntPtr) As Bitmap
+        If old Is Nothing OrElse old.Width <> w OrElse old.Height <> h Then
+            If old IsNot Nothing Then old.Dispose()
+            old = New Bitmap(w, h, Imaging.PixelFormat.Format24bppRgb)
+        End If
+        Dim data As Imaging.BitmapData = old.LockBits(New Rectangle(0, 0, w, h), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format24bppRgb)
+        Dim row(w * 3 - 1) As Byte
+        For y As Integer = 0 To h - 1
+            Runtime.InteropServices.Marshal.Copy(IntPtr.Add(ptr, y * w * 3), row, 0, w * 3)
+            Runtime.InteropServices.Marshal.Copy(row, 0, IntPtr.Add(data.Scan0, y * data.Stride), w * 3)
+        Next
+        old.UnlockBits(data)
+        Return old
+    End Function
+
     '主头处理****************************************
     Private Sub 主头处理(ByVal imgptr As IntPtr, ByVal size As Integer, ByVal callnum As Integer)
         ' goflag is False only while a frame is being handled. Every exit, including the early
@@ -596,17 +615,17 @@ Partial Public Class ShowPiece
                 新高度 = ImgWidth * 放大倍数 / 100
             End If
 
-            ' bm wraps the camera buffer at imgptr without owning its pixels, with a stride of
-            ' three bytes per pixel; in states 1 and 3 the frame is read with width and height
-            ' swapped. Anything that must outlive this callback is taken with Clone.
+            ' bm holds a copy of the camera buffer at imgptr, read with a stride of three bytes
+            ' per pixel; in states 1 and 3 the frame is read with width and height swapped.
+            ' Anything that must outlive this callback is taken with Clone.
             xxptr = imgptr '将摄像头传送过来的地址赋值
             If Not isLockVideo Then
                 If (xxptr <> IntPtr.Zero) Then
                     If shapeState = 0 Then gr_All.Clear(Color.FromArgb(50, 50, 50))
                     If RoateCount = 0 Or RoateCount = 2 Then
-                        If shapeState = 0 Then bm = New Bitmap(ImgWidth, ImgHeight, ImgWidth * 3, Imaging.PixelFormat.Format24bppRgb, xxptr)
+                        If shapeState = 0 Then bm = 帧位图(bm, ImgWidth, ImgHeight, xxptr)
                     ElseIf (RoateCount = 1 Or RoateCount = 3) Then
-                        If shapeState = 0 Then bm = New Bitmap(ImgHeight, ImgWidth, ImgHeight * 3, Imaging.PixelFormat.Format24bppRgb, xxptr)
+                        If shapeState = 0 Then bm = 帧位图(bm, ImgHeight, ImgWidth, xxptr)
                     End If
 
                     ' This is a one-shot request. The copy is handed to a new thread so this

@@ -446,12 +446,11 @@ Partial Public Class ShowPiece
             '先不要考虑变化的问题，变化才重新申请需要消耗比较大的cpu不可能每次一回调
             '4. 将图片放入画图缓存
             If (RoateCount2 = 0) Or (RoateCount2 = 2) Then
-                ' This Bitmap constructor uses the caller's memory and does not copy it, so the
-                ' frame buffer must stay valid while S_bm is drawn. Odd RoateCount2 values swap
-                ' width and height.
-                S_bm = New Bitmap(mySecCam.width, mySecCam.height, mySecCam.width * 3, PixelFormat.Format24bppRgb, ptr2)
+                ' S_bm takes a copy of the frame buffer. Odd RoateCount2 values swap width and
+                ' height.
+                S_bm = 帧位图(S_bm, mySecCam.width, mySecCam.height, ptr2)
             ElseIf (RoateCount2 = 1) Or (RoateCount2 = 3) Then
-                S_bm = New Bitmap(mySecCam.height, mySecCam.width, mySecCam.height * 3, PixelFormat.Format24bppRgb, ptr2)
+                S_bm = 帧位图(S_bm, mySecCam.height, mySecCam.width, ptr2)
             End If
         End If
         '5. 将图片画在窗体上, 不能用Invalidate(),只能用此画法,前面判定
