@@ -4,8 +4,11 @@ Public Class LormeDorTests
     Private Const Flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public
     Private SaveDir As String
 
+    ''' A private field, or a WithEvents control or timer, of o.
     Private Shared Function Fld(ByVal o As Object, ByVal name As String) As Object
-        Return o.GetType().GetField(name, Flags).GetValue(o)
+        Dim fi = o.GetType().GetField(name, Flags)
+        If fi Is Nothing Then Return o.GetType().GetProperty(name, Flags).GetValue(o)
+        Return fi.GetValue(o)
     End Function
 
     Private Shared Function Ctl(ByVal f As Object, ByVal name As String) As Control
@@ -35,8 +38,10 @@ Public Class LormeDorTests
         Return New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
     End Function
 
-    ''' Shows ShowPiece with a fresh save folder and waits for Timer1 to open the main camera.
-    Private Function Start() As LormeDor.ShowPiece
+    ''' Shows ShowPiece with a fresh save folder (and unless kept, no saved camera settings) and
+    ''' waits for Timer1 to open the main camera.
+    Private Function Start(Optional ByVal keepSettings As Boolean = False) As LormeDor.ShowPiece
+        If Not keepSettings Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("ljbshowconfig", False)
         SaveDir = Helpers.NewFolder()
         Microsoft.Win32.Registry.CurrentUser.CreateSubKey("ljbpathconfig").SetValue("savepath", SaveDir)
         Dim f As New LormeDor.ShowPiece
@@ -146,8 +151,9 @@ Public Class LormeDorTests
         For i = 1 To 10
             Raise(f, "OnMouseMove", Mouse(a.X + (b.X - a.X) * i \ 10, a.Y + (b.Y - a.Y) * i \ 10))
         Next
+        ' freehand and highlighter strokes reach their layer on Timer画线's ticks
+        Pump(Function() False, 250)
         Raise(f, "OnMouseUp", Mouse(b.X, b.Y))
-        Application.DoEvents()
     End Sub
 
     ''' Counts the drawn (not transparent) pixels of the drawing layer.
@@ -182,11 +188,13 @@ Public Class LormeDorTests
     Public Sub DrawingToolsDrawEraseAndDelete()
         Dim f = Start()
         Assert.Equal(0, Inked(f))
+        Dim y = 200
         For Each tool In {"PictureBox画笔1", "PictureBox画笔2", "PictureBox画笔3", "PictureBox图形"}
             Click(f, tool)
             Assert.True(CBool(Fld(f, "ispaint")), tool)
             Dim before = Inked(f)
-            Drag(f, New Point(200, 300), New Point(500, 500))
+            y += 100
+            Drag(f, New Point(200, y), New Point(500, y + 50))
             Assert.True(Inked(f) > before, tool)
         Next
         Click(f, "PictureBox图形")
@@ -199,7 +207,7 @@ Public Class LormeDorTests
         Assert.True(CType(Fld(f, "Timer3"), Timer).Enabled)
         Dim drawn = Inked(f)
         Click(f, "PictureBox橡皮刷")
-        Drag(f, New Point(200, 300), New Point(500, 500))
+        Drag(f, New Point(200, 300), New Point(500, 350))
         Assert.True(Inked(f) < drawn)
         Click(f, "PictureBox删除")
         Assert.Equal(0, Inked(f))
@@ -233,5 +241,123 @@ Public Class LormeDorTests
         Assert.NotEqual(100, bar.value)
         Assert.Equal(bar.value, CInt(Fld(Fld(f, "画笔对象1"), "透明度")))
         Finish(f)
+    End Sub
+
+    ''' A property of the main camera as the stand-in holds it (ids 0 brightness, 1 contrast, 2 saturation).
+    Private Shared Function Camera(ByVal id As Integer) As Integer
+        Dim args As Object() = {id, 0, 0, 0, 0, 0, 0}
+        GetType(LormeDor.ShowPiece).GetMethod("CAM_ProGetA", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(Nothing, args)
+        Return CInt(args(6))
+    End Function
+
+    ''' Drags a slider to x as the mouse would.
+    Private Shared Sub Slide(ByVal bar As Control, ByVal x As Integer)
+        Raise(bar, "OnMouseDown", Mouse(x, bar.Height \ 2))
+        Raise(bar, "OnMouseMove", Mouse(x, bar.Height \ 2))
+        Raise(bar, "OnMouseUp", Mouse(x, bar.Height \ 2))
+    End Sub
+
+    <Fact>
+    Public Sub SettingsSlidersStartAtTheCameraDefaultsAndSetTheCamera()
+        Dim f = Start()
+        Click(f, "PictureBox设置")
+        Dim panel = Ctl(f, "Panel设置")
+        Assert.True(panel.Visible)
+        panel.Refresh()
+        Dim bright = CType(Ctl(f, "HTrackBar亮度"), hTrackBar.hTrackBar)
+        Dim satur = CType(Ctl(f, "HTrackBar饱和度"), hTrackBar.hTrackBar)
+        Assert.Equal({-64, 64, 0}, {bright.minValue, bright.maxValue, bright.value})
+        Assert.Equal({0, 99, 60}, {satur.minValue, satur.maxValue, satur.value})
+        Slide(bright, bright.Width * 3 \ 4)
+        Assert.True(bright.value > 0)
+        Assert.Equal(bright.value, Camera(0))
+        Assert.Equal(CStr(bright.value), Ctl(f, "Label亮度").Text)
+        Slide(satur, 10)
+        Assert.True(satur.value < 60)
+        Assert.Equal(satur.value, Camera(2))
+        Dim contrast = Camera(1)
+        Click(f, "PictureBox亮度默认")
+        Click(f, "PictureBox饱和默认")
+        Assert.Equal({0, contrast, 60}, {Camera(0), Camera(1), Camera(2)})
+        Finish(f)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsItemsToggleExposureFocusFreezeSwitchDeviceAndShowVersion()
+        Dim f = Start()
+        Click(f, "PictureBox设置")
+        Ctl(f, "Panel设置").Refresh()
+        Click(f, "ImageText曝光")
+        Assert.False(CBool(Fld(Fld(f, "Config"), "是否自动曝光")))
+        Click(f, "ImageText对焦")
+        Assert.False(CBool(Fld(Fld(f, "Config"), "是否自动对焦")))
+        Click(f, "ImageText冻结视频")
+        Assert.True(Pump(Function() CBool(Fld(f, "isLockVideo"))))
+        Assert.Equal("解除视频冻结", CType(Ctl(f, "ImageText冻结视频"), ImageText.ImageText).txt)
+        Click(f, "ImageText冻结视频")
+        Assert.False(CBool(Fld(f, "isLockVideo")))
+        Click(f, "ImageText设备列表")
+        Dim devices = Ctl(f, "Panel设备列表")
+        Assert.True(devices.Visible)
+        Dim rows = devices.Controls.OfType(Of ImageText.ImageText)().ToList()
+        Assert.Equal(2, rows.Count)
+        Raise(rows(1), "OnClick", EventArgs.Empty)
+        Assert.True(Pump(Function() CType(Fld(f, "bm"), Bitmap).Width = 640))
+        Assert.NotNull(rows(1).bmp)
+        Click(f, "PictureBox设置")
+        Ctl(f, "Panel设置").Refresh()
+        Click(f, "ImageText产品信息")
+        Dim info = Application.OpenForms.OfType(Of Form)().First(Function(x) x.Name = "VersionInfo")
+        Assert.True(info.Visible)
+        info.Close()
+        Finish(f)
+    End Sub
+
+    <Fact>
+    Public Sub SecondaryCameraOpensTurnsMovesAndCloses()
+        Dim f = Start()
+        Click(f, "PictureBox开启辅助")
+        Dim list = Ctl(f, "Panel开启辅助")
+        Assert.True(list.Visible)
+        Dim rows = list.Controls.OfType(Of ImageText.ImageText)().ToList()
+        Assert.Equal(1, rows.Count)
+        Raise(rows(0), "OnClick", EventArgs.Empty)
+        Dim sec = Ctl(f, "PanelSecCam")
+        Assert.True(sec.Visible)
+        Assert.True(Pump(Function() Fld(f, "S_bm") IsNot Nothing AndAlso CType(Fld(f, "S_bm"), Bitmap).Width = 640))
+        Click(f, "PictureBox4")
+        Assert.True(Pump(Function() CType(Fld(f, "S_bm"), Bitmap).Width = 480))
+        Dim title = Ctl(f, "PanelSecCamTitle")
+        Dim was = sec.Location
+        Cursor.Position = New Point(600, 400)
+        Raise(title, "OnMouseDown", Mouse(10, 10))
+        Cursor.Position = New Point(650, 430)
+        Raise(title, "OnMouseMove", Mouse(60, 40))
+        Raise(title, "OnMouseUp", Mouse(60, 40))
+        Assert.Equal(New Point(was.X + 50, was.Y + 30), sec.Location)
+        Click(f, "PictureBox1")
+        Assert.False(sec.Visible)
+        Assert.False(CBool(Fld(f, "isOpenSecCam")))
+        Finish(f)
+    End Sub
+
+    <Fact>
+    Public Sub ExitClosesInStagesAndSavesTheSettings()
+        Dim f = Start()
+        Click(f, "PictureBox设置")
+        Ctl(f, "Panel设置").Refresh()
+        Dim contrast = CType(Ctl(f, "HTrackBar对比度"), hTrackBar.hTrackBar)
+        Slide(contrast, 10)
+        Click(f, "ImageText曝光")
+        Click(f, "PictureBox退出")
+        Assert.False(f.IsDisposed)
+        Assert.True(Pump(Function() f.IsDisposed))
+        Dim key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ljbshowconfig")
+        Assert.Equal(CStr(contrast.value), key.GetValue("contrast"))
+        Assert.Equal("否", key.GetValue("AutoExposure"))
+        Assert.Equal(SaveDir, Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ljbpathconfig").GetValue("savepath"))
+        Dim again = Start(keepSettings:=True)
+        Assert.Equal(contrast.value, CInt(Fld(Fld(again, "Config"), "对比度值")))
+        Finish(again)
     End Sub
 End Class
