@@ -98,6 +98,7 @@ Public Class ControlsLibraryTests
         Dim paints As Integer = 0
         AddHandler p.Paint, Sub(s, e)
                                 paints += 1
+                                If paints > 100 Then Return ' a paint loop: stop it so the test fails, not hangs
                                 For i = 0 To rows.Length - 1
                                     rows(i).isSelect = (i = 1)
                                     rows(i).LinWidth = i * 10 + 1
