@@ -246,15 +246,25 @@ static void render(channel *c)
     for (size_t i = 0; i < n; i++) c->frame[i] = lut[c->frame[i]];
 }
 
+/* Each frame is handed over on a thread of its own that ends after the callback: the runtime
+   only knows a thread while it calls in, so it never waits at exit for a device left open. */
+static void *deliver(void *arg)
+{
+    channel *c = arg;
+    c->cb(c->frame, c->w, c->h);
+    return NULL;
+}
+
 static void *device(void *arg)
 {
     channel *c = arg;
     struct timespec next, now;
+    pthread_t t;
     clock_gettime(CLOCK_MONOTONIC, &next);
     while (!c->stop) {
         if (c->id < cam_count()) { /* unplugged: no frames */
             render(c);
-            c->cb(c->frame, c->w, c->h);
+            if (pthread_create(&t, NULL, deliver, c) == 0) pthread_join(t, NULL);
         }
         next.tv_nsec += 50000000;
         if (next.tv_nsec >= 1000000000) { next.tv_sec++; next.tv_nsec -= 1000000000; }
