@@ -360,4 +360,16 @@ Public Class LormeDorTests
         Assert.Equal(contrast.value, CInt(Fld(Fld(again, "Config"), "对比度值")))
         Finish(again)
     End Sub
+
+    <Fact>
+    Public Sub RecordStartsAndStopsTheRecorder()
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\GNU\XviD").Close()
+        Dim f = Start()
+        Click(f, "PictureBox录像")
+        Assert.True(Pump(Function() Process.GetProcessesByName("NimoScreen").Length = 1))
+        Assert.Equal(0, Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\GNU\XviD").GetValue("display_status"))
+        Click(f, "PictureBox录像")
+        Assert.True(Pump(Function() Process.GetProcessesByName("NimoScreen").Length = 0))
+        Finish(f)
+    End Sub
 End Class
