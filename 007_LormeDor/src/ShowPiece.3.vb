@@ -1,4 +1,3 @@
-Imports HS.CAP
 Imports System.Drawing.Imaging
 
 Partial Public Class ShowPiece

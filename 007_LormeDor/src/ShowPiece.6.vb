@@ -181,10 +181,14 @@ Partial Public Class ShowPiece
             ' Only the first process named NimoScreen is asked to close. CloseMainWindow sends a
             ' close request and does not kill the process.
             For Each p As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
+                ' A process that ends during the scan has no name any more.
+                Try
                 If p.ProcessName = "NimoScreen" Then
                     p.CloseMainWindow()
                     Exit For
                 End If
+                Catch ex As InvalidOperationException
+                End Try
             Next
 
         End If
@@ -260,10 +264,13 @@ Partial Public Class ShowPiece
         isClose = True
         ' Closing the form asks the first NimoScreen process to close as well.
         For Each p As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
+            Try
             If p.ProcessName = "NimoScreen" Then
                 p.CloseMainWindow()
                 Exit For
             End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
         Me.Close()
     End Sub
