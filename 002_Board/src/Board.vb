@@ -1418,7 +1418,7 @@ Public Class Board
         ' The name carries the time to the second, in yyyyMMddHHmmss form.
         mySavePath = "Pic_" & Format(Now, "yyyyMMddHHmmss") & ".jpg"
 
-        AllBmp.Save(SavePath & "\" & mySavePath)
+        AllBmp.Save((SavePath & "\" & mySavePath).Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
         MsgBox(SavePath & " \ " & mySavePath, MsgBoxStyle.OkOnly, "保存成功")
     End Sub
     ''' <summary>
@@ -1557,7 +1557,8 @@ Public Class Board
                 glitterBmp.Dispose()
                 glitterBmp = New Bitmap(Me.Width, Me.Height, Imaging.PixelFormat.Format32bppPArgb)
                 Using g As Graphics = Graphics.FromImage(AllBmp)
-                    g.DrawImage(BackBmp, 0, 0, Panel2.Width, Panel2.Height)
+                    ' Before the first lock there is no frozen screen yet.
+                    If BackBmp IsNot Nothing Then g.DrawImage(BackBmp, 0, 0, Panel2.Width, Panel2.Height)
                     g.DrawImage(seeBmp, 0, 0, Panel2.Width, Panel2.Height)
                     g.DrawImage(glitterBmp, 0, 0, Panel2.Width, Panel2.Height)
                 End Using
@@ -1580,6 +1581,83 @@ Public Class Board
             End If
         End If
 
+    End Sub
+    ''' <summary>
+    ''' Drawing while the left button is held after a press on Panel2. Freehand and highlighter add
+    ''' each segment to LinePath, which Timer1 draws onto their layer; line, dash, arrow, triangle,
+    ''' circle and rectangle draw a preview from startPoint into a new bufBmp, which Timer1 shows
+    ''' on top; the eraser clears seeBmp along its way and shows the result itself, as Timer1 is
+    ''' stopped for it.
+    ''' </summary>
+    Private Sub Panel2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button = Windows.Forms.MouseButtons.Left And paintdown Then
+            endPoint = e.Location
+            If mshape = shape.任意线 Or mshape = shape.荧光笔 Then
+                LinePath.AddLine(startPoint, endPoint)
+                startPoint = endPoint
+            ElseIf mshape = shape.橡皮刷 Then
+                ' SourceCopy writes the transparent colour itself, so the pen layer becomes empty
+                ' where the eraser passes.
+                Using g As Graphics = Graphics.FromImage(seeBmp)
+                    g.CompositingMode = Drawing2D.CompositingMode.SourceCopy
+                    Dim ePen As New Pen(Color.Transparent, 线宽)
+                    ePen.StartCap = Drawing2D.LineCap.Round
+                    ePen.EndCap = Drawing2D.LineCap.Round
+                    g.DrawLine(ePen, startPoint, endPoint)
+                End Using
+                startPoint = endPoint
+                If isLockScreen Then AllPaint(sender, e)
+            ElseIf mshape >= shape.直线 And mshape <= shape.矩形 Then
+                ' The preview is drawn again on every move, from the press point to the pointer.
+                bufBmp.Dispose()
+                bufBmp = New Bitmap(Panel2.Width, Panel2.Height, Imaging.PixelFormat.Format32bppPArgb)
+                Using g As Graphics = Graphics.FromImage(bufBmp)
+                    g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                    Select Case mshape
+                        Case shape.直线
+                            g.DrawLine(Lpen, startPoint, endPoint)
+                        Case shape.虚线
+                            Lpen.DashStyle = Drawing2D.DashStyle.Dash
+                            g.DrawLine(Lpen, startPoint, endPoint)
+                        Case shape.箭头
+                            Lpen.EndCap = Drawing2D.LineCap.ArrowAnchor
+                            g.DrawLine(Lpen, startPoint, endPoint)
+                        Case shape.三角
+                            ' The base runs along the pointer's Y and the apex sits at the press
+                            ' point's Y, halfway across.
+                            Dim 三角点() As Point = {New Point(startPoint.X, endPoint.Y), New Point(CInt((endPoint.X - startPoint.X) / 2) + startPoint.X, startPoint.Y), endPoint}
+                            g.DrawPolygon(Lpen, 三角点)
+                        Case shape.圆形
+                            ' The press point is the centre and the radius the larger offset.
+                            Dim r As Integer = Math.Max(Math.Abs(endPoint.X - startPoint.X), Math.Abs(endPoint.Y - startPoint.Y))
+                            g.DrawEllipse(Lpen, startPoint.X - r, startPoint.Y - r, r * 2, r * 2)
+                        Case shape.矩形
+                            g.DrawRectangle(Lpen, Math.Min(startPoint.X, endPoint.X), Math.Min(startPoint.Y, endPoint.Y), Math.Abs(endPoint.X - startPoint.X), Math.Abs(endPoint.Y - startPoint.Y))
+                    End Select
+                End Using
+            End If
+        End If
+    End Sub
+    ''' <summary>
+    ''' Ends the stroke: the rest of LinePath goes onto its layer (glitterBmp for the highlighter,
+    ''' seeBmp otherwise) and the preview in bufBmp is committed to seeBmp. Timer1 runs again while
+    ''' the screen is locked.
+    ''' </summary>
+    Private Sub Panel2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button = Windows.Forms.MouseButtons.Left And paintdown Then
+            paintdown = False
+            Dim layer As Bitmap = seeBmp
+            If mshape = shape.荧光笔 Then layer = glitterBmp
+            Using g As Graphics = Graphics.FromImage(layer)
+                g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                If LinePath.PointCount > 0 Then g.DrawPath(Lpen, LinePath)
+                g.DrawImage(bufBmp, 0, 0)
+            End Using
+            bufBmp.Dispose()
+            bufBmp = New Bitmap(Panel2.Width, Panel2.Height, Imaging.PixelFormat.Format32bppPArgb)
+            LinePath.Reset()
+            Timer1.Enabled = isLockScreen
+        End If
     End Sub
     ''' <summary>
     ''' Composes the layers in the same order as Timer1_Tick and draws them to the screen. It has to
