@@ -266,14 +266,16 @@ Public Class Board
 
         Dim cou As Integer = 0
         Dim getpros As Process
-        For Each getpros In System.Diagnostics.Process.GetProcesses()
+        ' Only processes of that name are asked for theirs: asking any process that has just ended
+        ' throws.
+        For Each getpros In System.Diagnostics.Process.GetProcessesByName("ScreenBoard")
             If getpros.ProcessName = "ScreenBoard" Then
                 cou += 1
             End If
         Next
         If cou > 1 Then
             Dim sdsd As System.Diagnostics.Process
-            For Each sdsd In System.Diagnostics.Process.GetProcesses()
+            For Each sdsd In System.Diagnostics.Process.GetProcessesByName("ScreenBoard")
                 If sdsd.ProcessName = "ScreenBoard" Then
                     sdsd.Kill()
                     Exit For
@@ -472,9 +474,13 @@ Public Class Board
             Dim startPoint As New Drawing.Point(0, 0), ArcMouse As Drawing.Point
             ArcMouse = New Point(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height)
             BackBmp = New Bitmap(ArcMouse.X, ArcMouse.Y)
+            ' The board is hidden while the screen is captured, so the picture holds what lies
+            ' beneath it also where the window is not see-through (Mono ignores TransparencyKey).
+            Me.Hide() : Application.DoEvents() : System.Threading.Thread.Sleep(100)
             Using grp = Graphics.FromImage(BackBmp)
                 grp.CopyFromScreen(startPoint, startPoint, ArcMouse)
             End Using
+            Me.Show()
             Panel2.CreateGraphics.DrawImage(BackBmp, 0, 0)
             Timer1.Enabled = True
             isPaint = True
@@ -1620,7 +1626,8 @@ Public Class Board
                             Lpen.DashStyle = Drawing2D.DashStyle.Dash
                             g.DrawLine(Lpen, startPoint, endPoint)
                         Case shape.箭头
-                            Lpen.EndCap = Drawing2D.LineCap.ArrowAnchor
+                            ' An arrow head twice the pen's width (libgdiplus does not draw LineCap.ArrowAnchor).
+                            Lpen.CustomEndCap = New Drawing2D.AdjustableArrowCap(2, 2)
                             g.DrawLine(Lpen, startPoint, endPoint)
                         Case shape.三角
                             ' The base runs along the pointer's Y and the apex sits at the press
