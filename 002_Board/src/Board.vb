@@ -476,7 +476,7 @@ Public Class Board
             BackBmp = New Bitmap(ArcMouse.X, ArcMouse.Y)
             ' The board is hidden while the screen is captured, so the picture holds what lies
             ' beneath it also where the window is not see-through (Mono ignores TransparencyKey).
-            Me.Hide() : Application.DoEvents() : System.Threading.Thread.Sleep(100)
+            Me.Hide() : Application.DoEvents() : System.Threading.Thread.Sleep(100) : Application.DoEvents()
             Using grp = Graphics.FromImage(BackBmp)
                 grp.CopyFromScreen(startPoint, startPoint, ArcMouse)
             End Using
