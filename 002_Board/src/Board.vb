@@ -1529,8 +1529,8 @@ Public Class Board
     Dim startPoint, endPoint As Point
 
     ''' <summary>
-    ''' Set by a left press on Panel2 and cleared by 删除. Timer1 draws LinePath onto a layer only
-    ''' while it is set.
+    ''' Set by a left press on Panel2, cleared by its release and by 删除. Timer1 draws LinePath
+    ''' onto a layer only while it is set.
     ''' </summary>
     Private paintdown As Boolean = False
     Private LinePath As New Drawing2D.GraphicsPath()
