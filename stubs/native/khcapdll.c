@@ -18,9 +18,9 @@ typedef struct { int min, max, step, def, flag, val; } prop;
 
 typedef struct {
     const char *name;
-    pthread_t th;
+    pthread_t th, cbth;           /* device thread, thread of the frame being handed over */
     int running;
-    volatile int stop;
+    volatile unsigned run;        /* number of the current run; a device thread of another run stops */
     int id, w, h;
     frame_cb cb;
     unsigned char *frame, *scene; /* w*h*3 each */
@@ -251,20 +251,25 @@ static void render(channel *c)
 static void *deliver(void *arg)
 {
     channel *c = arg;
+    c->cbth = pthread_self();
     c->cb(c->frame, c->w, c->h);
     return NULL;
 }
 
+typedef struct { channel *c; unsigned run; } device_run;
+
 static void *device(void *arg)
 {
-    channel *c = arg;
+    device_run r = *(device_run *)arg;
+    channel *c = r.c;
     struct timespec next, now;
     pthread_t t;
+    free(arg);
     clock_gettime(CLOCK_MONOTONIC, &next);
-    while (!c->stop) {
+    while (c->run == r.run) {
         if (c->id < cam_count()) { /* unplugged: no frames */
             render(c);
-            if (pthread_create(&t, NULL, deliver, c) == 0) pthread_join(t, NULL);
+            if (c->run == r.run && pthread_create(&t, NULL, deliver, c) == 0) pthread_join(t, NULL);
         }
         next.tv_nsec += 50000000;
         if (next.tv_nsec >= 1000000000) { next.tv_sec++; next.tv_nsec -= 1000000000; }
@@ -278,8 +283,9 @@ static void *device(void *arg)
 static int close_ch(channel *c)
 {
     if (!c->running) return 0;
-    c->stop = 1;
-    if (pthread_equal(pthread_self(), c->th)) pthread_detach(c->th); else pthread_join(c->th, NULL);
+    c->run++;
+    if (pthread_equal(pthread_self(), c->cbth)) pthread_detach(c->th); /* closed from the callback */
+    else pthread_join(c->th, NULL);
     c->running = 0;
     fprintf(stderr, "KHCAPDLL: CloseDevice%s\n", c->name);
     return 0;
@@ -301,8 +307,10 @@ static int preview(channel *c, int id, int isJpg, int w, int h, frame_cb cb)
         c->scene = malloc((size_t)w * h * 3);
         c->scene_w = 0;
     }
-    c->id = id; c->w = w; c->h = h; c->cb = cb; c->stop = 0;
-    if (pthread_create(&c->th, NULL, device, c) != 0) return -1;
+    c->id = id; c->w = w; c->h = h; c->cb = cb;
+    device_run *r = malloc(sizeof *r);
+    r->c = c; r->run = ++c->run;
+    if (pthread_create(&c->th, NULL, device, r) != 0) { free(r); return -1; }
     c->running = 1;
     return 0;
 }
