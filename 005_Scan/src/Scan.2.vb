@@ -16,8 +16,8 @@ Partial Public Class Scan
 
     Private isComboboxchange1 As Boolean
 
-    Private pdfPathList As List(Of String)
-    Private tifPathList As List(Of String)
+    Private pdfPathList As New List(Of String)
+    Private tifPathList As New List(Of String)
 
     Private close_state As Integer
 
@@ -67,7 +67,7 @@ Partial Public Class Scan
                 g.DrawImage(image_temp, 0, 0)
                 ' Names count up from 0, so three images give 0.jpg, 1.jpg and 2.jpg. The next
                 ' export reuses and overwrites the same names.
-                newImg.Save(temp_directory & temp_c & ".jpg", ImageFormat.Jpeg)
+                newImg.Save((temp_directory & temp_c & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
             End Using
             pdfpage_list.Add(temp_directory & temp_c & ".jpg")
             temp_c = temp_c + 1
@@ -75,14 +75,14 @@ Partial Public Class Scan
         For temp_i = 0 To listPaths.Count - 1
             ' The native PDF calls take the path as gb2312 bytes. A character gb2312 cannot
             ' represent will not reach the library intact.
-            temp_str = System.Text.Encoding.GetEncoding("gb2312").GetBytes(pdfpage_list.Item(temp_i))
+            temp_str = System.Text.Encoding.GetEncoding("gb2312").GetBytes(pdfpage_list.Item(temp_i) & ChrW(0))
             pdf_addPage(temp_str)
         Next
         ' The name is a 14-digit timestamp down to the second, so two exports in the same second
         ' get the same file name.
         current_pdf_name = Format(Now, "yyyyMMddHHmmss")
         path = path & current_pdf_name & ".pdf"
-        temp_str = System.Text.Encoding.GetEncoding("gb2312").GetBytes(path)
+        temp_str = System.Text.Encoding.GetEncoding("gb2312").GetBytes(path & ChrW(0))
         pdf_save(temp_str)
         ShellExecute(0, Nothing, path, Nothing, Nothing, 3)
         ' The temporary JPEGs are deleted only after the PDF has been saved and opened. The source
@@ -163,10 +163,10 @@ Partial Public Class Scan
         Try
             Dim imgCodecInfox As ImageCodecInfo = getCodecForstring()
             If pathList.Count = 1 Then
-                Dim bit As Bitmap = Bitmap.FromFile(pathList(0))
+                Dim bit As Bitmap = Bitmap.FromFile(pathList(0).Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Dim ens As New EncoderParameters(1)
                 ens.Param(0) = New EncoderParameter(Encoder.Compression, CType(EncoderValue.CompressionNone, Long))
-                bit.Save(location, imgCodecInfox, ens)                                                                                          '  保存
+                bit.Save(location.Replace("\"c, IO.Path.DirectorySeparatorChar), imgCodecInfox, ens)                                                                                          '  保存
             ElseIf pathList.Count > 1 Then
 
                 Dim ens As New EncoderParameters(2)
@@ -174,14 +174,14 @@ Partial Public Class Scan
                 ens.Param(0) = New EncoderParameter(Encoder.SaveFlag, CType(EncoderValue.MultiFrame, Long))
                 ens.Param(1) = New EncoderParameter(Encoder.Compression, CType(EncoderValue.CompressionNone, Long))
 
-                Dim bmg1 As Bitmap = Bitmap.FromFile(pathList(0))                                     '  加载第一个
+                Dim bmg1 As Bitmap = Bitmap.FromFile(pathList(0).Replace("\"c, IO.Path.DirectorySeparatorChar))                                     '  加载第一个
                 ' This first Save starts the multi-frame file, and every later SaveAdd must be
                 ' called on this same bmg1.
-                bmg1.Save(location, imgCodecInfox, ens)                                                                            '  创建一个文件  压缩设置在 ens 中
+                bmg1.Save(location.Replace("\"c, IO.Path.DirectorySeparatorChar), imgCodecInfox, ens)                                                                            '  创建一个文件  压缩设置在 ens 中
                 For loop1 = 1 To pathList.Count - 1
                     ens.Param(0) = New EncoderParameter(Encoder.SaveFlag, CType(EncoderValue.MultiFrame, Long))
                     ens.Param(1) = New EncoderParameter(Encoder.SaveFlag, CType(EncoderValue.FrameDimensionPage, Long))
-                    Dim bmg2 As Bitmap = Bitmap.FromFile(pathList(loop1))                                 '  加载后续
+                    Dim bmg2 As Bitmap = Bitmap.FromFile(pathList(loop1).Replace("\"c, IO.Path.DirectorySeparatorChar))                                 '  加载后续
                     bmg1.SaveAdd(bmg2, ens)                                                                                                '  添加到上下文中   图片帧
                 Next
 
@@ -239,7 +239,7 @@ Partial Public Class Scan
         End If
     End Sub
 
-    Private Sub Scan_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Scan_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' This runs on both passes, including the cancelled one.
         If File.Exists(My.Application.Info.DirectoryPath & "\SFZ_out.jpg") Then
             File.Delete(My.Application.Info.DirectoryPath & "\SFZ_out.jpg")
@@ -253,7 +253,7 @@ Partial Public Class Scan
         End If
     End Sub
 
-    Private Sub Scan_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub Scan_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         SaveConfig()
         FilePropertie.isOpen = False
         If ImagesJoin.Visible Then
@@ -263,7 +263,7 @@ Partial Public Class Scan
 #End Region
 
 #Region "窗体初始化"
-    Private Sub Scan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Scan_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim monitorSize As System.Drawing.Rectangle = Screen.PrimaryScreen.WorkingArea()
         Dim nIndex As Integer
         If monitorSize.Height <= Me.Height Or Screen.PrimaryScreen.WorkingArea.Width <= Me.Width Then
@@ -323,7 +323,7 @@ Partial Public Class Scan
 #End Region
 
 #Region "界面布局"
-    Private Sub Scan_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Scan_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         ToolStrip1.Left = (GroupBox15.Width - ToolStrip1.Width) / 2
 
         If isOpenMainCam Then
@@ -331,7 +331,7 @@ Partial Public Class Scan
         End If
     End Sub
 
-    Private Sub Scan_MouseWheel(sender As Object, e As MouseEventArgs)
+    Private Sub Scan_MouseWheel(sender As Object, e As MouseEventArgs) Handles Panel11.MouseWheel
         ' One wheel notch has a Delta of 120. With 3 scroll lines, 120 * 3 / 150 = 2.4. Only the
         ' sign matters: wheel up calls the same ZoomOut as the 放大 buttons. A Delta of 0 goes to
         ' the ZoomIn branch.
@@ -436,7 +436,7 @@ Partial Public Class Scan
     ''' Esc (key value 27) runs the same restore steps as 退出全屏, so change both together. The saved
     ''' bounds are only set by 全屏, and until then they are all 0.
     ''' </summary>
-    Private Sub frmDefineBank_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmDefineBank_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyValue = 27 Then
             Me.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
             Me.Top = ScanFormTop

@@ -10,7 +10,7 @@ Partial Public Class Scan
 
     Declare Function toBlackWhite Lib "ToBlankWhite.dll" (ByVal buf() As Byte, ByVal w As Integer, ByVal h As Integer, ByVal val As Integer) As Integer
     Declare Function toGray Lib "ToBlankWhite.dll" (ByVal buf() As Byte, ByVal w As Integer, ByVal h As Integer) As Integer
-    Declare Function getptr Lib "ToBlankWhite.dll" (ByVal status() As Byte) As Integer
+    Declare Function getptr Lib "ToBlankWhite.dll" (ByVal status() As Byte) As IntPtr
     Declare Function otsu Lib "ToBlankWhite.dll" (ByVal buf1() As Byte, ByVal w As Integer, ByVal h As Integer, ByVal x0 As Integer, ByVal y0 As Integer, ByVal dx As Integer, ByVal dy As Integer) As Integer
     Dim CAM1_img As Bitmap
     Dim takePhotoCount As Integer
@@ -30,7 +30,7 @@ Partial Public Class Scan
     Dim 图片宽度 As Integer
     Dim 图片高度 As Integer
     Dim GetBmp As Bitmap
-    Dim re() As Integer
+    Dim re(3) As Integer
     Dim iScans As Integer
     Dim mainBuf() As Byte
     Dim insertBuf() As Byte
@@ -99,10 +99,9 @@ Partial Public Class Scan
         ' the converted image.
         If Me.ComboBox颜色格式.SelectedIndex = 1 Then
             toGray(Me.mainBuf, Me.图片宽度, Me.图片高度)
-            ' The bitmap is built over the memory at the pointer getptr returns, with stride width
-            ' × 3 for 24-bit pixels. Redrawing it into a new Bitmap gives CAM1_img pixels of its
-            ' own, separate from mainBuf.
-            Dim grayImg As New Bitmap(Me.图片宽度, Me.图片高度, 图片宽度 * 3, Imaging.PixelFormat.Format24bppRgb, getptr(Me.mainBuf))
+            ' FrameBitmap copies the pixels at the pointer getptr returns (stride width × 3), so
+            ' CAM1_img is separate from mainBuf.
+            Dim grayImg As Bitmap = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
             Me.CAM1_img = New Bitmap(grayImg.Width, grayImg.Height)
             Dim g As Graphics = Graphics.FromImage(Me.CAM1_img)
             g.DrawImage(grayImg, 0, 0)
@@ -113,7 +112,7 @@ Partial Public Class Scan
             ' and toBlackWhite uses it. The buffer must already be gray when it is measured.
             Dim xb As Integer = otsu(Me.mainBuf, Me.图片宽度, Me.图片高度, 0, 0, Me.图片宽度, Me.图片高度)
             toBlackWhite(Me.mainBuf, Me.图片宽度, Me.图片高度, xb)
-            Dim blackImg As New Bitmap(Me.图片宽度, Me.图片高度, 图片宽度 * 3, Imaging.PixelFormat.Format24bppRgb, getptr(Me.mainBuf))
+            Dim blackImg As Bitmap = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
             Me.CAM1_img = New Bitmap(blackImg.Width, blackImg.Height)
             Dim g As Graphics = Graphics.FromImage(Me.CAM1_img)
             g.DrawImage(blackImg, 0, 0)
@@ -239,19 +238,19 @@ Partial Public Class Scan
                     End If
                 Next
                 If Not PathItems = "" Or Not jpegICI Is Nothing Then
-                    cropbmp.Save(PathItems, jpegICI, ep)
+                    cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), jpegICI, ep)
                 End If
 
             ElseIf Me.ComboBox文件类型.SelectedIndex = 0 Then
                 fileEx = ".bmp"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                cropbmp.Save(PathItems, Imaging.ImageFormat.Bmp)
+                cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Bmp)
             ElseIf Me.ComboBox文件类型.SelectedIndex = 2 Then
                 fileEx = ".tif"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                cropbmp.Save(PathItems, Imaging.ImageFormat.Tiff)
+                cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Tiff)
             ElseIf Me.ComboBox文件类型.SelectedIndex = 3 Then
                 fileEx = ".pdf"
                 Str1 = Str1 + fileEx
@@ -261,12 +260,12 @@ Partial Public Class Scan
                 fileEx = ".png"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                cropbmp.Save(PathItems, Imaging.ImageFormat.Png)
+                cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
             ElseIf Me.ComboBox文件类型.SelectedIndex = 5 Then
                 fileEx = ".gif"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                cropbmp.Save(PathItems, Imaging.ImageFormat.Gif)
+                cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Gif)
             End If
 
 
@@ -318,26 +317,26 @@ Partial Public Class Scan
                             ' swapped sizes.
                             If Me.RoateCount = 0 Or Me.RoateCount = 2 Then
                                 toGray(Me.insertBuf, 3672, 2856)
-                                ' GDI+ needs the stride to be a multiple of 4. Here it is 3672 × 3
-                                ' = 11016 bytes, and 2856 × 3 = 8568 for the turned frame.
-                                cropbmp = New Bitmap(3672, 2856, 11016, Imaging.PixelFormat.Format24bppRgb, getptr(Me.insertBuf))
+                                ' The stride is 3672 × 3 = 11016 bytes, and 2856 × 3 = 8568 for the
+                                ' turned frame.
+                                cropbmp = FrameBitmap(3672, 2856, getptr(Me.insertBuf))
                             End If
                             If Me.RoateCount = 1 Or Me.RoateCount = 3 Then
                                 toGray(Me.insertBuf, 2856, 3672)
-                                cropbmp = New Bitmap(2856, 3672, 8568, Imaging.PixelFormat.Format24bppRgb, getptr(Me.insertBuf))
+                                cropbmp = FrameBitmap(2856, 3672, getptr(Me.insertBuf))
                             End If
 
                         Else
                             toGray(Me.mainBuf, Me.图片宽度, Me.图片高度)
-                            cropbmp = New Bitmap(Me.图片宽度, Me.图片高度, Me.图片宽度 * 3, Imaging.PixelFormat.Format24bppRgb, getptr(Me.mainBuf))
+                            cropbmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                         End If
                     Else
                         toGray(Me.mainBuf, Me.图片宽度, Me.图片高度)
-                        cropbmp = New Bitmap(Me.图片宽度, Me.图片高度, Me.图片宽度 * 3, Imaging.PixelFormat.Format24bppRgb, getptr(Me.mainBuf))
+                        cropbmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                     End If
                 Else
                     toGray(Me.mainBuf, Me.图片宽度, Me.图片高度)
-                    cropbmp = New Bitmap(Me.图片宽度, Me.图片高度, Me.图片宽度 * 3, Imaging.PixelFormat.Format24bppRgb, getptr(Me.mainBuf))
+                    cropbmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                 End If
 
                 Me.CAM1_img = New Bitmap(cropbmp.Width, cropbmp.Height)
@@ -354,13 +353,13 @@ Partial Public Class Scan
 
                                 Dim xb As Integer = otsu(Me.insertBuf, 3672, 2856, 0, 0, 3672, 2856)
                                 toBlackWhite(Me.insertBuf, 3672, 2856, xb)
-                                woBmp = New Bitmap(3672, 2856, 11016, Imaging.PixelFormat.Format24bppRgb, getptr(Me.insertBuf))
+                                woBmp = FrameBitmap(3672, 2856, getptr(Me.insertBuf))
                             End If
                             If Me.RoateCount = 1 Or Me.RoateCount = 3 Then
                                 toGray(Me.insertBuf, 2856, 3672)
                                 Dim xb As Integer = otsu(Me.insertBuf, 2856, 3672, 0, 0, 2856, 3672)
                                 toBlackWhite(Me.insertBuf, 2856, 3672, xb)
-                                woBmp = New Bitmap(2856, 3672, 8568, Imaging.PixelFormat.Format24bppRgb, getptr(Me.insertBuf))
+                                woBmp = FrameBitmap(2856, 3672, getptr(Me.insertBuf))
                             End If
 
                         Else
@@ -368,21 +367,21 @@ Partial Public Class Scan
 
                             Dim xb As Integer = otsu(Me.mainBuf, Me.图片宽度, Me.图片高度, 0, 0, Me.图片宽度, Me.图片高度)
                             toBlackWhite(Me.mainBuf, Me.图片宽度, Me.图片高度, xb)
-                            woBmp = New Bitmap(Me.图片宽度, Me.图片高度, Me.图片宽度 * 3, Imaging.PixelFormat.Format24bppRgb, getptr(Me.mainBuf))
+                            woBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                         End If
                     Else
                         toGray(Me.mainBuf, Me.图片宽度, Me.图片高度)
 
                         Dim xb As Integer = otsu(Me.mainBuf, Me.图片宽度, Me.图片高度, 0, 0, Me.图片宽度, Me.图片高度)
                         toBlackWhite(Me.mainBuf, Me.图片宽度, Me.图片高度, xb)
-                        woBmp = New Bitmap(Me.图片宽度, Me.图片高度, Me.图片宽度 * 3, Imaging.PixelFormat.Format24bppRgb, getptr(Me.mainBuf))
+                        woBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                     End If
                 Else
                     toGray(Me.mainBuf, Me.图片宽度, Me.图片高度)
 
                     Dim xb As Integer = otsu(Me.mainBuf, Me.图片宽度, Me.图片高度, 0, 0, Me.图片宽度, Me.图片高度)
                     toBlackWhite(Me.mainBuf, Me.图片宽度, Me.图片高度, xb)
-                    woBmp = New Bitmap(Me.图片宽度, Me.图片高度, Me.图片宽度 * 3, Imaging.PixelFormat.Format24bppRgb, getptr(Me.mainBuf))
+                    woBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                 End If
                 If Not woBmp Is Nothing Then
                     ' woBmp stays Nothing in the 3264 branch when RoateCount is outside 0 to 3. In
@@ -451,6 +450,23 @@ Partial Public Class Scan
 
 
     End Sub
+    ''' <summary>
+    ''' Writes the watermark text, followed by the time when chosen, onto bmp at the set offset in
+    ''' the chosen font (an index into the installed families) and colour, and returns the same
+    ''' bitmap.
+    ''' </summary>
+    Private Function ConfigWaterMark(ByVal bmp As Bitmap) As Bitmap
+        Dim text As String = mWaterMark.水印内容
+        If mWaterMark.isAddTime Then
+            text = text & " " & Format(Now, "yyyy-MM-dd HH:mm:ss")
+        End If
+        Dim colors() As Color = {Color.Black, Color.Red, Color.Blue, Color.Green}
+        Dim families() As FontFamily = FontFamily.Families
+        Using g As Graphics = Graphics.FromImage(bmp), f As New Font(families(Math.Min(mWaterMark.字体Index, families.Length - 1)), Math.Max(bmp.Height \ 20, 12), GraphicsUnit.Pixel), b As New SolidBrush(colors(mWaterMark.colorIndex))
+            g.DrawString(text, f, b, mWaterMark.offsetX, mWaterMark.offsetY)
+        End Using
+        Return bmp
+    End Function
     ''' <summary>
     ''' Adds the watermark, then feeds the frame to the merge pair or saves it under the chosen
     ''' naming rule and file type. Only the save branch disposes CAM1_img.
@@ -549,7 +565,7 @@ Partial Public Class Scan
                     End If
                 Next
                 If Not PathItems = "" Or Not jpegICI Is Nothing Then
-                    CAM1_img.Save(PathItems, jpegICI, ep)
+                    CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), jpegICI, ep)
                 End If
 
             ElseIf Me.ComboBox文件类型.SelectedIndex = 0 Then
@@ -559,7 +575,7 @@ Partial Public Class Scan
                 ' A failed save is ignored, so the thumbnail and list entry are still added for
                 ' that name.
                 Try
-                    CAM1_img.Save(PathItems, Imaging.ImageFormat.Bmp)
+                    CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Bmp)
                 Catch ex As Exception
 
                 End Try
@@ -568,7 +584,7 @@ Partial Public Class Scan
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
                 Try
-                    CAM1_img.Save(PathItems, Imaging.ImageFormat.Tiff)
+                    CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Tiff)
                 Catch ex As Exception
 
                 End Try
@@ -582,7 +598,7 @@ Partial Public Class Scan
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
                 Try
-                    CAM1_img.Save(PathItems, Imaging.ImageFormat.Png)
+                    CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
                 Catch ex As Exception
 
                 End Try
@@ -591,7 +607,7 @@ Partial Public Class Scan
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
                 Try
-                    CAM1_img.Save(PathItems, Imaging.ImageFormat.Gif)
+                    CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Gif)
                 Catch ex As Exception
 
                 End Try
@@ -616,16 +632,6 @@ Partial Public Class Scan
 
     End Sub
 
-    ''' <summary>
-    ''' Replaces each character that Windows does not allow in a file name with an underscore. An
-    ''' empty string comes back empty.
-    ''' </summary>
-    Private Function ToFileNamePart(ByVal text As String) As String
-        For Each c As Char In System.IO.Path.GetInvalidFileNameChars()
-            text = text.Replace(c, "_"c)
-        Next
-        Return text
-    End Function
 
 
 End Class

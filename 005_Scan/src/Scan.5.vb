@@ -12,7 +12,7 @@ Partial Public Class Scan
     ''' 0 stacks the two images vertically; any other value joins them side by side.
     ''' </summary>
     Private mergeDire As Byte   '0 df 1 ff
-    Private pVal As Integer()   '0上边 1右边 2下边 3左边 角点8个坐标
+    Private pVal(39) As Integer   '0上边 1右边 2下边 3左边 角点8个坐标
     Private x_min, x_max As Integer
     Private y_min, y_max As Integer
 
@@ -345,7 +345,7 @@ Partial Public Class Scan
                                 End If
                             Next
                             If file_path <> "" Or ImgCodeInfo IsNot Nothing Then
-                                Bmp_1.Save(file_path, ImgCodeInfo, Params)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImgCodeInfo, Params)
                             End If
                         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
                             houzui = ".bmp"
@@ -355,7 +355,7 @@ Partial Public Class Scan
                             ' thumbnail is still listed when no file was written. The jpg save has
                             ' no Try, so its errors propagate.
                             Try
-                                Bmp_1.Save(file_path, ImageFormat.Bmp)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
                             Catch ex As Exception
                             End Try
                         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
@@ -363,7 +363,7 @@ Partial Public Class Scan
                             文件名称 += houzui
                             file_path = TextBox文件目录.Text & "\" & 文件名称
                             Try
-                                Bmp_1.Save(file_path, ImageFormat.Tiff)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Tiff)
                             Catch ex As Exception
                             End Try
                         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
@@ -376,7 +376,7 @@ Partial Public Class Scan
                             文件名称 += houzui
                             file_path = TextBox文件目录.Text & "\" & 文件名称
                             Try
-                                Bmp_1.Save(file_path, ImageFormat.Png)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Png)
                             Catch ex As Exception
                             End Try
 
@@ -385,7 +385,7 @@ Partial Public Class Scan
                             文件名称 += houzui
                             file_path = TextBox文件目录.Text & "\" & 文件名称
                             Try
-                                Bmp_1.Save(file_path, ImageFormat.Gif)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
                             Catch ex As Exception
                             End Try
                         End If
@@ -627,7 +627,7 @@ Partial Public Class Scan
                 End If
             Next
             If file_path <> "" Or ImgCodeInfo IsNot Nothing Then
-                combineImage.Save(file_path, ImgCodeInfo, Params)
+                combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImgCodeInfo, Params)
             End If
         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
             houzui = ".bmp"
@@ -635,12 +635,12 @@ Partial Public Class Scan
             file_path = TextBox文件目录.Text & "\" & 文件名称
             ' Unlike single pages, merged saves are not wrapped in Try, so a failed save throws
             ' out of the timer tick.
-            combineImage.Save(file_path, ImageFormat.Bmp)
+            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
             houzui = ".tif"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path, ImageFormat.Tiff)
+            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Tiff)
         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
             houzui = ".pdf"
             文件名称 += houzui
@@ -650,12 +650,12 @@ Partial Public Class Scan
             houzui = ".png"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path, ImageFormat.Png)
+            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Png)
         ElseIf ComboBox文件类型.SelectedIndex = 5 Then
             houzui = ".gif"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path, ImageFormat.Gif)
+            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
         End If
 
         Try

@@ -15,7 +15,7 @@ Partial Public Class Scan
             ' preview, takes the selected-items branch.
             isCopytoprint = False
             ' New Bitmap(path) keeps the file locked until the Dispose below.
-            Dim mybmp As Bitmap = New Bitmap(printpath)
+            Dim mybmp As Bitmap = New Bitmap(printpath.Replace("\"c, IO.Path.DirectorySeparatorChar))
             Dim paperwidth, paperheight As Integer      '纸张宽，纸张高
             Dim printwidth, printheight As Integer      '打印宽，打印高
             Dim bol As Integer
@@ -130,6 +130,23 @@ Partial Public Class Scan
             ' The preview already rendered the pages; Print renders them again through PrintPage.
             PrintDocument1.Print()
         End If
+    End Sub
+    ''' <summary>
+    ''' Deletes the files of the selected thumbnails and drops them from the list. The thumbnail
+    ''' images after a removed one move down, so each item keeps its own picture.
+    ''' </summary>
+    Private Sub 删除ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 删除ToolStripMenuItem.Click
+        While ListView1.SelectedItems.Count > 0
+            Dim item As ListViewItem = ListView1.SelectedItems(0)
+            If File.Exists(TextBox文件目录.Text & "\" & item.Text) Then
+                File.Delete(TextBox文件目录.Text & "\" & item.Text)
+            End If
+            ImageList1.Images.RemoveAt(item.ImageIndex)
+            For Each other As ListViewItem In ListView1.Items
+                If other.ImageIndex > item.ImageIndex Then other.ImageIndex -= 1
+            Next
+            item.Remove()
+        End While
     End Sub
     '命名规则
     Private Sub Button命名规则_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button命名规则.Click
@@ -572,9 +589,8 @@ Partial Public Class Scan
         Dim secIMGcopy As Bitmap = secIMG
         If ComboBox颜色格式.SelectedIndex = 1 Then
             toGray(secBuf, mySecCam.width, mySecCam.height)
-            ' This Bitmap wraps secBuf with a stride of width*3. GDI+ requires the stride to be a
-            ' multiple of 4, so mySecCam.width must be a multiple of 4 (640 works, 642 does not).
-            Dim bm1 As Bitmap = New Bitmap(mySecCam.width, mySecCam.height, mySecCam.width * 3, Imaging.PixelFormat.Format24bppRgb, getptr(secBuf))
+            ' FrameBitmap copies secBuf, read with a stride of width*3.
+            Dim bm1 As Bitmap = FrameBitmap(mySecCam.width, mySecCam.height, getptr(secBuf))
             ' DrawImage copies the pixels into a bitmap with its own memory, so the saved image no
             ' longer depends on secBuf.
             secIMGcopy = New Bitmap(bm1.Width, bm1.Height)
@@ -588,7 +604,7 @@ Partial Public Class Scan
             ' The threshold is computed over the whole frame.
             thresh = otsu(secBuf, mySecCam.width, mySecCam.height, 0, 0, mySecCam.width, mySecCam.height)  'otsu阈值
             toBlackWhite(secBuf, mySecCam.width, mySecCam.height, thresh)
-            Dim bm1 As Bitmap = New Bitmap(mySecCam.width, mySecCam.height, mySecCam.width * 3, Imaging.PixelFormat.Format24bppRgb, getptr(secBuf))
+            Dim bm1 As Bitmap = FrameBitmap(mySecCam.width, mySecCam.height, getptr(secBuf))
             secIMGcopy = New Bitmap(bm1.Width, bm1.Height)
             Dim g1 As Graphics = Graphics.FromImage(secIMGcopy)
             g1.DrawImage(bm1, 0, 0)
@@ -642,17 +658,17 @@ Partial Public Class Scan
             ext = ".jpg"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Jpeg)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
             ext = ".bmp"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Bmp)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
             ext = ".tif"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Tiff)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Tiff)
         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
             ext = ".pdf"
             ImageName2 = ImageName2 & ext
@@ -662,12 +678,12 @@ Partial Public Class Scan
             ext = ".png"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Png)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Png)
         ElseIf ComboBox文件类型.SelectedIndex = 5 Then
             ext = ".gif"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Gif)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Gif)
         End If
 
         Try

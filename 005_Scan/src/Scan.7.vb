@@ -607,6 +607,15 @@ Partial Public Class Scan
     Sub CutBitmap()
         Me.Invoke(New EventHandler(AddressOf 定位裁切))
     End Sub
+    Sub 主摄像头拍照(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        拍照()
+    End Sub
+    Sub 副摄像头拍照(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        副头拍照()
+    End Sub
+    Sub 定位裁切(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        AreaTakePhoto()
+    End Sub
 
     Private Sub CloseCamera()
         CloseDeviceA()

@@ -68,13 +68,13 @@ Partial Public Class Scan
             If Config.是否纠偏 Then
                 jiupian(xxptr, 图片宽度, 图片高度)
             End If
+            If bm IsNot Nothing Then bm.Dispose()
             If (RoateCount = 0 Or RoateCount = 2) Then
-                ' This Bitmap wraps the camera buffer in place, with a stride of width*3 for
-                ' 24bpp. Every kept image is therefore copied by DrawImage into a new Bitmap, so
-                ' it does not change when the next frame overwrites the buffer.
-                bm = New Bitmap(ImgWidth, ImgHeight, ImgWidth * 3, PixelFormat.Format24bppRgb, xxptr)
+                ' FrameBitmap copies the camera buffer (stride width*3), so the picture does not
+                ' change when the next frame overwrites the buffer.
+                bm = FrameBitmap(ImgWidth, ImgHeight, xxptr)
             ElseIf (RoateCount = 1 Or RoateCount = 3) Then
-                bm = New Bitmap(ImgHeight, ImgWidth, ImgHeight * 3, PixelFormat.Format24bppRgb, xxptr)
+                bm = FrameBitmap(ImgHeight, ImgWidth, xxptr)
             End If
             ' A main-camera capture is skipped while a joined shot is pending. The
             ' secondary-camera handler clears isJoinTakePhoto.
@@ -103,16 +103,16 @@ Partial Public Class Scan
                         If (RoateCount = 0 Or RoateCount = 2) Then
                             ' Stride is width*3 for 24bpp: 3672*3 = 11016, and in the rotated case
                             ' 2856*3 = 8568.
-                            GetBmp = New Bitmap(3672, 2856, 11016, PixelFormat.Format24bppRgb, getptr(insertBuf))
+                            GetBmp = FrameBitmap(3672, 2856, getptr(insertBuf))
                         End If
                         If (RoateCount = 1 Or RoateCount = 3) Then
-                            GetBmp = New Bitmap(2856, 3672, 8568, PixelFormat.Format24bppRgb, getptr(insertBuf))
+                            GetBmp = FrameBitmap(2856, 3672, getptr(insertBuf))
                         End If
                     Else
                         If (RoateCount = 0 Or RoateCount = 2) Then
-                            GetBmp = New Bitmap(ImgWidth, ImgHeight, ImgWidth * 3, PixelFormat.Format24bppRgb, xxptr)
+                            GetBmp = FrameBitmap(ImgWidth, ImgHeight, xxptr)
                         ElseIf (RoateCount = 1 Or RoateCount = 3) Then
-                            GetBmp = New Bitmap(ImgHeight, ImgWidth, ImgHeight * 3, PixelFormat.Format24bppRgb, xxptr)
+                            GetBmp = FrameBitmap(ImgHeight, ImgWidth, xxptr)
                         End If
                         If (Me.ComboBox颜色格式.SelectedIndex <> 0) Then
                             Call getbuf(mainBuf, xxptr, ImgWidth, ImgHeight)
@@ -245,7 +245,7 @@ Partial Public Class Scan
             If isCut Then
                 ' Pressing the button in crop mode replaces the overlay with a blank quarter-size
                 ' bitmap, which clears the previous selection.
-                bm_缓存 = New Bitmap(图片宽度 / 4, 图片高度 / 4)
+                bm_缓存 = New Bitmap(CInt(图片宽度 / 4), CInt(图片高度 / 4))
             End If
         End If
     End Sub
@@ -436,7 +436,7 @@ Partial Public Class Scan
             缓存结束点 = New Point(x2 / 4, y2 / 4)
             Dim p2 As New Pen(Color.FromArgb(255, Color.Blue), 1)
 
-            bm_缓存 = New Bitmap(图片宽度 / 4, 图片高度 / 4)
+            bm_缓存 = New Bitmap(CInt(图片宽度 / 4), CInt(图片高度 / 4))
 
             Using g As Graphics = Graphics.FromImage(bm_缓存)
                 g.DrawLine(p2, 缓存起始点.X, 缓存起始点.Y, 缓存结束点.X, 缓存起始点.Y)
@@ -457,7 +457,7 @@ Partial Public Class Scan
 
             Dim xxptr2 As IntPtr = imgptr
             If xxptr2 <> 0 Then
-                S_bm = New Bitmap(mySecCam.width, mySecCam.height, mySecCam.width * 3, PixelFormat.Format24bppRgb, xxptr2)
+                S_bm = FrameBitmap(mySecCam.width, mySecCam.height, xxptr2)
                 If isJoinTakePhoto Then
                     '===拍照指令下发
                     ReDim secBuf(mySecCam.height * mySecCam.width * 3)
@@ -467,13 +467,13 @@ Partial Public Class Scan
                     ' the color copy.
                     If ComboBox颜色格式.SelectedIndex = 1 Then
                         Call toGray(secBuf, mySecCam.width, mySecCam.height)
-                        ' secIMG wraps secBuf directly, so it reflects whatever secBuf holds.
-                        secIMG = New Bitmap(mySecCam.width, mySecCam.height, mySecCam.width * 3, PixelFormat.Format24bppRgb, getptr(secBuf))
+                        ' secIMG is a copy of secBuf as it is now.
+                        secIMG = FrameBitmap(mySecCam.width, mySecCam.height, getptr(secBuf))
                     ElseIf ComboBox颜色格式.SelectedIndex = 2 Then
                         Call toGray(secBuf, mySecCam.width, mySecCam.height)
                         Dim th As Integer = otsu(secBuf, mySecCam.width, mySecCam.height, 0, 0, mySecCam.width, mySecCam.height)
                         Call toBlackWhite(secBuf, mySecCam.width, mySecCam.height, th)
-                        secIMG = New Bitmap(mySecCam.width, mySecCam.height, mySecCam.width * 3, PixelFormat.Format24bppRgb, getptr(secBuf))
+                        secIMG = FrameBitmap(mySecCam.width, mySecCam.height, getptr(secBuf))
                     Else
                         secIMG = New Bitmap(S_bm.Width, S_bm.Height)
                         Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(secIMG)
@@ -520,7 +520,7 @@ Partial Public Class Scan
         WiseShoot.Show()
         isWiseShoot = True
         ' ReDim takes an upper bound, so the array holds ImgWidth*ImgHeight*3 + 1 bytes.
-        ReDim transBuf(ImgWidth * ImgHeight * 3)
+        ReDim vsBuf(ImgWidth * ImgHeight * 3)
         control_disaenable()
     End Sub
     Private Sub Timer智能连拍_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer智能连拍.Tick

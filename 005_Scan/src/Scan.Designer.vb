@@ -1,6 +1,38 @@
 Partial Class Scan
     Inherits System.Windows.Forms.Form
 
+    'Form 重写 Dispose，以清理组件列表。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows 窗体设计器所必需的
+    Private components As System.ComponentModel.IContainer
+
+    Private rora As Integer = 0
+    Private goflag As Boolean = True
+    Private goflag2 As Boolean = True
+
+    Public 临时文字 As String = ""
+    Public 临时文字时间 As Integer = 0      '提示语临时文字停留时间
+    Dim 绘图模式 As Integer = 0             '0:平移
+    Dim 翻转角度 As Integer = 0
+    Dim 左键按下 As Boolean = False
+    Dim changcount As Integer = 0
+    Dim changcount2 As Integer = 0
+
+    Public Sub New()
+        KeyPreview = True
+        InitializeComponent()
+    End Sub
+
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()

@@ -73,6 +73,52 @@ Partial Public Class Scan
     Dim framecount As Integer
     Dim temcount As Integer
 
+    ''' <summary>
+    ''' The delegates handed to previewDeviceA/B stay referenced here as long as the device may
+    ''' call them.
+    ''' </summary>
+    Private callback As CamCallFunc
+    Private callback2 As CamCallFunc
+    Private bufo As IntPtr
+    Private bufo2 As IntPtr
+    Private mySecCam As secondCam
+    Private ImgWidth As Integer
+    Private ImgHeight As Integer
+    Private 放大倍数 As Integer
+    Private xxptr As IntPtr
+    Private bm As Bitmap
+    Private S_bm As Bitmap
+    Private bm_All As Bitmap
+    Private gr_All As Graphics
+    Private 上次坐标 As Point
+    Private sImgWidth() As Integer
+    Private sImgHeight() As Integer
+    Private secBuf() As Byte
+    Private iscomboboxchang2 As Boolean
+    Private isChangeMainCam As Boolean
+    Private isChangePix As Boolean
+    Private pSelecteIndex As Integer
+    Private pIsDown As Boolean
+    Private Lx, Ly As Integer
+    Private isGetSecBmp As Boolean
+    Private isPrintScale As Boolean = True
+    Private isCopytoprint As Boolean
+
+    '纠偏
+    Private 裁边间隔 As Integer
+    Private return_val(39) As Integer
+    Private return_val2(39) As Integer
+    Private xxxbuf(7) As Integer
+    Private jiupian_buf_tmp() As Byte
+
+    '智能连拍
+    Public startWiseShoot As Boolean
+    Public xcValue As Integer = 10
+    Public RangeValue As Integer = 80
+    Private wisecount As Integer
+    Private isljb As Boolean
+    Private vsBuf() As Byte
+
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
         ' The figure is the number of frames counted since the previous tick. It reads as frames
         ' per second only when Timer3 fires once a second.
@@ -200,13 +246,13 @@ Partial Public Class Scan
         pdf_init()
         ' The JPEG must be on disk before pdf_addPage is given its path. It is deleted only after
         ' pdf_save has run.
-        xbm.Save(tem, System.Drawing.Imaging.ImageFormat.Jpeg)
+        xbm.Save(tem.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
         Dim temstr As String = tem
         ' Both paths go out as GB2312 bytes, so a character that code page lacks is replaced and
         ' the path no longer matches the real file.
-        Dim bytebufffff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(temstr)
+        Dim bytebufffff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(temstr & ChrW(0))
         pdf_addPage(bytebufffff)
-        Dim bytebuff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(savePdfPath)
+        Dim bytebuff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(savePdfPath & ChrW(0))
         pdf_save(bytebuff)
         System.IO.File.Delete(tem)
     End Sub
