@@ -1,0 +1,309 @@
+Imports System.Reflection
+Imports Microsoft.Win32
+
+''' Runs the Scan program's main form as the program does (the My.Forms default instance that the
+''' other forms reach as Scan), with the stand-in document camera delivering frames.
+Friend Module ScanRun
+    ''' Pumps the message loop until cond holds or ms pass.
+    Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal ms As Integer = 15000) As Boolean
+        Dim sw = Stopwatch.StartNew()
+        While Not cond() AndAlso sw.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        End While
+        Return cond()
+    End Function
+
+    Function Field(Of T)(ByVal obj As Object, ByVal name As String) As T
+        Return CType(obj.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj), T)
+    End Function
+
+    Sub SetField(ByVal obj As Object, ByVal name As String, ByVal value As Object)
+        obj.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).SetValue(obj, value)
+    End Sub
+
+    ''' Calls a protected On... method of a control, as the window system would raise the event.
+    Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
+
+    Sub Handler(ByVal f As Object, ByVal name As String)
+        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
+    End Sub
+
+    ''' Starts Scan on first-run settings with its save folder set in the registry; returns once
+    ''' the document camera is open and a frame has been drawn.
+    Function Start(ByVal folder As String) As Global.Scan.Scan
+        Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", "2")
+        Registry.CurrentUser.DeleteSubKeyTree("ljbscanconfig", False)
+        Registry.CurrentUser.CreateSubKey("ljbpathconfig").SetValue("savepath", folder)
+        Dim f = Global.Scan.My.MyProject.Forms.Scan
+        f.Show()
+        Assert.True(WaitFor(Function() f.isOpenMainCam AndAlso Field(Of Bitmap)(f, "bm") IsNot Nothing), "camera not open")
+        Return f
+    End Function
+
+    Sub Quit(ByVal f As Global.Scan.Scan)
+        If Not f.IsDisposed Then f.Close()
+        Assert.True(WaitFor(Function() f.IsDisposed))
+    End Sub
+
+    ''' Presses the capture button and waits for the new thumbnail; returns the saved file.
+    Function Capture(ByVal f As Global.Scan.Scan) As String
+        Dim n = f.ListView1.Items.Count
+        f.Button主头拍照.PerformClick()
+        Assert.True(WaitFor(Function() f.ListView1.Items.Count > n), "no capture")
+        Return Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(n).Text)
+    End Function
+
+    ''' Brings the button's tab page to the front and clicks it.
+    Sub Click(ByVal b As Button)
+        Dim p As Control = b.Parent
+        While Not TypeOf p Is TabPage
+            p = p.Parent
+        End While
+        CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
+        b.PerformClick()
+    End Sub
+
+    Function LoadImage(ByVal file As String) As Bitmap
+        Using s As New FileStream(file, FileMode.Open, FileAccess.Read)
+            Return New Bitmap(s)
+        End Using
+    End Function
+
+    Function Mean(ByVal b As Bitmap) As Double
+        Dim sum As Double
+        For y = 0 To b.Height - 1 Step 16
+            For x = 0 To b.Width - 1 Step 16
+                sum += b.GetPixel(x, y).G
+            Next
+        Next
+        Return sum / ((b.Height + 15) \ 16) / ((b.Width + 15) \ 16)
+    End Function
+End Module
+
+Public Class ScanTests
+    <Fact>
+    Public Sub StartReadsSettingsOpensTheDocumentCameraAndClosesItWhenUnplugged()
+        Dim dir = Helpers.NewFolder()
+        Dim f = ScanRun.Start(dir)
+        Try
+            Dim key = Registry.CurrentUser.OpenSubKey("ljbscanconfig")
+            Assert.Equal("img", key.GetValue("NameRule"))
+            Assert.Equal("50", key.GetValue("ImgQuality"))
+            Assert.Equal(dir, f.TextBox文件目录.Text)
+            Assert.StartsWith("高拍仪 USB2.0 Document Camera", f.ComboBox主摄像头.Text)
+            Assert.Equal("1600*1200", f.ComboBox主头分辨率.Text)
+            Assert.Equal(1600, Field(Of Integer)(f, "ImgWidth"))
+
+            Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", "0")
+            Assert.True(WaitFor(Function() Not f.isOpenMainCam AndAlso f.ComboBox主摄像头.Items.Count = 0))
+            Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", "2")
+            Assert.True(WaitFor(Function() f.isOpenMainCam))
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PreviewZoomsPansRotatesAndGoesFullScreen()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            ' the live frame is drawn into the back buffer: the page is light, the desk dark
+            Dim back = Field(Of Bitmap)(f, "bm_All")
+            Assert.True(Enumerable.Range(0, back.Width).Any(Function(x) back.GetPixel(x, back.Height \ 2).G < 200))
+
+            f.ToolStripButton实际像素.PerformClick()
+            For i = 1 To 35
+                f.ToolStripButton放大.PerformClick()
+            Next
+            Assert.Equal("400%", f.临时文字)
+            For i = 1 To 45
+                f.ToolStripButton缩小.PerformClick()
+            Next
+            Assert.Equal("10%", f.临时文字)
+            f.ToolStripButton实际像素.PerformClick()
+            Assert.Equal("100%", f.临时文字)
+            Raise(f.Panel11, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 10, 10, 120))
+            Assert.Equal("110%", f.临时文字)
+            f.ToolStripButton适合大小.PerformClick()
+            Dim fit As Integer = If(1600 / 1200 < f.Panel11.Width / f.Panel11.Height, f.Panel11.Height * 100 / 1200, f.Panel11.Width * 100 / 1600)
+            Assert.Equal(fit & "%", f.临时文字)
+
+            f.ToolStripButton实际像素.PerformClick()
+            Dim x0 = Field(Of Integer)(f, "图片起始X")
+            Raise(f.Panel11, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 300, 200, 0))
+            Raise(f.Panel11, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 250, 200, 0))
+            Raise(f.Panel11, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 250, 200, 0))
+            Assert.Equal(x0 + 50, Field(Of Integer)(f, "图片起始X"))
+
+            ' a quarter turn: the frames come 1200 wide and 1600 high, the red mark moves to the right
+            f.ToolStripButton右旋.PerformClick()
+            Assert.True(WaitFor(Function() Field(Of Bitmap)(f, "bm").Width = 1200))
+            Dim file = ScanRun.Capture(f)
+            Using b = ScanRun.LoadImage(file)
+                Assert.Equal(New Size(1200, 1600), b.Size)
+                Assert.True(b.GetPixel(1200 - 60, 60).R > 150 AndAlso b.GetPixel(60, 60).R < 150)
+            End Using
+            f.ToolStripButton左旋.PerformClick()
+            Assert.True(WaitFor(Function() Field(Of Bitmap)(f, "bm").Width = 1600))
+
+            f.ToolStripButton全屏.PerformClick()
+            Assert.Equal(FormBorderStyle.None, f.FormBorderStyle)
+            Assert.Equal(Screen.PrimaryScreen.Bounds.Width, f.Panel11.Width)
+            Assert.False(f.ListView1.Visible)
+            Raise(f, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+            Assert.Equal(FormBorderStyle.Sizable, f.FormBorderStyle)
+            Assert.True(f.ListView1.Visible)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CaptureIsSavedUnderEachNamingRuleAndListed()
+        Dim dir = Helpers.NewFolder()
+        Dim f = ScanRun.Start(dir)
+        Try
+            f.Config.命名方式 = 1
+            f.Config.命名规则 = "doc"
+            f.Config.图像序号 = 6
+            Dim file = ScanRun.Capture(f)
+            Assert.Equal(Path.Combine(dir, "doc_0007.jpg"), file)
+            Assert.True(IO.File.Exists(file))
+            Assert.Equal(1, f.ImageList1.Images.Count)
+            Assert.Equal("doc_0008.jpg", Path.GetFileName(ScanRun.Capture(f)))
+
+            f.Config.命名方式 = 2
+            Assert.Matches("^\d{14}\.jpg$", Path.GetFileName(ScanRun.Capture(f)))
+            Assert.Equal(3, Directory.GetFiles(dir).Length)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CaptureWritesEachFileTypeColourModeAndQuality()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            Dim exts = {".bmp", ".jpg", ".tif", ".pdf", ".png", ".gif"}
+            For i = 0 To 5
+                f.ComboBox文件类型.SelectedIndex = i
+                Dim file = ScanRun.Capture(f)
+                Assert.Equal(exts(i), Path.GetExtension(file))
+                If i = 3 Then
+                    Assert.StartsWith("%PDF", IO.File.ReadAllText(file))
+                Else
+                    Using b = ScanRun.LoadImage(file)
+                        Assert.Equal(New Size(1600, 1200), b.Size)
+                    End Using
+                End If
+            Next
+
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.ComboBox颜色格式.SelectedIndex = 1
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Dim c = b.GetPixel(60, 60)     ' the red mark, gray now
+                Assert.True(c.R = c.G AndAlso c.G = c.B)
+            End Using
+            f.ComboBox颜色格式.SelectedIndex = 2
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                For Each p In {New Point(60, 60), New Point(800, 600), New Point(5, 5), New Point(900, 300)}
+                    Dim c = b.GetPixel(p.X, p.Y)
+                    Assert.True((c.R = 0 OrElse c.R = 255) AndAlso c.R = c.G AndAlso c.G = c.B)
+                Next
+            End Using
+
+            f.ComboBox颜色格式.SelectedIndex = 0
+            f.ComboBox文件类型.SelectedIndex = 1
+            f.Config.图像质量 = 10
+            Dim low = New FileInfo(ScanRun.Capture(f)).Length
+            f.Config.图像质量 = 95
+            Assert.True(New FileInfo(ScanRun.Capture(f)).Length > low * 2)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CameraSettingsChangeResolutionCameraBrightnessAndExposure()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.ComboBox主头分辨率.SelectedIndex = f.ComboBox主头分辨率.Items.IndexOf("640*480")
+            Assert.True(WaitFor(Function() Field(Of Integer)(f, "ImgWidth") = 640 AndAlso Not f.Timer2切换.Enabled AndAlso Field(Of Bitmap)(f, "bm").Width = 640))
+            Dim darker As Double
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Assert.Equal(New Size(640, 480), b.Size)
+                darker = ScanRun.Mean(b)
+            End Using
+
+            f.TrackBar亮度.Value = 60
+            ScanRun.Handler(f, "TrackBar亮度_Scroll")
+            Assert.Equal(60, f.Config.亮度值)
+            Assert.True(WaitFor(Function() ScanRun.Mean(Field(Of Bitmap)(f, "bm")) > darker + 20))
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Assert.True(ScanRun.Mean(b) > darker + 20)
+            End Using
+            ScanRun.Click(f.Button主图像设置)
+
+            f.CheckBox自动曝光.Checked = False
+            Assert.False(f.Config.是否自动曝光)
+            Assert.True(f.TrackBar曝光.Enabled)
+            f.TrackBar曝光.Value = f.TrackBar曝光.Maximum
+            ScanRun.Handler(f, "TrackBar曝光_Scroll")
+            Assert.Equal(f.TrackBar曝光.Maximum, f.Config.曝光值)
+            ScanRun.Click(f.Button默认)
+            Assert.True(f.CheckBox自动曝光.Checked)
+            Assert.True(f.Config.是否自动曝光)
+
+            ' the second camera of the stand-in is a listed device too: choosing it reopens at its own modes
+            f.ComboBox主摄像头.SelectedIndex = 1
+            Assert.True(WaitFor(Function() f.myMainCam.id = 1 AndAlso Not f.Timer2切换.Enabled AndAlso f.isOpenMainCam))
+            Assert.Equal("640*480", f.ComboBox主头分辨率.Text)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NameRuleDialogContinuesTheCounterOfThePrefix()
+        Dim dir = Helpers.NewFolder()
+        IO.File.WriteAllText(Path.Combine(dir, "scan_0011.jpg"), "")
+        IO.File.WriteAllText(Path.Combine(dir, "scan_0004.png"), "")
+        IO.File.WriteAllText(Path.Combine(dir, "other_0050.jpg"), "")
+        Dim f = ScanRun.Start(dir)
+        Try
+            Dim nr = Global.Scan.My.MyProject.Forms.NameRule
+            f.Button命名规则.PerformClick()
+            Assert.True(nr.Visible)
+            Assert.Equal("img", nr.TextBox命名.Text)
+            nr.TextBox命名.Text = "scan"
+            nr.RadioButton1.Checked = True
+            nr.Button1.PerformClick()
+            Assert.Equal("scan", f.Config.命名规则)
+            Assert.Equal(11, f.Config.图像序号)
+            Assert.Equal("scan_0012.jpg", Path.GetFileName(ScanRun.Capture(f)))
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExitClosesTheCameraAndWritesTheSettings()
+        Dim dir = Helpers.NewFolder()
+        Dim f = ScanRun.Start(dir)
+        f.Config.命名规则 = "page"
+        f.ComboBox文件类型.SelectedIndex = 4
+        ScanRun.Capture(f)
+        f.Button退出.PerformClick()
+        Assert.False(f.IsDisposed)     ' the first close only starts the staged shutdown
+        Assert.True(WaitFor(Function() f.IsDisposed))
+        Dim key = Registry.CurrentUser.OpenSubKey("ljbscanconfig")
+        Assert.Equal("page", key.GetValue("NameRule"))
+        Assert.Equal("1", key.GetValue("ImgIndex"))
+        Assert.Equal("4", key.GetValue("FileIndex"))
+        Assert.Equal(dir, Registry.CurrentUser.OpenSubKey("ljbpathconfig").GetValue("savepath"))
+    End Sub
+End Class
