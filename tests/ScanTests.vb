@@ -178,6 +178,27 @@ Public Class ScanTests
             f.Config.命名方式 = 2
             Assert.Matches("^\d{14}\.jpg$", Path.GetFileName(ScanRun.Capture(f)))
             Assert.Equal(3, Directory.GetFiles(dir).Length)
+
+            ' the camera looks at a page with a barcode: the code names the file, repeats get _1, _2
+            Dim writer As New ZXing.BarcodeWriter With {.Format = ZXing.BarcodeFormat.CODE_128}
+            writer.Options.Width = 800
+            writer.Options.Height = 300
+            Using code = writer.Write("DOC-4711"), page As New Bitmap(1600, 1200, Imaging.PixelFormat.Format24bppRgb)
+                Using g = Graphics.FromImage(page)
+                    g.Clear(Color.White)
+                    g.DrawImage(code, 400, 450)
+                End Using
+                page.Save(Path.Combine(dir, "scene.bmp"), Imaging.ImageFormat.Bmp)
+            End Using
+            Environment.SetEnvironmentVariable("DOCCAM_SCENE", Path.Combine(dir, "scene.bmp"))
+            Try
+                Assert.True(WaitFor(Function() Field(Of Bitmap)(f, "bm").GetPixel(10, 10).G > 240))
+                f.Config.命名方式 = 3
+                Assert.Equal("DOC-4711.jpg", Path.GetFileName(ScanRun.Capture(f)))
+                Assert.Equal("DOC-4711_1.jpg", Path.GetFileName(ScanRun.Capture(f)))
+            Finally
+                Environment.SetEnvironmentVariable("DOCCAM_SCENE", Nothing)
+            End Try
         Finally
             ScanRun.Quit(f)
         End Try
