@@ -312,6 +312,34 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub BrowseChoosesTheSaveFolderAndContinuesItsCounter()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            ScanRun.Capture(f)
+            Dim dir2 = Helpers.NewFolder()
+            IO.File.WriteAllText(Path.Combine(dir2, "img_0005.jpg"), "")
+            f.FolderBrowserDialog1.SelectedPath = dir2
+            ' the dialog is answered with OK once it is up
+            Dim t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(w) w IsNot f AndAlso w.Modal)
+                                   If dlg Is Nothing Then Return
+                                   t.Stop()
+                                   dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                               End Sub
+            t.Start()
+            ScanRun.Click(f.Button浏览)
+            t.Dispose()
+            Assert.Equal(dir2, f.TextBox文件目录.Text)
+            Assert.Equal(0, f.ListView1.Items.Count)
+            Assert.Equal(dir2, Registry.CurrentUser.OpenSubKey("ljbpathconfig").GetValue("savepath"))
+            Assert.Equal(Path.Combine(dir2, "img_0006.jpg"), ScanRun.Capture(f))
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExitClosesTheCameraAndWritesTheSettings()
         Dim dir = Helpers.NewFolder()
         Dim f = ScanRun.Start(dir)

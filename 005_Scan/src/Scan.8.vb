@@ -99,6 +99,7 @@ Partial Public Class Scan
                         ElseIf (RoateCount = 1 Or RoateCount = 3) Then
                             dd = 1
                         End If
+                        If insertBuf Is Nothing Then ReDim insertBuf(3672 * 2856 * 3)
                         insert_800to1000(xxptr, insertBuf, 图片宽度, 图片高度, dd)
                         If (RoateCount = 0 Or RoateCount = 2) Then
                             ' Stride is width*3 for 24bpp: 3672*3 = 11016, and in the rotated case
