@@ -340,6 +340,52 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub WatermarkIsWrittenOnTheCaptureWhenTurnedOn()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.mWaterMark.水印内容 = "WWWWWW"
+            f.mWaterMark.colorIndex = 2
+            f.mWaterMark.offsetX = 200
+            f.mWaterMark.offsetY = 20
+            Dim blue = Function(file As String)
+                           Using b = ScanRun.LoadImage(file)
+                               Return Enumerable.Range(200, 300).Any(Function(x) Enumerable.Range(20, 60).Any(Function(y) b.GetPixel(x, y).B > 150 AndAlso b.GetPixel(x, y).R < 80))
+                           End Using
+                       End Function
+            Assert.False(blue(ScanRun.Capture(f)))
+            f.CheckBox打水印.Checked = True
+            Assert.True(blue(ScanRun.Capture(f)))
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MergeJoinsTwoShotsSideBySideOrStacked()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            Dim join = Global.Scan.My.MyProject.Forms.ImagesJoin
+            f.CheckBox图像合并.Checked = True
+            Assert.True(join.Visible)
+            For Each horizontal In {True, False}
+                If horizontal Then f.CheckBox水平.Checked = True Else f.CheckBox垂直.Checked = True
+                Assert.NotEqual(f.CheckBox水平.Checked, f.CheckBox垂直.Checked)
+                join.PictureBox1.BackgroundImage = Nothing
+                f.Button主头拍照.PerformClick()
+                Assert.True(WaitFor(Function() join.PictureBox1.BackgroundImage IsNot Nothing))
+                Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                    Assert.Equal(If(horizontal, New Size(3200, 1200), New Size(1600, 2400)), b.Size)
+                End Using
+            Next
+            join.Close()
+            Assert.False(f.CheckBox图像合并.Checked)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExitClosesTheCameraAndWritesTheSettings()
         Dim dir = Helpers.NewFolder()
         Dim f = ScanRun.Start(dir)

@@ -512,6 +512,32 @@ Partial Public Class Scan
         图像合并函数()
         Timer图像合并.Enabled = False
     End Sub
+
+    ''' <summary>
+    ''' Turning the merge on shows the pair window; either way the pair starts again.
+    ''' </summary>
+    Private Sub CheckBox图像合并_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox图像合并.CheckedChanged
+        takePhotoCount = 0
+        If CheckBox图像合并.Checked Then
+            ImagesJoin.Show()
+        ElseIf ImagesJoin.Visible Then
+            ImagesJoin.Hide()
+        End If
+    End Sub
+
+    Private Sub CheckBox垂直_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox垂直.CheckedChanged
+        If CheckBox垂直.Checked Then
+            mergeDire = 0
+            CheckBox水平.Checked = False
+        End If
+    End Sub
+
+    Private Sub CheckBox水平_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox水平.CheckedChanged
+        If CheckBox水平.Checked Then
+            mergeDire = 1
+            CheckBox垂直.Checked = False
+        End If
+    End Sub
     ''' <summary>
     ''' Joins oneBmp and twoBmp on a white canvas. mergeDire 0 stacks them vertically, and any other
     ''' value places them side by side. The smaller image is centred using integer division, e.g.

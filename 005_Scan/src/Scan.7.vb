@@ -291,6 +291,10 @@ Partial Public Class Scan
         Panel2.Focus()
     End Sub
 
+    Private Sub CheckBox打水印_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox打水印.CheckedChanged
+        myMainCam.isWaterMark = CheckBox打水印.Checked
+    End Sub
+
     Private Sub CheckBox自动纠偏_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox自动纠偏.CheckedChanged
         If CheckBox自动纠偏.Checked Then
             myMainCam.isJiuPian = True
