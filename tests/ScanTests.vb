@@ -56,13 +56,13 @@ Friend Module ScanRun
         Return Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(n).Text)
     End Function
 
-    ''' Brings the button's tab page to the front and clicks it.
+    ''' Brings the button's tab page, if any, to the front and clicks it.
     Sub Click(ByVal b As Button)
         Dim p As Control = b.Parent
-        While Not TypeOf p Is TabPage
+        While p IsNot Nothing AndAlso Not TypeOf p Is TabPage
             p = p.Parent
         End While
-        CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
+        If p IsNot Nothing Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
         b.PerformClick()
     End Sub
 
@@ -380,6 +380,31 @@ Public Class ScanTests
             Next
             join.Close()
             Assert.False(f.CheckBox图像合并.Checked)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SelectedThumbnailsMakeOnePdfOrAreDeleted()
+        Dim dir = Helpers.NewFolder()
+        Dim f = ScanRun.Start(dir)
+        Try
+            Dim files = {ScanRun.Capture(f), ScanRun.Capture(f), ScanRun.Capture(f)}
+            f.CheckBox保留素材.Checked = True
+            f.ListView1.Items(0).Selected = True
+            f.ListView1.Items(2).Selected = True
+            ScanRun.Click(f.ButtonPDF)
+            Dim pdf = Directory.GetFiles(dir, "*.pdf").Single()
+            Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(IO.File.ReadAllText(pdf), "/Type\s*/Page\b").Count)
+            Assert.True(files.All(Function(x) IO.File.Exists(x)))
+
+            f.ListView1.Items(0).Selected = True
+            f.删除ToolStripMenuItem.PerformClick()
+            Assert.False(IO.File.Exists(files(0)))
+            Assert.Equal(2, f.ListView1.Items.Count)
+            Assert.Equal(2, f.ImageList1.Images.Count)
+            Assert.Equal({0, 1}, f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.ImageIndex).ToArray())
         Finally
             ScanRun.Quit(f)
         End Try
