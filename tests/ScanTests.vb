@@ -24,7 +24,7 @@ Friend Module ScanRun
 
     ''' Calls a protected On... method of a control, as the window system would raise the event.
     Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+        c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
     End Sub
 
     Sub Handler(ByVal f As Object, ByVal name As String)
@@ -386,7 +386,7 @@ Public Class ScanTests
     End Sub
 
     <Fact>
-    Public Sub SelectedThumbnailsMakeOnePdfOrAreDeleted()
+    Public Sub ThumbnailMenuAndSelectionPdf()
         Dim dir = Helpers.NewFolder()
         Dim f = ScanRun.Start(dir)
         Try
@@ -405,6 +405,16 @@ Public Class ScanTests
             Assert.Equal(2, f.ListView1.Items.Count)
             Assert.Equal(2, f.ImageList1.Images.Count)
             Assert.Equal({0, 1}, f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.ImageIndex).ToArray())
+
+            f.ListView1.Items(0).Selected = True
+            f.重命名ToolStripMenuItem.PerformClick()
+            Raise(f.ListView1, "OnAfterLabelEdit", New LabelEditEventArgs(0, "page one"))
+            Assert.Equal("page one.jpg", f.ListView1.Items(0).Text)
+            Assert.True(IO.File.Exists(Path.Combine(dir, "page one.jpg")) AndAlso Not IO.File.Exists(files(1)))
+            f.复制ToolStripMenuItem.PerformClick()
+            Assert.Equal(Path.Combine(dir, "page one.jpg"), Clipboard.GetFileDropList()(0))
+            f.打开ToolStripMenuItem.PerformClick()
+            f.属性ToolStripMenuItem.PerformClick()
         Finally
             ScanRun.Quit(f)
         End Try

@@ -148,6 +148,51 @@ Partial Public Class Scan
             item.Remove()
         End While
     End Sub
+
+    Private Sub 打开ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 打开ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            ShellExecute(0, vbNullString, TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text, vbNullString, vbNullString, 3)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Puts the files of the selected thumbnails on the clipboard as a file list.
+    ''' </summary>
+    Private Sub 复制ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 复制ToolStripMenuItem.Click
+        Dim paths As New Specialized.StringCollection()
+        For Each item As ListViewItem In ListView1.SelectedItems
+            paths.Add((TextBox文件目录.Text & "\" & item.Text).Replace("\"c, Path.DirectorySeparatorChar))
+        Next
+        If paths.Count > 0 Then
+            Clipboard.SetFileDropList(paths)
+        End If
+    End Sub
+
+    Private Sub 重命名ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 重命名ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            ListView1.SelectedItems(0).BeginEdit()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The file is renamed with the label; the extension stays as it was.
+    ''' </summary>
+    Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As LabelEditEventArgs) Handles ListView1.AfterLabelEdit
+        If e.Label Is Nothing OrElse e.Label = "" Then
+            Exit Sub
+        End If
+        Dim oldName As String = ListView1.Items(e.Item).Text
+        Dim newName As String = Path.GetFileNameWithoutExtension(e.Label) & Path.GetExtension(oldName)
+        File.Move(TextBox文件目录.Text & "\" & oldName, TextBox文件目录.Text & "\" & newName)
+        e.CancelEdit = True
+        ListView1.Items(e.Item).Text = newName
+    End Sub
+
+    Private Sub 属性ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 属性ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            FilePropertie.ShowPropertie(Me.Handle, TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text)
+        End If
+    End Sub
     '命名规则
     Private Sub Button命名规则_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button命名规则.Click
         NameRule.Show()
