@@ -421,6 +421,26 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub AreaCropSavesTheDraggedRectangle()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.ToolStripButton实际像素.PerformClick()
+            f.ToolStripButton裁剪.PerformClick()
+            Assert.NotEqual(Cursors.Default, f.Cursor)
+            Raise(f.Panel11, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
+            Raise(f.Panel11, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 300, 250, 0))
+            Raise(f.Panel11, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 300, 250, 0))
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Assert.Equal(New Size(200, 148), b.Size)
+            End Using
+            Assert.Equal(Cursors.Default, f.Cursor)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExitClosesTheCameraAndWritesTheSettings()
         Dim dir = Helpers.NewFolder()
         Dim f = ScanRun.Start(dir)
