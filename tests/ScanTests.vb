@@ -441,6 +441,25 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub DeskewCutsOutTheStraightenedPage()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.CheckBox自动纠偏.Checked = True
+            Assert.True(f.RadioButton单图.Enabled)
+            ' the stand-in's page is A4, 960 px high, turned by 3 degrees on a dark desk
+            Assert.True(WaitFor(Function() Field(Of Integer())(f, "return_val")(0) <> 0))
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Assert.InRange(b.Height, 900, 1000)
+                Assert.InRange(b.Width, 640, 720)
+                Assert.True(ScanRun.Mean(b) > 180)
+            End Using
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExitClosesTheCameraAndWritesTheSettings()
         Dim dir = Helpers.NewFolder()
         Dim f = ScanRun.Start(dir)
