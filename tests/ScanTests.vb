@@ -460,6 +460,36 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub SecondCameraShowsItsPanelAndCaptures()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.CheckBox打开副摄像头.Checked = True
+            Assert.True(WaitFor(Function() f.Panel10.Visible AndAlso Field(Of Bitmap)(f, "S_bm") IsNot Nothing))
+            Assert.Equal("USB2.0 PC Camera", f.ComboBox副摄像头.Text.TrimEnd(ChrW(0)))
+            f.Button副头拍照.PerformClick()
+            Assert.True(WaitFor(Function() f.ListView1.Items.Count = 1))
+            Using b = ScanRun.LoadImage(Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(0).Text))
+                Assert.Equal(New Size(640, 480), b.Size)
+            End Using
+            ' joined into the main picture: the second camera's colour bars show in the capture
+            f.CheckBox与主画合并.Checked = True
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Assert.Equal(New Size(1600, 1200), b.Size)
+                Assert.True(Enumerable.Range(0, 100).Any(Function(i) Enumerable.Range(0, 75).Any(Function(j)
+                                                                                                  Dim c = b.GetPixel(i * 16, j * 16)
+                                                                                                  Return c.G > 200 AndAlso c.R < 60 AndAlso c.B < 60
+                                                                                              End Function)))
+            End Using
+            f.CheckBox与主画合并.Checked = False
+            f.CheckBox打开副摄像头.Checked = False
+            Assert.False(f.Panel10.Visible)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExitClosesTheCameraAndWritesTheSettings()
         Dim dir = Helpers.NewFolder()
         Dim f = ScanRun.Start(dir)
