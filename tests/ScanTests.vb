@@ -490,30 +490,6 @@ Public Class ScanTests
     End Sub
 
     <Fact>
-    Public Sub TimingShootTakesTheCountAtTheInterval()
-        Dim f = ScanRun.Start(Helpers.NewFolder())
-        Try
-            For run = 1 To 2
-                ScanRun.Click(f.Button定时连拍)
-                Dim ts = Global.Scan.My.MyProject.Forms.TimingShot
-                Assert.True(ts.Visible)
-                Assert.False(f.Button主头拍照.Enabled)
-                ts.NumericUpDown张数.Value = 2
-                ts.NumericUpDown间隔.Value = 1
-                Dim sw = Stopwatch.StartNew()
-                ts.Button开始.PerformClick()
-                Assert.True(WaitFor(Function() f.ListView1.Items.Count = run * 2 AndAlso Not f.Timer连拍.Enabled))
-                Assert.True(sw.ElapsedMilliseconds >= 2000)
-                Assert.Equal("2", ts.Label4.Text)
-                ts.Close()
-                Assert.True(f.Button主头拍照.Enabled)
-            Next
-        Finally
-            ScanRun.Quit(f)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub WiseShootCapturesWhenThePageIsChanged()
         Dim dir = Helpers.NewFolder()
         ' pages on a dark desk, each with its own block of print

@@ -473,7 +473,6 @@ Partial Public Class Scan
     End Sub
     Private Sub Button定时连拍_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button定时连拍.Click
         If Not isWiseShoot Then
-            shotCount = 0
             TimingShot.Show()
             control_disaenable()
         End If
