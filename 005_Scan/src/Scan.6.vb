@@ -15,7 +15,7 @@ Partial Public Class Scan
             ' preview, takes the selected-items branch.
             isCopytoprint = False
             ' New Bitmap(path) keeps the file locked until the Dispose below.
-            Dim mybmp As Bitmap = New Bitmap(printpath)
+            Dim mybmp As Bitmap = New Bitmap(printpath.Replace("\"c, IO.Path.DirectorySeparatorChar))
             Dim paperwidth, paperheight As Integer      '纸张宽，纸张高
             Dim printwidth, printheight As Integer      '打印宽，打印高
             Dim bol As Integer
@@ -129,6 +129,68 @@ Partial Public Class Scan
         If printclassresult = DialogResult.OK Then
             ' The preview already rendered the pages; Print renders them again through PrintPage.
             PrintDocument1.Print()
+        End If
+    End Sub
+    ''' <summary>
+    ''' Deletes the files of the selected thumbnails and drops them from the list. The thumbnail
+    ''' images after a removed one move down, so each item keeps its own picture.
+    ''' </summary>
+    Private Sub 删除ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 删除ToolStripMenuItem.Click
+        While ListView1.SelectedItems.Count > 0
+            Dim item As ListViewItem = ListView1.SelectedItems(0)
+            If File.Exists(TextBox文件目录.Text & "\" & item.Text) Then
+                File.Delete(TextBox文件目录.Text & "\" & item.Text)
+            End If
+            ImageList1.Images.RemoveAt(item.ImageIndex)
+            For Each other As ListViewItem In ListView1.Items
+                If other.ImageIndex > item.ImageIndex Then other.ImageIndex -= 1
+            Next
+            item.Remove()
+        End While
+    End Sub
+
+    Private Sub 打开ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 打开ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            ShellExecute(0, vbNullString, TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text, vbNullString, vbNullString, 3)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Puts the files of the selected thumbnails on the clipboard as a file list.
+    ''' </summary>
+    Private Sub 复制ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 复制ToolStripMenuItem.Click
+        Dim paths As New Specialized.StringCollection()
+        For Each item As ListViewItem In ListView1.SelectedItems
+            paths.Add((TextBox文件目录.Text & "\" & item.Text).Replace("\"c, Path.DirectorySeparatorChar))
+        Next
+        If paths.Count > 0 Then
+            Clipboard.SetFileDropList(paths)
+        End If
+    End Sub
+
+    Private Sub 重命名ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 重命名ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            ListView1.SelectedItems(0).BeginEdit()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The file is renamed with the label; the extension stays as it was.
+    ''' </summary>
+    Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As LabelEditEventArgs) Handles ListView1.AfterLabelEdit
+        If e.Label Is Nothing OrElse e.Label = "" Then
+            Exit Sub
+        End If
+        Dim oldName As String = ListView1.Items(e.Item).Text
+        Dim newName As String = Path.GetFileNameWithoutExtension(e.Label) & Path.GetExtension(oldName)
+        File.Move(TextBox文件目录.Text & "\" & oldName, TextBox文件目录.Text & "\" & newName)
+        e.CancelEdit = True
+        ListView1.Items(e.Item).Text = newName
+    End Sub
+
+    Private Sub 属性ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 属性ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            FilePropertie.ShowPropertie(Me.Handle, TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text)
         End If
     End Sub
     '命名规则
@@ -572,9 +634,8 @@ Partial Public Class Scan
         Dim secIMGcopy As Bitmap = secIMG
         If ComboBox颜色格式.SelectedIndex = 1 Then
             toGray(secBuf, mySecCam.width, mySecCam.height)
-            ' This Bitmap wraps secBuf with a stride of width*3. GDI+ requires the stride to be a
-            ' multiple of 4, so mySecCam.width must be a multiple of 4 (640 works, 642 does not).
-            Dim bm1 As Bitmap = New Bitmap(mySecCam.width, mySecCam.height, mySecCam.width * 3, Imaging.PixelFormat.Format24bppRgb, getptr(secBuf))
+            ' FrameBitmap copies secBuf, read with a stride of width*3.
+            Dim bm1 As Bitmap = FrameBitmap(mySecCam.width, mySecCam.height, getptr(secBuf))
             ' DrawImage copies the pixels into a bitmap with its own memory, so the saved image no
             ' longer depends on secBuf.
             secIMGcopy = New Bitmap(bm1.Width, bm1.Height)
@@ -588,7 +649,7 @@ Partial Public Class Scan
             ' The threshold is computed over the whole frame.
             thresh = otsu(secBuf, mySecCam.width, mySecCam.height, 0, 0, mySecCam.width, mySecCam.height)  'otsu阈值
             toBlackWhite(secBuf, mySecCam.width, mySecCam.height, thresh)
-            Dim bm1 As Bitmap = New Bitmap(mySecCam.width, mySecCam.height, mySecCam.width * 3, Imaging.PixelFormat.Format24bppRgb, getptr(secBuf))
+            Dim bm1 As Bitmap = FrameBitmap(mySecCam.width, mySecCam.height, getptr(secBuf))
             secIMGcopy = New Bitmap(bm1.Width, bm1.Height)
             Dim g1 As Graphics = Graphics.FromImage(secIMGcopy)
             g1.DrawImage(bm1, 0, 0)
@@ -642,17 +703,17 @@ Partial Public Class Scan
             ext = ".jpg"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Jpeg)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
             ext = ".bmp"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Bmp)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
             ext = ".tif"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Tiff)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Tiff)
         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
             ext = ".pdf"
             ImageName2 = ImageName2 & ext
@@ -662,12 +723,12 @@ Partial Public Class Scan
             ext = ".png"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Png)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Png)
         ElseIf ComboBox文件类型.SelectedIndex = 5 Then
             ext = ".gif"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2, System.Drawing.Imaging.ImageFormat.Gif)
+            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Gif)
         End If
 
         Try
