@@ -51,13 +51,17 @@ Partial Public Class ImageVSImage
         Dim mProcess() As Process
         mProcess = Process.GetProcesses()
 
-        ' This ends every process named "ZenvoRa" by force, without asking it to close.
+        ' This ends every other process named "ZenvoRa" by force, without asking it to close. A
+        ' process that ends during the scan is skipped.
         For i = 0 To mProcess.Length - 1
             ps = CType(mProcess(i), Process)
 
-            If ps.ProcessName = "ZenvoRa" Then
-                ps.Kill()
-            End If
+            Try
+                If ps.ProcessName = "ZenvoRa" AndAlso ps.Id <> Process.GetCurrentProcess().Id Then
+                    ps.Kill()
+                End If
+            Catch ex As Exception
+            End Try
         Next i
 
 
@@ -91,14 +95,16 @@ Partial Public Class ImageVSImage
         For i = 0 To mProcess.Length - 1
             ps = CType(mProcess(i), Process)
 
-            If ps.ProcessName = "SyvolioShow" Then
-                ps.CloseMainWindow()
-            End If
+            Try
+                If ps.ProcessName = "SyvolioShow" Then
+                    ps.CloseMainWindow()
+                End If
 
-            If ps.ProcessName = "SyvolioScan_Window_2010" Then
-                ps.CloseMainWindow()
-            End If
-
+                If ps.ProcessName = "SyvolioScan_Window_2010" Then
+                    ps.CloseMainWindow()
+                End If
+            Catch ex As Exception
+            End Try
         Next i
 
         Me.Width = Screen.PrimaryScreen.WorkingArea.Width

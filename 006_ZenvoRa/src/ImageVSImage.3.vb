@@ -354,6 +354,19 @@ Partial Public Class ImageVSImage
         Return tmpObj
     End Function
     ''' <summary>
+    ''' Returns the selected tool's 形状 and copies its 线宽, 颜色 and 透明度 (a percentage) into the
+    ''' form's fields; with no tool selected it returns 0 and leaves them.
+    ''' </summary>
+    Private Function CheckShape() As Byte
+        Dim mObject As pObject = Get_Object()
+        If mObject.chageBackColor Then
+            线宽 = mObject.线宽
+            颜色 = mObject.颜色
+            透明度 = mObject.透明度
+        End If
+        Return mObject.形状
+    End Function
+    ''' <summary>
     ''' This builds a cursor from the tool's width and colour, but only while painting is on;
     ''' otherwise the cursor is left as it is.
     ''' </summary>

@@ -824,4 +824,72 @@ Partial Public Class ImageVSImage
 
     End Sub
 
+    ''' <summary>
+    ''' Loads the selected tool's transparency (a percentage) into the slider and the preview;
+    ''' pColor keeps its colour for the slider handlers. The eraser, or no tool, shows black 100 %.
+    ''' </summary>
+    Private Sub InitTrans()
+        VTrackBar1.Refresh()
+        VTrackBar1.minValue = 0
+        VTrackBar1.maxValue = 100
+        RemoveHandler VTrackBar1.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler VTrackBar1.MouseLeave, AddressOf Panel14_MouseLeave
+        AddHandler VTrackBar1.MouseEnter, AddressOf Panel14_MouseEnter
+        AddHandler VTrackBar1.MouseLeave, AddressOf Panel14_MouseLeave
+        Dim mObject As pObject = Get_Object()
+        If Not mObject.chageBackColor Or mObject.形状 = shape.橡皮刷 Then
+            mObject.颜色 = System.Drawing.Color.Black
+            mObject.透明度 = 100
+        End If
+        pColor = mObject.颜色
+        Panel_Tran.BackColor = System.Drawing.Color.FromArgb(255 * mObject.透明度 / 100, pColor)
+        Label_Tran.Text = mObject.透明度 & "%"
+        VTrackBar1.setValue(mObject.透明度)
+    End Sub
+
+    Private Sub VTrackBar1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles VTrackBar1.MouseMove
+        If e.Button = Windows.Forms.MouseButtons.Left AndAlso VTrackBar1.isScroll Then
+            Panel_Tran.BackColor = System.Drawing.Color.FromArgb((255 * VTrackBar1.value) / (VTrackBar1.maxValue - VTrackBar1.minValue), pColor)
+            Label_Tran.Text = CInt((VTrackBar1.value) / (VTrackBar1.maxValue - VTrackBar1.minValue) * 100) & "%"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Only the release stores the value and hands it to the panes.
+    ''' </summary>
+    Private Sub VTrackBar1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles VTrackBar1.MouseUp
+        If e.Button = Windows.Forms.MouseButtons.Left AndAlso VTrackBar1.isScroll Then
+            VTrackBar1.isScroll = False
+            AssignObjTransp(VTrackBar1.value)
+            SetPainting()
+        End If
+    End Sub
+
+    Private Sub Panel透明度_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel透明度.Paint
+        ' While the thumb is dragged the stored value is not loaded again.
+        If VTrackBar1.isScroll = False Then
+            InitTrans()
+        End If
+        Panel_Tran.BackColor = System.Drawing.Color.FromArgb((255 * VTrackBar1.value) / (VTrackBar1.maxValue - VTrackBar1.minValue), pColor)
+        Label_Tran.Text = CInt((VTrackBar1.value) / (VTrackBar1.maxValue - VTrackBar1.minValue) * 100) & "%"
+    End Sub
+
+    ''' <summary>
+    ''' Saves the selected pane as shown (without its red frame), or the video with its drawing when
+    ''' the video covers the selected pane, as SavePath\Pic_yyyyMMddHHmmss.jpg.
+    ''' </summary>
+    Private Sub PictureBox保存_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox保存.Click
+        HidePanel()
+        Dim saveBmp As System.Drawing.Bitmap = bm_All
+        If Not (PanelCam.Visible And formId = VideoFormID) Then
+            ImgForm(formId).SetSelectStatus(False)
+            saveBmp = ImgForm(formId).显示区域缓冲
+            ImgForm(formId).SetSelectStatus(True)
+        End If
+        System.IO.Directory.CreateDirectory(SavePath)
+        tipsPath = SavePath & "\Pic_" & Format(Now, "yyyyMMddHHmmss") & ".jpg"
+        saveBmp.Save(tipsPath.Replace("\"c, System.IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
+        MsgBox(tipsPath, MsgBoxStyle.OkOnly, "保存成功")
+    End Sub
+
 End Class

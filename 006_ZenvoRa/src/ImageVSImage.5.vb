@@ -87,6 +87,29 @@ Partial Public Class ImageVSImage
             图片起始Y = (tmpHeight - Me.PanelCam.Height) / 2
         End If
     End Sub '放大
+    Private Sub ZoomIn()
+        Dim tmpWidth, tmpHeight As Integer
+        Dim tmpW, tmpH As Integer
+        If RoateCount = 0 Or RoateCount = 2 Then
+            tmpW = ImgWidth
+            tmpH = ImgHeight
+        End If
+        If RoateCount = 1 Or RoateCount = 3 Then
+            tmpW = ImgHeight
+            tmpH = ImgWidth
+        End If
+        ' Mirror of ZoomOut: magnification drops by 10, never below 10.
+        放大倍数 -= 10
+        If 放大倍数 < 10 Then 放大倍数 = 10
+        tmpWidth = (tmpW * 放大倍数 / 100)
+        tmpHeight = (tmpH * 放大倍数 / 100)
+        临时文字 = 放大倍数 & "%"
+        临时文字时间 = GetTickCount()
+        图片起始X = (tmpWidth - Me.PanelCam.Width) / 2
+        图片起始Y = (tmpHeight - Me.PanelCam.Height) / 2
+        If tmpWidth >= PanelCam.Width Then 图片起始X = 图片起始X * 100 / 放大倍数
+        If tmpHeight >= PanelCam.Height Then 图片起始Y = 图片起始Y * 100 / 放大倍数
+    End Sub '缩小
     Private Sub RoatL()
         ' RoateCount counts up through 0..3 and wraps, and 翻转角度 is RoateCount*90.
         RoateCount += 1
@@ -185,6 +208,115 @@ Partial Public Class ImageVSImage
         state = previewDeviceA(mMainCam.id, mMainCam.videoMode, ImgWidth, ImgHeight, callback)
         Return state
     End Function
+
+    Private Sub CamControl_Load()
+        放大倍数 = 10
+        bm_All = New Bitmap(PanelCam.Width, PanelCam.Height)
+        gr_All = Graphics.FromImage(bm_All)
+        RoateCount = 0
+    End Sub
+
+    ''' <summary>
+    ''' Sum of the distinct format codes the device reports (1 MJPG, 2 YUY2, 4 RGB24), so 3 means
+    ''' MJPG and YUY2.
+    ''' </summary>
+    Private Function GetCamFormat(ByVal id As Integer) As Integer
+        Dim formats(1023) As Integer
+        Dim names(1023) As Byte
+        Dim hxcount As Integer = CAM_EnumFormat(id, formats, names)
+        Dim tempFor As Integer = 0
+        Dim myformatcount As Integer = 0
+        For i As Integer = 0 To hxcount * 3 - 1 Step 3
+            If formats(i) <> tempFor Then
+                myformatcount += formats(i)
+                tempFor = formats(i)
+            End If
+        Next
+        Return myformatcount
+    End Function
+
+    Private Function GetCamPixWidths(ByVal id As Integer, ByVal format As Integer) As Integer()
+        Return GetCamPix(id, format, 1)
+    End Function
+
+    Private Function GetCamPixHeights(ByVal id As Integer, ByVal format As Integer) As Integer()
+        Return GetCamPix(id, format, 2)
+    End Function
+
+    ''' <summary>
+    ''' CAM_EnumFormat gives triples (format, width, height); this returns the width (offset 1) or
+    ''' height (offset 2) of every entry in the given format, in the device's order.
+    ''' </summary>
+    Private Function GetCamPix(ByVal id As Integer, ByVal format As Integer, ByVal offset As Integer) As Integer()
+        Dim formats(1023) As Integer
+        Dim names(1023) As Byte
+        Dim hxcount As Integer = CAM_EnumFormat(id, formats, names)
+        Dim pix As New List(Of Integer)
+        For i As Integer = 0 To hxcount * 3 - 1 Step 3
+            If formats(i) = format Then pix.Add(formats(i + offset))
+        Next
+        Return pix.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Fits the frame into PanelCam without enlarging it. 放大倍数 is a percentage and a negative
+    ''' start is the margin that centres the picture in the panel.
+    ''' </summary>
+    Private Sub SuitableSize()
+        Dim tmpW As Integer = ImgWidth
+        Dim tmpH As Integer = ImgHeight
+        If RoateCount = 1 Or RoateCount = 3 Then
+            tmpW = ImgHeight
+            tmpH = ImgWidth
+        End If
+        If tmpW < PanelCam.Width And tmpH < PanelCam.Height Then
+            放大倍数 = 100
+            图片起始X = -(PanelCam.Width - tmpW) / 2
+            图片起始Y = -(PanelCam.Height - tmpH) / 2
+        ElseIf tmpW / tmpH < PanelCam.Width / PanelCam.Height Then
+            放大倍数 = (PanelCam.Height * 100) / tmpH
+            图片起始X = -(PanelCam.Width - PanelCam.Height * (tmpW / tmpH)) / 2
+            图片起始Y = 0
+        Else
+            放大倍数 = (PanelCam.Width * 100) / tmpW
+            图片起始X = 0
+            图片起始Y = -(PanelCam.Height - PanelCam.Width * (tmpH / tmpW)) / 2
+        End If
+        临时文字 = 放大倍数 & "%"
+        临时文字时间 = GetTickCount()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the frame at 100 %, centred on the panel.
+    ''' </summary>
+    Private Sub RealitySize()
+        放大倍数 = 100
+        临时文字 = 100 & "%"
+        临时文字时间 = GetTickCount()
+        If RoateCount = 1 Or RoateCount = 3 Then
+            图片起始X = (ImgHeight - PanelCam.Width) / 2
+            图片起始Y = (ImgWidth - PanelCam.Height) / 2
+        Else
+            图片起始X = (ImgWidth - PanelCam.Width) / 2
+            图片起始Y = (ImgHeight - PanelCam.Height) / 2
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Copies one frame of w by h BGR24 pixels, rows top-down and unpadded, into a bitmap of its
+    ''' own, so that nothing keeps pointing into the camera buffer.
+    ''' </summary>
+    Private Function FrameBitmap(ByVal w As Integer, ByVal h As Integer, ByVal src As IntPtr) As Bitmap
+        Dim b As New Bitmap(w, h, PixelFormat.Format24bppRgb)
+        Dim d As BitmapData = b.LockBits(New Rectangle(0, 0, w, h), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb)
+        Dim row(w * 3 - 1) As Byte
+        For y As Integer = 0 To h - 1
+            Runtime.InteropServices.Marshal.Copy(src + y * w * 3, row, 0, w * 3)
+            Runtime.InteropServices.Marshal.Copy(row, 0, d.Scan0 + y * d.Stride, w * 3)
+        Next
+        b.UnlockBits(d)
+        Return b
+    End Function
     Private Sub 主头处理(ByVal imgptr As System.IntPtr, ByVal size As Integer, ByVal callnum As Integer)
 
         goflag = False
@@ -247,16 +379,15 @@ Partial Public Class ImageVSImage
 
             gr_All.Clear(Color.FromArgb(50, 50, 50))
 
+            ' Each frame is copied out of the camera buffer; the previous copy is freed.
+            If bm IsNot Nothing Then bm.Dispose()
             If RoateCount = 0 Or RoateCount = 2 Then
-                ' GDI+ needs the stride to be a multiple of four; widths 176, 352, 640 and 1280
-                ' give 528, 1056, 1920 and 3840 bytes.
-                bm = New Bitmap(ImgWidth, ImgHeight, ImgWidth * 3, System.Drawing.Imaging.PixelFormat.Format24bppRgb, ptr)
+                bm = FrameBitmap(ImgWidth, ImgHeight, ptr)
             ElseIf RoateCount = 1 Or RoateCount = 3 Then
-                ' At 90 or 270 degrees the same buffer is read as ImgHeight wide by ImgWidth high,
-                ' with a stride of ImgHeight*3.
-                bm = New Bitmap(ImgHeight, ImgWidth, ImgHeight * 3, System.Drawing.Imaging.PixelFormat.Format24bppRgb, ptr)
+                ' At 90 or 270 degrees the same buffer is read as ImgHeight wide by ImgWidth high.
+                bm = FrameBitmap(ImgHeight, ImgWidth, ptr)
             End If
-            ' The frame is copied because bm wraps the camera buffer at ptr. TakePhoto uses Invoke
+            ' The frame is copied because bm is replaced by the next frame. TakePhoto uses Invoke
             ' to run 拍照 on the form's thread, so it is started on its own thread here.
             If isGetBmp Then
                 GetBmp = New Drawing.Bitmap(bm.Width, bm.Height)
@@ -315,6 +446,7 @@ Partial Public Class ImageVSImage
                     For i = 0 To ScreenType - 1
                         ImgForm(i).Linkage(xxx, yyy)
                     Next
+                    上次坐标 = e.Location
                 Else
                     处理鼠标移动(e) '主界面显示一部分联动
                 End If
@@ -345,6 +477,95 @@ Partial Public Class ImageVSImage
         ' The path and line timer are reset on every release, whether or not painting was active.
         LinePath.Reset()
         Timer画线.Enabled = False
+    End Sub
+
+    ''' <summary>
+    ''' A left press starts a pan of the video, or a stroke with the current tool while painting.
+    ''' Freehand and highlighter strokes pause the frames (shapeState 1) and are drawn by Timer画线.
+    ''' </summary>
+    Private Sub PanelCam_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PanelCam.MouseDown
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            左键按下 = True
+            上次坐标 = e.Location
+            startPoint = e.Location
+            endPoint = e.Location
+            HidePanel()
+            If mIsPaint Then
+                mshape = CheckShape()
+                ' 透明度 is a percentage, as in the panes.
+                Lpen = New Pen(Color.FromArgb(255 * 透明度 / 100, 颜色), 线宽)
+                If mshape = shape.虚线 Then Lpen.DashStyle = Drawing2D.DashStyle.Dash
+                If mshape = shape.箭头 Then Lpen.EndCap = Drawing2D.LineCap.ArrowAnchor
+                If mshape = shape.任意线 Or mshape = shape.荧光笔 Then
+                    LinePath.Reset()
+                    shapeState = 1
+                    Timer画线.Enabled = True
+                End If
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Freehand and highlighter add the segment to LinePath; the eraser clears target along it;
+    ''' lines and shapes are previewed in bufBmp from the press point. Coordinates are PanelCam's.
+    ''' </summary>
+    Private Sub painting_move(ByVal e As System.Windows.Forms.MouseEventArgs, ByVal target As Bitmap)
+        endPoint = e.Location
+        If mshape = shape.任意线 Or mshape = shape.荧光笔 Then
+            LinePath.AddLine(上次坐标, endPoint)
+        ElseIf mshape = shape.橡皮刷 Then
+            Using g As Graphics = Graphics.FromImage(target)
+                g.CompositingMode = Drawing2D.CompositingMode.SourceCopy
+                g.DrawLine(New Pen(Color.Transparent, 线宽), 上次坐标, endPoint)
+            End Using
+        Else
+            bufBmp = New Bitmap(PanelCam.Width, PanelCam.Height, PixelFormat.Format32bppPArgb)
+            Using g As Graphics = Graphics.FromImage(bufBmp)
+                g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                Select Case mshape
+                    Case shape.直线, shape.虚线, shape.箭头
+                        g.DrawLine(Lpen, startPoint, endPoint)
+                    Case shape.三角
+                        g.DrawPolygon(Lpen, New Point() {New Point(startPoint.X, endPoint.Y), New Point((startPoint.X + endPoint.X) \ 2, startPoint.Y), endPoint})
+                    Case shape.圆形
+                        ' The press point is the centre, the larger offset the radius.
+                        Dim r As Integer = Math.Max(Math.Abs(endPoint.X - startPoint.X), Math.Abs(endPoint.Y - startPoint.Y))
+                        g.DrawEllipse(Lpen, startPoint.X - r, startPoint.Y - r, r * 2, r * 2)
+                    Case shape.矩形
+                        g.DrawRectangle(Lpen, Math.Min(startPoint.X, endPoint.X), Math.Min(startPoint.Y, endPoint.Y), Math.Abs(endPoint.X - startPoint.X), Math.Abs(endPoint.Y - startPoint.Y))
+                End Select
+            End Using
+        End If
+        上次坐标 = endPoint
+    End Sub
+
+    ''' <summary>
+    ''' Commits the stroke: the rest of a freehand or highlighter path, or the previewed shape into
+    ''' target; bufBmp starts empty again.
+    ''' </summary>
+    Private Sub painting_up(ByVal target As Bitmap)
+        Using g As Graphics = Graphics.FromImage(If(mshape = shape.荧光笔, glitterBmp, target))
+            g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+            If mshape = shape.任意线 Or mshape = shape.荧光笔 Then g.DrawPath(Lpen, LinePath)
+            g.DrawImage(bufBmp, 0, 0, bufBmp.Width, bufBmp.Height)
+        End Using
+        bufBmp = New Bitmap(PanelCam.Width, PanelCam.Height, PixelFormat.Format32bppPArgb)
+        shapeState = 0
+    End Sub
+
+    ''' <summary>
+    ''' While frames are paused for a freehand or highlighter stroke, draws LinePath into its layer
+    ''' and shows that layer over the last frame.
+    ''' </summary>
+    Private Sub Timer画线_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer画线.Tick
+        If 左键按下 Then
+            Dim layer As Bitmap = If(mshape = shape.荧光笔, glitterBmp, seeBmp)
+            Using g As Graphics = Graphics.FromImage(layer)
+                g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                g.DrawPath(Lpen, LinePath)
+            End Using
+            PanelCam.CreateGraphics.DrawImage(layer, 0, 0, layer.Width, layer.Height)
+        End If
     End Sub
 
     Private Sub 处理鼠标移动(ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -561,6 +782,45 @@ Partial Public Class ImageVSImage
             Me.Timer切换.Enabled = False
             changcount = 0
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Polls the cameras. When their number changes, ComboBox1 is refilled with their names and the
+    ''' first is chosen (which sets its format and size); with none left an open camera is closed.
+    ''' </summary>
+    Private Sub Timer_check_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_check.Tick
+        DevCount = CAM_GetDevCount()
+        If DevCount <> AllDevCount Then
+            AllDevCount = DevCount
+            ComboBox1.Items.Clear()
+            Dim CameraName(2048) As Byte
+            For i As Integer = 0 To DevCount - 1
+                CAMAPI_CameraName(i, CameraName, 2048)
+                ComboBox1.Items.Add(System.Text.Encoding.GetEncoding("gb2312").GetString(CameraName).TrimEnd(Chr(0)))
+            Next
+            If DevCount > 0 Then
+                ComboBox1.SelectedIndex = 0
+            ElseIf isOpenMainCam Then
+                CloseCamera()
+                isOpenMainCam = False
+                PanelCam.Visible = False
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Pictures are saved in MyIMG beside the program, or in the folder stored under
+    ''' HKEY_CURRENT_USER\ljbpathconfig, value savepath (shared with the board).
+    ''' </summary>
+    Private Sub GetSavePath()
+        SavePath = My.Application.Info.DirectoryPath & "\MyIMG"
+        Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("ljbpathconfig")
+        If key.GetValue("savepath") Is Nothing Then
+            key.SetValue("savepath", SavePath)
+        Else
+            SavePath = key.GetValue("savepath").ToString()
+        End If
+        System.IO.Directory.CreateDirectory(SavePath)
     End Sub
 
 End Class
