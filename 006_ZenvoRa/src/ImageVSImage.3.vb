@@ -248,8 +248,8 @@ Partial Public Class ImageVSImage
             glitterBmp = New Bitmap(PanelCam.Width, PanelCam.Height, Drawing.Imaging.PixelFormat.Format32bppPArgb)
 
             ' The selected pane gets a blank bitmap of its own size once the camera panel covers
-            ' it.
-            Dim tmpFormBmp As New Bitmap(ImgForm(formId).Width, ImgForm(formId).Height, Drawing.Imaging.PixelFormat.Format32bppPArgb)
+            ' it (32-bit ARGB: libgdiplus cannot rotate a premultiplied bitmap once drawn).
+            Dim tmpFormBmp As New Bitmap(ImgForm(formId).Width, ImgForm(formId).Height)
             ImgForm(formId).SetBmp(tmpFormBmp)
         Else
             MsgBox("没有检测到设备")
