@@ -230,8 +230,9 @@ Public Class ZenvoRaTests
             zoomIn.PerformClick()
             Assert.Equal(20, CInt(G(f, "放大倍数")))
             Assert.Equal(400, ShowWidth(Pane(f, 1)))
+            ' Linked or not, the left turn turns the video left (270 degrees clockwise).
             CType(G(f, "ToolStripButton3"), ToolStripButton).PerformClick()
-            Assert.Equal(90, CInt(G(f, "翻转角度")))
+            Assert.Equal(270, CInt(G(f, "翻转角度")))
             CType(G(f, "ToolStripButton6"), ToolStripButton).PerformClick()
             Assert.True(CInt(G(f, "放大倍数")) <= 100)
         Finally
@@ -263,6 +264,11 @@ Public Class ZenvoRaTests
             Assert.True(CBool(G(f, "isOpenMainCam")))
             Pump(Function() CType(G(f, "bm"), Bitmap).Width = w)
             Assert.Equal(w, CType(G(f, "bm"), Bitmap).Width)
+            ' The camera button on another pane moves the video there.
+            C(Pane(f, 0), "OnClick", EventArgs.Empty)
+            CType(G(f, "ToolStripButton56"), ToolStripButton).PerformClick()
+            Assert.Equal(Pane(f, 0).Left + 2, cam.Left)
+            Assert.Equal(0, CInt(G(f, "VideoFormID")))
         Finally
             f.Close()
         End Try

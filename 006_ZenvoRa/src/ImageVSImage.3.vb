@@ -98,8 +98,9 @@ Partial Public Class ImageVSImage
 
                 ImgForm(i).左旋转()
             Next
+            ' The video turns the same way as the panes, as it does unlinked.
             If isOpenMainCam Then
-                RoatL()
+                RoatR()
             End If
 
         Else
@@ -122,7 +123,7 @@ Partial Public Class ImageVSImage
                 ImgForm(i).右旋转()
             Next
             If isOpenMainCam Then
-                RoatR()
+                RoatL()
             End If
 
         Else
@@ -230,14 +231,14 @@ Partial Public Class ImageVSImage
             PanelCam.Width = ImgForm(formId).Width - 4
             PanelCam.Height = ImgForm(formId).Height - 4
 
-            ' The camera is opened and VideoFormID is set only when the panel is first shown.
-            ' Later clicks only move and resize the panel onto the selected pane and rebuild the
+            ' The camera is opened only when the panel is first shown. Later clicks move and
+            ' resize the panel onto the selected pane, which then holds the video, and rebuild the
             ' buffers.
             If Not PanelCam.Visible Then
                 委托打开()
                 PanelCam.Visible = True
-                VideoFormID = formId
             End If
+            VideoFormID = formId
 
 
             ' These three buffers always match the camera panel's size, so they are rebuilt on
