@@ -140,25 +140,27 @@ Public Class ZenvoRaTests
     <Fact>
     Public Sub Z3_OpensAnImageIntoTheSelectedPaneAndPagesThroughItsFolder()
         Dim dir = Helpers.NewFolder()
-        Dim cols = {Color.Red, Color.Blue, Color.Green}
-        For i = 0 To 2
-            Using b = Filled(60, 40, cols(i))
-                b.Save(Path.Combine(dir, "p" & i & ".bmp"), Imaging.ImageFormat.Bmp)
+        Dim cols As New Dictionary(Of String, Color) From {{"p0.bmp", Color.Red}, {"p1.bmp", Color.Blue}, {"p2.bmp", Color.Green}}
+        For Each kv In cols
+            Using b = Filled(60, 40, kv.Value)
+                b.Save(Path.Combine(dir, kv.Key), Imaging.ImageFormat.Bmp)
             End Using
         Next
+        ' The pane pages through its folder in the order the folder lists its files.
+        Dim order = New DirectoryInfo(dir).GetFiles().Select(Function(x) cols(x.Name).ToArgb()).ToArray()
         Dim f = Start()
         Try
             C(Pane(f, 1), "OnClick", EventArgs.Empty)
-            CType(G(Pane(f, 1), "OpenFileDialog1"), OpenFileDialog).FileName = Path.Combine(dir, "p1.bmp")
+            CType(G(Pane(f, 1), "OpenFileDialog1"), OpenFileDialog).FileName = Path.Combine(dir, New DirectoryInfo(dir).GetFiles()(1).Name)
             AnswerNextDialog(f)
             CType(G(f, "ToolStripButton49"), ToolStripButton).PerformClick()
-            Assert.Equal(Color.Blue.ToArgb(), Centre(Pane(f, 1).显示区域缓冲).ToArgb())
-            Assert.NotEqual(Color.Blue.ToArgb(), Centre(Pane(f, 0).显示区域缓冲).ToArgb())
+            Assert.Equal(order(1), Centre(Pane(f, 1).显示区域缓冲).ToArgb())
+            Assert.Equal(Color.LightGray.ToArgb(), Centre(Pane(f, 0).显示区域缓冲).ToArgb())
             CType(G(f, "ToolStripButton8"), ToolStripButton).PerformClick()
-            Assert.Equal(Color.Green.ToArgb(), Centre(Pane(f, 1).显示区域缓冲).ToArgb())
+            Assert.Equal(order(2), Centre(Pane(f, 1).显示区域缓冲).ToArgb())
             CType(G(f, "ToolStripButton7"), ToolStripButton).PerformClick()
             CType(G(f, "ToolStripButton7"), ToolStripButton).PerformClick()
-            Assert.Equal(Color.Red.ToArgb(), Centre(Pane(f, 1).显示区域缓冲).ToArgb())
+            Assert.Equal(order(0), Centre(Pane(f, 1).显示区域缓冲).ToArgb())
         Finally
             f.Close()
         End Try
