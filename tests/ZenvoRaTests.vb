@@ -277,6 +277,22 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
+    Public Sub UnpluggingTheLastCameraClosesTheVideo()
+        Dim f = Start()
+        Try
+            StartVideo(f)
+            Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", "0")
+            C(f, "Timer_check_Tick", Nothing, EventArgs.Empty)
+            Assert.False(CBool(G(f, "isOpenMainCam")))
+            Assert.False(CType(G(f, "PanelCam"), Panel).Visible)
+            Assert.Equal(0, CType(G(f, "ComboBox1"), ComboBox).Items.Count)
+        Finally
+            Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", Nothing)
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Z6_SnapshotPutsTheFrameIntoThePaneAndClosesTheVideo()
         Dim f = Start()
         Try
