@@ -377,6 +377,15 @@ Public Class ZenvoRaTests
                 Assert.True(Centre(b).B > 200 AndAlso Centre(b).R < 50)
                 Assert.True(b.GetPixel(0, 5).R < 250)
             End Using
+            ' With the video over the selected pane, the frame is saved with its drawing.
+            StartVideo(f)
+            Threading.Thread.Sleep(1000)
+            AnswerNextDialog(f)
+            C(f, "PictureBox保存_Click", Nothing, EventArgs.Empty)
+            Using b As New Bitmap(CStr(G(f, "tipsPath")).Replace("\", "/"))
+                Assert.Equal(CType(G(f, "PanelCam"), Panel).Width, b.Width)
+                Assert.NotEqual(Color.LightGray.ToArgb(), Centre(b).ToArgb())
+            End Using
         Finally
             f.Close()
             If before Is Nothing Then key.DeleteValue("savepath") Else key.SetValue("savepath", before)
