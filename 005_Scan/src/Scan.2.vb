@@ -276,6 +276,8 @@ Partial Public Class Scan
         ' Counts running copies that share one process name, and asks two other processes to close
         ' their main windows.
         For Each CurChildProcess In Diagnostics.Process.GetProcesses()
+            ' A process that ends during the scan has no name any more.
+            Try
             If (CurChildProcess.ProcessName = "SyvolioScan_Window_2010") Then
                 nIndex += 1
             End If
@@ -285,16 +287,21 @@ Partial Public Class Scan
             If (CurChildProcess.ProcessName = "SyvolioShow") Then
                 CurChildProcess.CloseMainWindow()
             End If
+            Catch ex As InvalidOperationException
+            End Try
         Next
 
         ' More than one copy means another one is running. Exit For ensures only the first match
         ' found is killed.
         If nIndex > 1 Then
             For Each CurChildProcess In Diagnostics.Process.GetProcesses()
+                Try
                 If (CurChildProcess.ProcessName = "SyvolioScan_Window_2010") Then
                     CurChildProcess.Kill()
                     Exit For
                 End If
+                Catch ex As InvalidOperationException
+                End Try
             Next
         End If
 

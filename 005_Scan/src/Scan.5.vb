@@ -26,7 +26,7 @@ Partial Public Class Scan
     ''' </summary>
     Private last_w, last_h As Integer
 
-    Private shotCount As Integer  '连拍计数
+    Friend shotCount As Integer  '连拍计数
     Private isGetBmp As Boolean  '获取图像标志
     Private isJoinTakePhoto As Boolean
     Public isWiseShoot As Boolean

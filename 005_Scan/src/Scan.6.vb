@@ -148,6 +148,58 @@ Partial Public Class Scan
             item.Remove()
         End While
     End Sub
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
+        PrintDialog1.Document = PrintDocument1
+        If PrintDialog1.ShowDialog() = DialogResult.OK Then
+            isCopytoprint = False
+            PrintDocument1.Print()
+        End If
+    End Sub
+
+    Private Sub 打开ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 打开ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            ShellExecute(0, vbNullString, TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text, vbNullString, vbNullString, 3)
+        End If
+    End Sub
+
+    Private Sub 复制ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 复制ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            Dim arrList As Array = Array.CreateInstance(Type.GetType("System.String"), 1)
+            arrList.SetValue(TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text, 0)
+            Dim obj As DataObject = New DataObject("FileNameW", arrList)
+            Clipboard.SetDataObject(obj, True)
+        End If
+    End Sub
+
+    Private Sub 重命名ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 重命名ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            ListView1.SelectedItems(0).BeginEdit()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Renames the file to the edited label, keeping its extension. A name already taken leaves
+    ''' the file and its label as they were.
+    ''' </summary>
+    Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As LabelEditEventArgs) Handles ListView1.AfterLabelEdit
+        e.CancelEdit = True
+        If e.Label Is Nothing OrElse Path.GetFileNameWithoutExtension(e.Label) = "" Then Return
+        Dim item As ListViewItem = ListView1.Items(e.Item)
+        Dim newName As String = Path.GetFileNameWithoutExtension(e.Label) & Path.GetExtension(item.Text)
+        If File.Exists(TextBox文件目录.Text & "\" & newName) Then Return
+        Rename(TextBox文件目录.Text & "\" & item.Text, TextBox文件目录.Text & "\" & newName)
+        item.Text = newName
+    End Sub
+
+    Private Sub 属性ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 属性ToolStripMenuItem.Click
+        If ListView1.SelectedItems.Count > 0 Then
+            FilePropertie.ShowPropertie(Me.Handle, TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text)
+        End If
+    End Sub
+
+    Private Sub ListView1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ListView1.MouseMove
+        ListView1.Focus()
+    End Sub
     '命名规则
     Private Sub Button命名规则_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button命名规则.Click
         NameRule.Show()

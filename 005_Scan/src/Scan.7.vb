@@ -307,6 +307,41 @@ Partial Public Class Scan
         End If
     End Sub
 
+    Private Sub CheckBox打水印_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox打水印.CheckedChanged
+        myMainCam.isWaterMark = CheckBox打水印.Checked
+    End Sub
+
+    Private Sub Button配水印_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button配水印.Click
+        WaterMark.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Merge on shows ImagesJoin for the two shots of a pair; off closes it. Either way the pair
+    ''' starts again with the next shot.
+    ''' </summary>
+    Private Sub CheckBox图像合并_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox图像合并.CheckedChanged
+        takePhotoCount = 0
+        If CheckBox图像合并.Checked Then
+            ImagesJoin.Show()
+        Else
+            ImagesJoin.Close()
+        End If
+    End Sub
+
+    Private Sub CheckBox垂直_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox垂直.CheckedChanged
+        If CheckBox垂直.Checked Then
+            mergeDire = 0
+            CheckBox水平.Checked = False
+        End If
+    End Sub
+
+    Private Sub CheckBox水平_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox水平.CheckedChanged
+        If CheckBox水平.Checked Then
+            mergeDire = 1
+            CheckBox垂直.Checked = False
+        End If
+    End Sub
+
     Private Sub TrackBar图像质量_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar图像质量.Scroll
         Config.图像质量 = TrackBar图像质量.Value
         Label图像质量.Text = TrackBar图像质量.Value & "%"
