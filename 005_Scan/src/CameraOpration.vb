@@ -58,9 +58,12 @@ Module CameraOpration
     Declare Function pdf_save Lib "pdfmake.dll" (ByVal path() As Byte) As Integer
 
     Declare Function GetTickCount Lib "kernel32.dll" () As Integer
+    ''' <summary>
+    ''' The strings go in as plain C strings, so Nothing (vbNullString) passes a null pointer.
+    ''' </summary>
     Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" _
-        (ByVal hWnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, _
-        ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+        (ByVal hWnd As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpOperation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFile As String, _
+        <MarshalAs(UnmanagedType.LPStr)> ByVal lpParameters As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     ''' <summary>
     ''' Copies a packed BGR24 frame (stride w * 3) into a bitmap of its own, so the picture no

@@ -155,8 +155,8 @@ Partial Public Class Scan
 
     ''' <summary>
     ''' With one path, it writes a single uncompressed frame. With more, it writes the first file
-    ''' with the MultiFrame flag, appends each later file as a page with SaveAdd, then finishes with
-    ''' Flush. An empty list writes nothing and returns True. Any exception returns False.
+    ''' with the MultiFrame flag, then appends each later file as a page. An empty list writes
+    ''' nothing and returns True. Any exception returns False.
     ''' </summary>
     Public Function SaveMultipage(ByVal pathList As List(Of String), ByVal location As String) As Boolean
         Dim loop1 As Integer = 0
@@ -175,19 +175,19 @@ Partial Public Class Scan
                 ens.Param(1) = New EncoderParameter(Encoder.Compression, CType(EncoderValue.CompressionNone, Long))
 
                 Dim bmg1 As Bitmap = Bitmap.FromFile(pathList(0).Replace("\"c, IO.Path.DirectorySeparatorChar))                                     '  加载第一个
-                ' This first Save starts the multi-frame file, and every later SaveAdd must be
-                ' called on this same bmg1.
+                ' This first Save starts the multi-frame file.
                 bmg1.Save(location.Replace("\"c, IO.Path.DirectorySeparatorChar), imgCodecInfox, ens)                                                                            '  创建一个文件  压缩设置在 ens 中
                 For loop1 = 1 To pathList.Count - 1
                     ens.Param(0) = New EncoderParameter(Encoder.SaveFlag, CType(EncoderValue.MultiFrame, Long))
                     ens.Param(1) = New EncoderParameter(Encoder.SaveFlag, CType(EncoderValue.FrameDimensionPage, Long))
                     Dim bmg2 As Bitmap = Bitmap.FromFile(pathList(loop1).Replace("\"c, IO.Path.DirectorySeparatorChar))                                 '  加载后续
-                    bmg1.SaveAdd(bmg2, ens)                                                                                                '  添加到上下文中   图片帧
+                    ' libgdiplus has no SaveAdd: each further page is saved on its own and
+                    ' appended to the file with tiffcp (libtiff-tools).
+                    Dim page As String = location.Replace("\"c, IO.Path.DirectorySeparatorChar) & ".page"
+                    bmg2.Save(page, imgCodecInfox, ens)
+                    Process.Start("tiffcp", "-a """ & page & """ """ & location.Replace("\"c, IO.Path.DirectorySeparatorChar) & """").WaitForExit()
+                    File.Delete(page)
                 Next
-
-                ' The file is only complete after this final Flush call on the first frame.
-                ens.Param(0) = New EncoderParameter(Encoder.SaveFlag, CType(EncoderValue.Flush, Long))
-                bmg1.SaveAdd(ens)                                                                                                              '  结束
             End If
             Return True
         Catch ex As Exception
