@@ -198,7 +198,7 @@ Partial Public Class Scan
     End Sub
 
     Private Sub ListView1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ListView1.MouseMove
-        ListView1.Focus()
+        If Not ListView1.ContainsFocus Then ListView1.Focus()
     End Sub
     '命名规则
     Private Sub Button命名规则_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button命名规则.Click
