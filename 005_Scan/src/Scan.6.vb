@@ -62,12 +62,12 @@ Partial Public Class Scan
                 imagey = (printheight - imageheight) / 2
                 imagex = (printwidth - imagewidth) / 2
                 printrectangle = New Rectangle(imagex, imagey, imagewidth, imageheight)
-                e.Graphics.DrawImage(mybmp, printrectangle, 0, 0, mybmp.Width, mybmp.Height, GraphicsUnit.Pixel)
+                e.Graphics.DrawImage(mybmp, printrectangle)
                 mybmp.Dispose()
             Else
                 ' Stretched to the full page; the aspect ratio is not kept.
                 Dim pagerectangle As Rectangle = New Rectangle(0, 0, printwidth, printheight)
-                e.Graphics.DrawImage(mybmp, pagerectangle, 0, 0, mybmp.Width, mybmp.Height, GraphicsUnit.Pixel)
+                e.Graphics.DrawImage(mybmp, pagerectangle)
                 mybmp.Dispose()
             End If
         ElseIf ListView1.SelectedItems.Count > 0 Then
@@ -109,11 +109,11 @@ Partial Public Class Scan
                     imagey = (printheight - imageheight) / 2
                     imagex = (printwidth - imagewidth) / 2
                     printrectangle = New Rectangle(imagex, imagey, imagewidth, imageheight)
-                    e.Graphics.DrawImage(mybmp, printrectangle, 0, 0, mybmp.Width, mybmp.Height, GraphicsUnit.Pixel)
+                    e.Graphics.DrawImage(mybmp, printrectangle)
                     mybmp.Dispose()
                 Else
                     Dim pagerectangle As Rectangle = New Rectangle(0, 0, printwidth, printheight)
-                    e.Graphics.DrawImage(mybmp, pagerectangle, 0, 0, mybmp.Width, mybmp.Height, GraphicsUnit.Pixel)
+                    e.Graphics.DrawImage(mybmp, pagerectangle)
                     mybmp.Dispose()
                 End If
             Next
