@@ -74,7 +74,7 @@ Partial Public Class Scan
             ' Every selected file is drawn within this single page call with the same page
             ' geometry. HasMorePages is never set, so the job has one page.
             For Each item As ListViewItem In ListView1.SelectedItems
-                Dim mybmp As Bitmap = New Bitmap(TextBox文件目录.Text & "\" & item.Text)
+                Dim mybmp As Bitmap = New Bitmap((TextBox文件目录.Text & "\" & item.Text).Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Dim paperwidth, paperheight As Integer      '纸张宽，纸张高
                 Dim printwidth, printheight As Integer      '打印宽，打印高
                 Dim bol As Integer
