@@ -59,7 +59,7 @@ Module CameraOpration
 
     Declare Function GetTickCount Lib "kernel32.dll" () As Integer
     ''' <summary>
-    ''' The strings go in as plain C strings, so Nothing (vbNullString) passes a null pointer.
+    ''' The strings go in as plain ANSI pointers, so Nothing reaches the shell as NULL.
     ''' </summary>
     Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" _
         (ByVal hWnd As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpOperation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFile As String, _

@@ -162,12 +162,16 @@ Partial Public Class Scan
         End If
     End Sub
 
+    ''' <summary>
+    ''' Puts the files of the selected thumbnails on the clipboard as a file list.
+    ''' </summary>
     Private Sub 复制ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 复制ToolStripMenuItem.Click
-        If ListView1.SelectedItems.Count > 0 Then
-            Dim arrList As Array = Array.CreateInstance(Type.GetType("System.String"), 1)
-            arrList.SetValue(TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text, 0)
-            Dim obj As DataObject = New DataObject("FileNameW", arrList)
-            Clipboard.SetDataObject(obj, True)
+        Dim paths As New Specialized.StringCollection()
+        For Each item As ListViewItem In ListView1.SelectedItems
+            paths.Add((TextBox文件目录.Text & "\" & item.Text).Replace("\"c, Path.DirectorySeparatorChar))
+        Next
+        If paths.Count > 0 Then
+            Clipboard.SetFileDropList(paths)
         End If
     End Sub
 
@@ -178,17 +182,17 @@ Partial Public Class Scan
     End Sub
 
     ''' <summary>
-    ''' Renames the file to the edited label, keeping its extension. A name already taken leaves
-    ''' the file and its label as they were.
+    ''' The file is renamed with the label; the extension stays as it was.
     ''' </summary>
     Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As LabelEditEventArgs) Handles ListView1.AfterLabelEdit
+        If e.Label Is Nothing OrElse e.Label = "" Then
+            Exit Sub
+        End If
+        Dim oldName As String = ListView1.Items(e.Item).Text
+        Dim newName As String = Path.GetFileNameWithoutExtension(e.Label) & Path.GetExtension(oldName)
+        File.Move(TextBox文件目录.Text & "\" & oldName, TextBox文件目录.Text & "\" & newName)
         e.CancelEdit = True
-        If e.Label Is Nothing OrElse Path.GetFileNameWithoutExtension(e.Label) = "" Then Return
-        Dim item As ListViewItem = ListView1.Items(e.Item)
-        Dim newName As String = Path.GetFileNameWithoutExtension(e.Label) & Path.GetExtension(item.Text)
-        If File.Exists(TextBox文件目录.Text & "\" & newName) Then Return
-        Rename(TextBox文件目录.Text & "\" & item.Text, TextBox文件目录.Text & "\" & newName)
-        item.Text = newName
+        ListView1.Items(e.Item).Text = newName
     End Sub
 
     Private Sub 属性ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 属性ToolStripMenuItem.Click
