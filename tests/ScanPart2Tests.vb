@@ -1,0 +1,250 @@
+''' Scan's jobs beyond the single capture: watermark settings, deskew of several documents, the
+''' second camera, wise and timing shoot, printing and the multi-page TIFF, each through the
+''' running Scan form (see ScanRun in ScanTests.vb).
+Public Class ScanPart2Tests
+    ''' Writes the picture the stand-in document camera shows: light pages (corner lists) with
+    ''' black blocks on a dark desk, renamed into place so the camera never reads half a file.
+    Private Shared Sub Scene(ByVal pages As Point()(), ByVal blocks As Rectangle())
+        Dim file = Path.Combine(Path.GetTempPath(), "doccam-scan2-scene.bmp")
+        Using b As New Bitmap(1600, 1200, Imaging.PixelFormat.Format24bppRgb), g = Graphics.FromImage(b)
+            g.Clear(Color.FromArgb(58, 58, 58))
+            For Each p In pages
+                g.FillPolygon(New SolidBrush(Color.FromArgb(232, 234, 234)), p)
+            Next
+            For Each r In blocks
+                g.FillRectangle(Brushes.Black, r)
+            Next
+            b.Save(file & ".tmp", Imaging.ImageFormat.Bmp)
+        End Using
+        IO.File.Copy(file & ".tmp", file, True)
+        Environment.SetEnvironmentVariable("DOCCAM_SCENE", file)
+    End Sub
+
+    Private Shared ReadOnly Page As Point() = {New Point(560, 150), New Point(1060, 190), New Point(1020, 1050), New Point(520, 1010)}
+
+    Private Shared Function Count(ByVal b As Bitmap, ByVal area As Rectangle, ByVal pixel As Func(Of Color, Boolean)) As Integer
+        Return (From y In Enumerable.Range(area.Y, area.Height) Where y Mod 2 = 0
+                From x In Enumerable.Range(area.X, area.Width) Where x Mod 2 = 0 AndAlso pixel(b.GetPixel(x, y))).Count()
+    End Function
+
+    <Fact>
+    Public Sub WatermarkSettingsArePlacedOnTheCaptureAndSaved()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            ScanRun.Click(f.Button配水印)
+            Dim w = Global.Scan.My.MyProject.Forms.WaterMark
+            Assert.True(w.Visible)
+            w.TextBox水印内容.Text = "MMMMMM"
+            w.ComboBox颜色.SelectedIndex = 1
+            w.NumericUpDownX.Value = 300
+            w.NumericUpDownY.Value = 400
+            w.CheckBox添加时间.Checked = True
+            w.Button确定.PerformClick()
+            Assert.True(w.IsDisposed)
+            Dim key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ljbscanconfig")
+            Assert.Equal({"MMMMMM", "1", "300", "400", "true"}, {"WaterString", "WaterColor", "OffSetX", "OffSetY", "IsAddTime"}.Select(Function(n) CStr(key.GetValue(n))).ToArray())
+
+            f.CheckBox打水印.Checked = True
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Dim red = Function(c As Color) c.R > 180 AndAlso c.G < 80 AndAlso c.B < 80
+                ' the text begins at the offset: red right of and below it, none left of or above it
+                Assert.True(Count(b, New Rectangle(300, 400, 400, 80), red) > 50)
+                Assert.Equal(0, Count(b, New Rectangle(150, 390, 148, 100), red))
+                Assert.Equal(0, Count(b, New Rectangle(300, 300, 600, 98), red))
+            End Using
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeskewOfSeveralDocumentsSavesEachStraightened()
+        Scene({New Point() {New Point(150, 200), New Point(630, 240), New Point(590, 880), New Point(110, 840)},
+               New Point() {New Point(900, 300), New Point(1450, 280), New Point(1475, 980), New Point(925, 1000)}}, {})
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.CheckBox自动纠偏.Checked = True
+            f.RadioButton多图.Checked = True
+            Assert.True(WaitFor(Function() Field(Of Integer())(f, "return_val")(8) <> 0), "second page not found")
+            Dim n = f.ListView1.Items.Count
+            f.Button主头拍照.PerformClick()
+            Assert.True(WaitFor(Function() f.ListView1.Items.Count = n + 2))
+            Dim sizes = (From i In f.ListView1.Items.Cast(Of ListViewItem)().Skip(n)
+                         Let b = ScanRun.LoadImage(Path.Combine(f.TextBox文件目录.Text, i.Text))
+                         Select New With {b.Size, .Mean = ScanRun.Mean(b)}).OrderBy(Function(s) s.Size.Width).ToArray()
+            Assert.InRange(sizes(0).Size.Width, 440, 520)
+            Assert.InRange(sizes(0).Size.Height, 600, 680)
+            Assert.InRange(sizes(1).Size.Width, 510, 590)
+            Assert.InRange(sizes(1).Size.Height, 660, 740)
+            Assert.True(sizes.All(Function(s) s.Mean > 200))
+        Finally
+            ScanRun.Quit(f)
+            Environment.SetEnvironmentVariable("DOCCAM_SCENE", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SecondCameraPreviewsMovesCapturesAndJoinsTheMainCapture()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.CheckBox打开副摄像头.Checked = True
+            Assert.True(WaitFor(Function() f.Panel10.Visible AndAlso Field(Of Bitmap)(f, "S_bm") IsNot Nothing), "second camera not open")
+            Dim p0 = f.Panel10.Location
+            Raise(f.Panel10, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+            Raise(f.Panel10, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 60, 40, 0))
+            Raise(f.Panel10, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 60, 40, 0))
+            Assert.Equal(New Point(p0.X + 50, p0.Y + 30), f.Panel10.Location)
+
+            Dim yellow = Function(c As Color) c.R > 200 AndAlso c.G > 200 AndAlso c.B < 60
+            Dim n = f.ListView1.Items.Count
+            f.Button副头拍照.PerformClick()
+            Assert.True(WaitFor(Function() f.ListView1.Items.Count > n))
+            Using b = ScanRun.LoadImage(Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(n).Text))
+                Assert.Equal(New Size(640, 480), b.Size)
+            End Using
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Assert.Equal(0, Count(b, New Rectangle(0, 0, 1600, 1200), yellow))
+            End Using
+            f.CheckBox与主画合并.Checked = True
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Assert.Equal(New Size(1600, 1200), b.Size)
+                Assert.True(Count(b, New Rectangle(0, 0, 1600, 1200), yellow) > 1000)
+            End Using
+            f.CheckBox打开副摄像头.Checked = False
+            Assert.True(WaitFor(Function() Not f.Panel10.Visible))
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WiseShootCapturesOncePerNewPageButNotForSmallChanges()
+        Scene({Page}, {New Rectangle(620, 260, 280, 30), New Rectangle(620, 340, 330, 20)})
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.Button连拍.PerformClick()
+            Dim w = Global.Scan.My.MyProject.Forms.WiseShoot
+            Assert.False(f.Button主头拍照.Enabled)
+            w.Button开始.PerformClick()
+            ' the first check finds the page different from the empty reference: no shot yet
+            WaitFor(Function() False, 1200)
+            ' a small mark (a tenth of a percent of the picture) is no new page
+            Scene({Page}, {New Rectangle(620, 260, 280, 30), New Rectangle(620, 340, 330, 20), New Rectangle(700, 700, 40, 40)})
+            WaitFor(Function() False, 1500)
+            Assert.Equal(0, w.count)
+            ' each page turn (a hand-over picture, then the next page) gives one shot; once a shot
+            ' has been taken the next one waits for two differing checks, the new page's
+            For Each blocks In {New Rectangle(600, 600, 380, 100), New Rectangle(600, 300, 380, 100)}
+                Dim n = w.count
+                Scene({}, {New Rectangle(400, 300, 800, 600)})
+                WaitFor(Function() False, 600)
+                Scene({Page}, {blocks})
+                Assert.True(WaitFor(Function() w.count = n + 1 AndAlso f.ListView1.Items.Count = n + 1))
+                WaitFor(Function() False, 1000)
+                Assert.Equal(n + 1, w.count)
+            Next
+            Using b = ScanRun.LoadImage(Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(1).Text))
+                Assert.True(b.GetPixel(790, 350).G < 60)
+            End Using
+            w.Button停止.PerformClick()
+            w.Button关闭.PerformClick()
+            Assert.True(f.Button主头拍照.Enabled)
+        Finally
+            ScanRun.Quit(f)
+            Environment.SetEnvironmentVariable("DOCCAM_SCENE", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TimingShootTakesTheCountAtTheIntervalAndCanRunAgain()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            ScanRun.Click(f.Button定时连拍)
+            Dim t = Global.Scan.My.MyProject.Forms.TimingShot
+            Assert.False(f.Button主头拍照.Enabled)
+            t.NumericUpDown张数.Value = 2
+            t.NumericUpDown间隔.Value = 1
+            t.Button开始.PerformClick()
+            Assert.Equal(1000, f.Timer连拍.Interval)
+            Assert.True(WaitFor(Function() f.ListView1.Items.Count = 2 AndAlso Not f.Timer连拍.Enabled))
+            Assert.Equal("2", t.Label4.Text)
+            t.NumericUpDown张数.Value = 1
+            t.Button开始.PerformClick()
+            Assert.True(WaitFor(Function() f.ListView1.Items.Count = 3 AndAlso Not f.Timer连拍.Enabled))
+            t.Close()
+            Assert.True(f.Button主头拍照.Enabled)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    ''' Number of jobs the print system has finished.
+    Private Shared Function PrintedJobs() As Integer
+        Dim psi As New Diagnostics.ProcessStartInfo("lpstat", "-W completed -o") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Diagnostics.Process.Start(psi)
+            Dim text = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text.Split({ChrW(10)}, StringSplitOptions.RemoveEmptyEntries).Length
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub CopyAndPrintSelectedReachThePrinterFittedOrStretched()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            Dim jobs = PrintedJobs()
+            f.Button打印.PerformClick()
+            Assert.True(WaitFor(Function() f.ListView1.Items.Count = 1 AndAlso PrintedJobs() > jobs, 20000), "copy not printed")
+
+            ' print the selected thumbnail, accepting the print dialog
+            jobs = PrintedJobs()
+            f.ListView1.Items(0).Selected = True
+            Dim accept As New Timer With {.Interval = 300}
+            AddHandler accept.Tick, Sub()
+                                        For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
+                                            d.DialogResult = DialogResult.OK
+                                        Next
+                                    End Sub
+            accept.Start()
+            f.ToolStripMenuItem1.PerformClick()
+            accept.Stop()
+            Assert.True(WaitFor(Function() PrintedJobs() > jobs, 20000), "selection not printed")
+
+            ' the page: fitted and centred on white, or stretched over the whole paper
+            For Each fit In {True, False}
+                If fit Then f.RadioButton原比例.Checked = True Else f.RadioButton缩放.Checked = True
+                Using page As New Bitmap(827, 1169), g = Graphics.FromImage(page)
+                    g.Clear(Color.White)
+                    f.PrintDocument1_PrintPage(f.PrintDocument1, New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 827, 1169), New Rectangle(0, 0, 827, 1169), f.PrintDocument1.DefaultPageSettings))
+                    Assert.Equal(fit, page.GetPixel(100, 100).G > 250)
+                    Assert.True(page.GetPixel(50, 584).G < 120)
+                End Using
+            Next
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SelectedThumbnailsMakeOneMultiPageTiff()
+        Dim dir = Helpers.NewFolder()
+        Dim f = ScanRun.Start(dir)
+        Try
+            ScanRun.Capture(f)
+            ScanRun.Capture(f)
+            ScanRun.Capture(f)
+            f.ListView1.Items(0).Selected = True
+            f.ListView1.Items(2).Selected = True
+            ScanRun.Click(f.ButtonTIF)
+            Using b As New Bitmap(Directory.GetFiles(dir, "*.tiff").Single())
+                Assert.Equal(2, b.GetFrameCount(Imaging.FrameDimension.Page))
+                Assert.Equal(New Size(1600, 1200), b.Size)
+            End Using
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+End Class
