@@ -460,6 +460,75 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub SecondCameraShowsItsPanelAndCaptures()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.CheckBox打开副摄像头.Checked = True
+            Assert.True(WaitFor(Function() f.Panel10.Visible AndAlso Field(Of Bitmap)(f, "S_bm") IsNot Nothing))
+            Assert.Equal("USB2.0 PC Camera", f.ComboBox副摄像头.Text.TrimEnd(ChrW(0)))
+            f.Button副头拍照.PerformClick()
+            Assert.True(WaitFor(Function() f.ListView1.Items.Count = 1))
+            Using b = ScanRun.LoadImage(Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(0).Text))
+                Assert.Equal(New Size(640, 480), b.Size)
+            End Using
+            ' joined into the main picture: the second camera's colour bars show in the capture
+            f.CheckBox与主画合并.Checked = True
+            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                Assert.Equal(New Size(1600, 1200), b.Size)
+                Assert.True(Enumerable.Range(0, 100).Any(Function(i) Enumerable.Range(0, 75).Any(Function(j)
+                                                                                                  Dim c = b.GetPixel(i * 16, j * 16)
+                                                                                                  Return c.G > 200 AndAlso c.R < 60 AndAlso c.B < 60
+                                                                                              End Function)))
+            End Using
+            f.CheckBox与主画合并.Checked = False
+            f.CheckBox打开副摄像头.Checked = False
+            Assert.False(f.Panel10.Visible)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WiseShootCapturesWhenThePageIsChanged()
+        Dim dir = Helpers.NewFolder()
+        ' pages on a dark desk, each with its own block of print
+        Dim page = Function(n As Integer)
+                       Dim file = Path.Combine(dir, "page" & n & ".bmp")
+                       Using b As New Bitmap(800, 600, Imaging.PixelFormat.Format24bppRgb), g = Graphics.FromImage(b)
+                           g.Clear(Color.FromArgb(40, 40, 40))
+                           g.FillRectangle(Brushes.White, 200, 50, 400, 500)
+                           g.FillRectangle(Brushes.Black, 230, 80 + n * 90, 340, 80)
+                           b.Save(file, Imaging.ImageFormat.Bmp)
+                       End Using
+                       Return file
+                   End Function
+        Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(0))
+        Dim f = ScanRun.Start(dir)
+        Try
+            Dim ws = Global.Scan.My.MyProject.Forms.WiseShoot
+            ScanRun.Click(f.Button连拍)
+            Assert.True(ws.Visible)
+            ws.Button开始.PerformClick()
+            Assert.True(WaitFor(Function() ws.Label3.Text = "Checking..."))
+            ' a page turn: the view changes over a few checks, then rests on the new page
+            Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(1))
+            WaitFor(Function() False, 500)
+            Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(2))
+            Assert.True(WaitFor(Function() f.ListView1.Items.Count = 1))
+            WaitFor(Function() False, 1500)
+            Assert.Equal(1, f.ListView1.Items.Count)
+            Assert.Equal(1, ws.count)
+            ws.Button停止.PerformClick()
+            ws.Close()
+            Assert.False(f.isWiseShoot)
+        Finally
+            Environment.SetEnvironmentVariable("DOCCAM_SCENE", Nothing)
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExitClosesTheCameraAndWritesTheSettings()
         Dim dir = Helpers.NewFolder()
         Dim f = ScanRun.Start(dir)
