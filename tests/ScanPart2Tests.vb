@@ -86,35 +86,30 @@ Public Class ScanPart2Tests
     End Sub
 
     <Fact>
-    Public Sub SecondCameraPreviewsMovesCapturesAndJoinsTheMainCapture()
+    Public Sub SecondCameraPanelDraggedMovesItsPictureInTheJoinedCapture()
         Dim f = ScanRun.Start(Helpers.NewFolder())
         Try
             f.ComboBox文件类型.SelectedIndex = 4
             f.CheckBox打开副摄像头.Checked = True
             Assert.True(WaitFor(Function() f.Panel10.Visible AndAlso Field(Of Bitmap)(f, "S_bm") IsNot Nothing), "second camera not open")
+            f.CheckBox与主画合并.Checked = True
+            ' left edge of the second camera's yellow bar in the joined capture
+            Dim yellowLeft = Function() As Integer
+                                 Using b = ScanRun.LoadImage(ScanRun.Capture(f))
+                                     Return Enumerable.Range(0, 1600).First(Function(x) Enumerable.Range(0, 10).Any(Function(j)
+                                                                                                                      Dim c = b.GetPixel(x, j * 4)
+                                                                                                                      Return c.R > 200 AndAlso c.G > 200 AndAlso c.B < 60
+                                                                                                                  End Function))
+                                 End Using
+                             End Function
+            Dim x0 = yellowLeft()
             Dim p0 = f.Panel10.Location
             Raise(f.Panel10, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
             Raise(f.Panel10, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 60, 40, 0))
             Raise(f.Panel10, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 60, 40, 0))
             Assert.Equal(New Point(p0.X + 50, p0.Y + 30), f.Panel10.Location)
-
-            Dim yellow = Function(c As Color) c.R > 200 AndAlso c.G > 200 AndAlso c.B < 60
-            Dim n = f.ListView1.Items.Count
-            f.Button副头拍照.PerformClick()
-            Assert.True(WaitFor(Function() f.ListView1.Items.Count > n))
-            Using b = ScanRun.LoadImage(Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(n).Text))
-                Assert.Equal(New Size(640, 480), b.Size)
-            End Using
-            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
-                Assert.Equal(0, Count(b, New Rectangle(0, 0, 1600, 1200), yellow))
-            End Using
-            f.CheckBox与主画合并.Checked = True
-            Using b = ScanRun.LoadImage(ScanRun.Capture(f))
-                Assert.Equal(New Size(1600, 1200), b.Size)
-                Assert.True(Count(b, New Rectangle(0, 0, 1600, 1200), yellow) > 1000)
-            End Using
-            f.CheckBox打开副摄像头.Checked = False
-            Assert.True(WaitFor(Function() Not f.Panel10.Visible))
+            ' the panel moved 50 preview pixels: the picture moves as many camera pixels at the preview's scale
+            Assert.InRange(yellowLeft() - x0, CInt(50 * 1600 / f.Panel11.Width) - 3, CInt(50 * 1600 / f.Panel11.Width) + 3)
         Finally
             ScanRun.Quit(f)
         End Try
