@@ -62,19 +62,19 @@ Partial Public Class Scan
                 imagey = (printheight - imageheight) / 2
                 imagex = (printwidth - imagewidth) / 2
                 printrectangle = New Rectangle(imagex, imagey, imagewidth, imageheight)
-                e.Graphics.DrawImage(mybmp, printrectangle, 0, 0, mybmp.Width, mybmp.Height, GraphicsUnit.Pixel)
+                e.Graphics.DrawImage(mybmp, printrectangle)
                 mybmp.Dispose()
             Else
                 ' Stretched to the full page; the aspect ratio is not kept.
                 Dim pagerectangle As Rectangle = New Rectangle(0, 0, printwidth, printheight)
-                e.Graphics.DrawImage(mybmp, pagerectangle, 0, 0, mybmp.Width, mybmp.Height, GraphicsUnit.Pixel)
+                e.Graphics.DrawImage(mybmp, pagerectangle)
                 mybmp.Dispose()
             End If
         ElseIf ListView1.SelectedItems.Count > 0 Then
             ' Every selected file is drawn within this single page call with the same page
             ' geometry. HasMorePages is never set, so the job has one page.
             For Each item As ListViewItem In ListView1.SelectedItems
-                Dim mybmp As Bitmap = New Bitmap(TextBox文件目录.Text & "\" & item.Text)
+                Dim mybmp As Bitmap = New Bitmap((TextBox文件目录.Text & "\" & item.Text).Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Dim paperwidth, paperheight As Integer      '纸张宽，纸张高
                 Dim printwidth, printheight As Integer      '打印宽，打印高
                 Dim bol As Integer
@@ -109,11 +109,11 @@ Partial Public Class Scan
                     imagey = (printheight - imageheight) / 2
                     imagex = (printwidth - imagewidth) / 2
                     printrectangle = New Rectangle(imagex, imagey, imagewidth, imageheight)
-                    e.Graphics.DrawImage(mybmp, printrectangle, 0, 0, mybmp.Width, mybmp.Height, GraphicsUnit.Pixel)
+                    e.Graphics.DrawImage(mybmp, printrectangle)
                     mybmp.Dispose()
                 Else
                     Dim pagerectangle As Rectangle = New Rectangle(0, 0, printwidth, printheight)
-                    e.Graphics.DrawImage(mybmp, pagerectangle, 0, 0, mybmp.Width, mybmp.Height, GraphicsUnit.Pixel)
+                    e.Graphics.DrawImage(mybmp, pagerectangle)
                     mybmp.Dispose()
                 End If
             Next
@@ -147,6 +147,13 @@ Partial Public Class Scan
             Next
             item.Remove()
         End While
+    End Sub
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
+        PrintDialog1.Document = PrintDocument1
+        If PrintDialog1.ShowDialog() = DialogResult.OK Then
+            isCopytoprint = False
+            PrintDocument1.Print()
+        End If
     End Sub
 
     Private Sub 打开ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 打开ToolStripMenuItem.Click
@@ -192,6 +199,10 @@ Partial Public Class Scan
         If ListView1.SelectedItems.Count > 0 Then
             FilePropertie.ShowPropertie(Me.Handle, TextBox文件目录.Text & "\" & ListView1.SelectedItems(0).Text)
         End If
+    End Sub
+
+    Private Sub ListView1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ListView1.MouseMove
+        If Not ListView1.ContainsFocus Then ListView1.Focus()
     End Sub
     '命名规则
     Private Sub Button命名规则_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button命名规则.Click

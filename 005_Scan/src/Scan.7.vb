@@ -311,6 +311,10 @@ Partial Public Class Scan
         End If
     End Sub
 
+    Private Sub Button配水印_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button配水印.Click
+        WaterMark.Show()
+    End Sub
+
     Private Sub TrackBar图像质量_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar图像质量.Scroll
         Config.图像质量 = TrackBar图像质量.Value
         Label图像质量.Text = TrackBar图像质量.Value & "%"
