@@ -12,7 +12,7 @@ Partial Public Class Scan
     ''' 0 stacks the two images vertically; any other value joins them side by side.
     ''' </summary>
     Private mergeDire As Byte   '0 df 1 ff
-    Private pVal As Integer()   '0上边 1右边 2下边 3左边 角点8个坐标
+    Private pVal(39) As Integer   '0上边 1右边 2下边 3左边 角点8个坐标
     Private x_min, x_max As Integer
     Private y_min, y_max As Integer
 
@@ -26,7 +26,7 @@ Partial Public Class Scan
     ''' </summary>
     Private last_w, last_h As Integer
 
-    Private shotCount As Integer  '连拍计数
+    Friend shotCount As Integer  '连拍计数
     Private isGetBmp As Boolean  '获取图像标志
     Private isJoinTakePhoto As Boolean
     Public isWiseShoot As Boolean
@@ -345,7 +345,7 @@ Partial Public Class Scan
                                 End If
                             Next
                             If file_path <> "" Or ImgCodeInfo IsNot Nothing Then
-                                Bmp_1.Save(file_path, ImgCodeInfo, Params)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImgCodeInfo, Params)
                             End If
                         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
                             houzui = ".bmp"
@@ -355,7 +355,7 @@ Partial Public Class Scan
                             ' thumbnail is still listed when no file was written. The jpg save has
                             ' no Try, so its errors propagate.
                             Try
-                                Bmp_1.Save(file_path, ImageFormat.Bmp)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
                             Catch ex As Exception
                             End Try
                         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
@@ -363,7 +363,7 @@ Partial Public Class Scan
                             文件名称 += houzui
                             file_path = TextBox文件目录.Text & "\" & 文件名称
                             Try
-                                Bmp_1.Save(file_path, ImageFormat.Tiff)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Tiff)
                             Catch ex As Exception
                             End Try
                         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
@@ -376,7 +376,7 @@ Partial Public Class Scan
                             文件名称 += houzui
                             file_path = TextBox文件目录.Text & "\" & 文件名称
                             Try
-                                Bmp_1.Save(file_path, ImageFormat.Png)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Png)
                             Catch ex As Exception
                             End Try
 
@@ -385,7 +385,7 @@ Partial Public Class Scan
                             文件名称 += houzui
                             file_path = TextBox文件目录.Text & "\" & 文件名称
                             Try
-                                Bmp_1.Save(file_path, ImageFormat.Gif)
+                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
                             Catch ex As Exception
                             End Try
                         End If
@@ -512,6 +512,32 @@ Partial Public Class Scan
         图像合并函数()
         Timer图像合并.Enabled = False
     End Sub
+
+    ''' <summary>
+    ''' Turning the merge on shows the pair window; either way the pair starts again.
+    ''' </summary>
+    Private Sub CheckBox图像合并_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox图像合并.CheckedChanged
+        takePhotoCount = 0
+        If CheckBox图像合并.Checked Then
+            ImagesJoin.Show()
+        ElseIf ImagesJoin.Visible Then
+            ImagesJoin.Hide()
+        End If
+    End Sub
+
+    Private Sub CheckBox垂直_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox垂直.CheckedChanged
+        If CheckBox垂直.Checked Then
+            mergeDire = 0
+            CheckBox水平.Checked = False
+        End If
+    End Sub
+
+    Private Sub CheckBox水平_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox水平.CheckedChanged
+        If CheckBox水平.Checked Then
+            mergeDire = 1
+            CheckBox垂直.Checked = False
+        End If
+    End Sub
     ''' <summary>
     ''' Joins oneBmp and twoBmp on a white canvas. mergeDire 0 stacks them vertically, and any other
     ''' value places them side by side. The smaller image is centred using integer division, e.g.
@@ -627,7 +653,7 @@ Partial Public Class Scan
                 End If
             Next
             If file_path <> "" Or ImgCodeInfo IsNot Nothing Then
-                combineImage.Save(file_path, ImgCodeInfo, Params)
+                combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImgCodeInfo, Params)
             End If
         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
             houzui = ".bmp"
@@ -635,12 +661,12 @@ Partial Public Class Scan
             file_path = TextBox文件目录.Text & "\" & 文件名称
             ' Unlike single pages, merged saves are not wrapped in Try, so a failed save throws
             ' out of the timer tick.
-            combineImage.Save(file_path, ImageFormat.Bmp)
+            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
             houzui = ".tif"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path, ImageFormat.Tiff)
+            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Tiff)
         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
             houzui = ".pdf"
             文件名称 += houzui
@@ -650,12 +676,12 @@ Partial Public Class Scan
             houzui = ".png"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path, ImageFormat.Png)
+            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Png)
         ElseIf ComboBox文件类型.SelectedIndex = 5 Then
             houzui = ".gif"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path, ImageFormat.Gif)
+            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
         End If
 
         Try

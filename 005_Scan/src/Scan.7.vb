@@ -291,6 +291,10 @@ Partial Public Class Scan
         Panel2.Focus()
     End Sub
 
+    Private Sub CheckBox打水印_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox打水印.CheckedChanged
+        myMainCam.isWaterMark = CheckBox打水印.Checked
+    End Sub
+
     Private Sub CheckBox自动纠偏_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox自动纠偏.CheckedChanged
         If CheckBox自动纠偏.Checked Then
             myMainCam.isJiuPian = True
@@ -305,6 +309,10 @@ Partial Public Class Scan
             RadioButton单图.Enabled = False
             RadioButton多图.Enabled = False
         End If
+    End Sub
+
+    Private Sub Button配水印_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button配水印.Click
+        WaterMark.Show()
     End Sub
 
     Private Sub TrackBar图像质量_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar图像质量.Scroll
@@ -606,6 +614,15 @@ Partial Public Class Scan
     End Sub
     Sub CutBitmap()
         Me.Invoke(New EventHandler(AddressOf 定位裁切))
+    End Sub
+    Sub 主摄像头拍照(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        拍照()
+    End Sub
+    Sub 副摄像头拍照(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        副头拍照()
+    End Sub
+    Sub 定位裁切(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        AreaTakePhoto()
     End Sub
 
     Private Sub CloseCamera()
