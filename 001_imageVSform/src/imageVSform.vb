@@ -328,7 +328,7 @@ Public Class imageVSform
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             '确定文件夹路径
             Dim filestr As String = OpenFileDialog1.FileName
-            FolderPath = filestr.Substring(0, filestr.LastIndexOf("\"))
+            FolderPath = IO.Path.GetDirectoryName(filestr)
             Dim dir As New System.IO.DirectoryInfo(FolderPath)
             Dim farray As IO.FileInfo() = dir.GetFiles()
             If farray.Equals(Nothing) Then Exit Sub
@@ -351,7 +351,7 @@ Public Class imageVSform
             '打开文件
             For j As Integer = 0 To imagePath.Length - 1
                 ' recPosition is set only if the chosen file is found in the list.
-                If OpenFileDialog1.FileName = FolderPath + "\" + imagePath(j) Then
+                If OpenFileDialog1.FileName = IO.Path.Combine(FolderPath, imagePath(j)) Then
                     recPosition = j
                     Exit For
                 End If
@@ -406,10 +406,87 @@ Public Class imageVSform
         G4.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' A left press starts a drag: F_x/F_y keep the last pointer position for panning, startPoint
+    ''' and endPoint the stroke. In paint mode Lpen is built here from the settings of SetPainting;
+    ''' freehand (1) and highlighter (8) collect LinePath, which Timer1 draws until MouseUp.
+    ''' </summary>
     Private Sub imageVSform_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
+        isDown = True
+        mBmpObject.F_x = e.X
+        mBmpObject.F_y = e.Y
+        startPoint = e.Location
+        endPoint = e.Location
+        If mIsPaint Then
+            If mBmpObject.pBmp Is Nothing Then pBmp_init()
+            Lpen = New Pen(Color.FromArgb(255 * 透明度 / 100, 颜色), 线宽)
+            Lpen.StartCap = LineCap.Round
+            Lpen.LineJoin = LineJoin.Round
+            If myshape = 3 Then Lpen.DashStyle = DashStyle.Dash
+            If myshape = 4 Then Lpen.EndCap = LineCap.ArrowAnchor Else Lpen.EndCap = LineCap.Round
+            If myshape = 1 Or myshape = 8 Then
+                LinePath.Reset()
+                shapeState = 1
+                Timer1.Enabled = True
+            End If
+        End If
     End Sub
 
+    ''' <summary>
+    ''' Without paint mode a drag pans the picture by the pointer's move; when linked, the move
+    ''' goes to the host as "dx*dy" through LinksgeEvent, which pans every pane. In paint mode the
+    ''' shape codes are 1 freehand, 2 line, 3 dashed line, 4 arrow, 5 triangle, 6 circle around the
+    ''' press point, 7 rectangle, 8 highlighter, 9 eraser (clears the strokes along the path).
+    ''' </summary>
     Private Sub imageVSform_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If Not isDown Then Exit Sub
+        If Not mIsPaint Then
+            Dim dx As Integer = e.X - mBmpObject.F_x
+            Dim dy As Integer = e.Y - mBmpObject.F_y
+            mBmpObject.F_x = e.X
+            mBmpObject.F_y = e.Y
+            If isLinkage Then
+                LinksgeEvent.Invoke(dx & "*" & dy, Nothing)
+            Else
+                Linkage(dx, dy)
+            End If
+            Exit Sub
+        End If
+        If myshape = 1 Or myshape = 8 Then
+            LinePath.AddLine(endPoint, e.Location)
+            endPoint = e.Location
+        ElseIf myshape = 9 Then
+            Using g As Graphics = Graphics.FromImage(mBmpObject.pBmp)
+                g.CompositingMode = CompositingMode.SourceCopy
+                Dim ePen As New Pen(Color.Transparent, 线宽)
+                ePen.StartCap = LineCap.Round
+                ePen.EndCap = LineCap.Round
+                g.DrawLine(ePen, endPoint, e.Location)
+            End Using
+            endPoint = e.Location
+            画布刷新()
+        ElseIf myshape >= 2 And myshape <= 7 Then
+            If bufBmp IsNot Nothing Then bufBmp.Dispose()
+            bufBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
+            Dim p1 As Point = startPoint, p2 As Point = e.Location
+            Using g As Graphics = Graphics.FromImage(bufBmp)
+                g.SmoothingMode = SmoothingMode.AntiAlias
+                Select Case myshape
+                    Case 2, 3, 4
+                        g.DrawLine(Lpen, p1, p2)
+                    Case 5
+                        g.DrawPolygon(Lpen, New Point() {New Point(p1.X, p2.Y), New Point(CInt((p2.X - p1.X) / 2) + p1.X, p1.Y), p2})
+                    Case 6
+                        Dim r As Integer = Math.Max(Math.Abs(p2.X - p1.X), Math.Abs(p2.Y - p1.Y))
+                        g.DrawEllipse(Lpen, p1.X - r, p1.Y - r, r * 2, r * 2)
+                    Case 7
+                        g.DrawRectangle(Lpen, Math.Min(p1.X, p2.X), Math.Min(p1.Y, p2.Y), Math.Abs(p2.X - p1.X), Math.Abs(p2.Y - p1.Y))
+                End Select
+            End Using
+            画布刷新()
+            Me.CreateGraphics.DrawImage(bufBmp, 0, 0)
+        End If
     End Sub
 
     Private Sub imageVSform_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp

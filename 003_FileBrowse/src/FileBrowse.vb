@@ -82,9 +82,9 @@ Public Class FileBrowse
         CollapseNode()
         rCount = 0
         isRun = True
-        ' "C:\Windows\System32" becomes {"C:", "Windows", "System32"}, matched against node texts
-        ' in order.
-        nodeStr = mSelectPath.Split("\"c)
+        ' "C:\Windows\System32" becomes {"C:", "Windows", "System32"} and "/usr/share" becomes
+        ' {"", "usr", "share"}, matched against node texts in order.
+        nodeStr = mSelectPath.Split("\"c, "/"c)
         tc = Me.TreeView1.Nodes
         GetNode(tc)  '获取节点，并按路径检查没有生成的孩子节点
         ' The second pass needs the counter and flag reset again, because GetNode resets them only
@@ -132,9 +132,9 @@ Public Class FileBrowse
         d = Environment.GetLogicalDrives
         myTreeNode2.Nodes.Clear()
         For i = 0 To d.Length - 1      '枚举所有驱动盘
-            ' The trailing "\" is dropped ("C:\" becomes "C:") so FullPath joins without a doubled
-            ' separator and matches the segments of a split path.
-            mynode = New TreeNode(d(i).Substring(0, d(i).LastIndexOf("\")))
+            ' The trailing separator is dropped ("C:\" becomes "C:", the root "/" becomes "") so FullPath
+            ' joins without a doubled separator and matches the segments of a split path.
+            mynode = New TreeNode(d(i).Substring(0, d(i).Length - 1))
             mynode.SelectedImageIndex = 2
             mynode.ImageIndex = 2
             myTreeNode2.Nodes.Add(mynode)       '添加到我的电脑结点下

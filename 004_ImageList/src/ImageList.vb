@@ -297,7 +297,7 @@ Public Class ImageList
 errorLoad:        '图片失败处理流程
         isLoadOver = True
         isLoad = True
-        Me.BeginInvoke(New EventHandler(AddressOf 委托刷新), Nothing)
+        Me.BeginInvoke(New EventHandler(AddressOf 委托刷新))
     End Sub
 
     Private Sub 委托刷新(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -726,6 +726,7 @@ errorLoad:        '图片失败处理流程
                 TextBox1.Width = pstrwidth + 2
                 TextBox1.Height = pstrHeight + 2
                 TextBox1.Visible = True
+                TextBox1.Focus()
                 ' The box shows the name up to the last dot. The last four characters are kept as
                 ' the suffix and appended again on commit.
                 TextBox1.Text = pImageObj(i).path.Substring(0, pImageObj(i).path.LastIndexOf("."))
