@@ -259,3 +259,262 @@ Public Class ImageVSformTests
         f.Close()
     End Sub
 End Class
+
+''' Tests of the folder tree 003 FileBrowse on a shown form.
+Public Class FileBrowseTests
+    Private Shared Function Find(nodes As TreeNodeCollection, text As String) As TreeNode
+        For Each n As TreeNode In nodes
+            If n.Text = text Then Return n
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub ListsTheFileSystemAndLoadsTheSelectedFolder()
+        Dim dir = Helpers.NewFolder()
+        Directory.CreateDirectory(Path.Combine(dir, "sub1", "deep"))
+        Directory.CreateDirectory(Path.Combine(dir, "sub2"))
+        Directory.CreateDirectory(Path.Combine(dir, ".hidden"))
+        Dim f As New Form With {.ClientSize = New Size(300, 500)}
+        Dim fb As New FileBrowse.FileBrowse With {.Dock = DockStyle.Fill}
+        f.Controls.Add(fb)
+        f.Show()
+        Dim tree = DirectCast(fb.Controls(0), TreeView)
+        Dim root = Find(tree.Nodes(1).Nodes, "")               ' 我的电脑 > the root "/"
+        Assert.Equal("我的电脑", tree.Nodes(1).Text)
+        tree.SelectedNode = root
+        Assert.NotNull(Find(root.Nodes, "tmp"))                ' the root's folders are listed
+
+        Dim raised = 0
+        fb.evn = Sub(s, e) raised += 1
+        Dim node = root
+        For Each part In dir.Split("/"c).Skip(1)
+            tree.SelectedNode = node
+            node = Find(node.Nodes, part)
+        Next
+        tree.SelectedNode = node
+        Assert.Equal("我的电脑\" & dir.Replace("/", "\"), fb.full_path)
+        Assert.True(raised > 0)
+        Assert.Equal({"sub1", "sub2"}, node.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(n) n))
+        Assert.Equal("deep", Find(node.Nodes, "sub1").Nodes(0).Text)   ' one level ahead
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExpandTreeOpensAGivenPath()
+        Dim dir = Helpers.NewFolder()
+        Directory.CreateDirectory(Path.Combine(dir, "a", "b"))
+        Dim f As New Form With {.ClientSize = New Size(300, 500)}
+        Dim fb As New FileBrowse.FileBrowse With {.Dock = DockStyle.Fill}
+        f.Controls.Add(fb)
+        f.Show()
+        Dim tree = DirectCast(fb.Controls(0), TreeView)
+        Dim target = Path.Combine(dir, "a")
+        Dim walk = Function()
+                       Dim n = Find(tree.Nodes(1).Nodes, "")
+                       For Each part In target.Split("/"c).Skip(1)
+                           If n IsNot Nothing Then n = Find(n.Nodes, part)
+                       Next
+                       Return n
+                   End Function
+        fb.ExpandTree(target)
+        ImageVSformTests.Pump(5000, Function() walk() IsNot Nothing AndAlso walk().IsExpanded)
+        Dim node = Find(tree.Nodes(1).Nodes, "")
+        For Each part In Path.Combine(dir, "a").Split("/"c).Skip(1)
+            Assert.True(node.IsExpanded, node.FullPath)
+            node = Find(node.Nodes, part)
+            Assert.NotNull(node)
+        Next
+        Assert.True(node.IsExpanded)
+        Assert.Equal("b", node.Nodes(0).Text)
+        f.Close()
+    End Sub
+End Class
+
+''' Tests of the thumbnail strip 004 ImageList on a shown form, with its four callbacks assigned.
+Public Class ImageListTests
+    ReadOnly clicked As New List(Of String), inits As New List(Of String), ups As New List(Of String)
+    Dim deletes As Integer
+    Dim f As Form, il As ImageList.ImageList, dir As String
+
+    ''' Cell k is 100 wide from x = 8(k+1)+100k; y 3..128.
+    Private Shared Function CellX(k As Integer) As Integer
+        Return 8 * (k + 1) + 100 * k + 50
+    End Function
+
+    ''' A strip 760 wide over a new folder holding the given pictures, loaded.
+    Private Sub Strip(ParamArray names() As String)
+        dir = Helpers.NewFolder()
+        For Each n In names
+            ImageVSformTests.Solid(40, 30, Color.Red).Save(Path.Combine(dir, n))
+        Next
+        f = New Form With {.ClientSize = New Size(760, 160)}
+        il = New ImageList.ImageList With {.Dock = DockStyle.Fill}
+        f.Controls.Add(il)
+        f.Show()
+        il.ClickEvent = Sub(s, e) clicked.Add(CStr(s))
+        il.InitEvent = Sub(s, e) inits.Add(CStr(s))
+        il.DeleteEvent = Sub(s, e) deletes += 1
+        il.ClickUpEvent = Sub(s, e) ups.Add(CStr(s))
+        ImageVSformTests.Pump(300)                             ' the window is up and painted
+        il.LoadImagePath(dir)
+        ImageVSformTests.Pump(5000, Function() inits.Count > 0)
+        ImageVSformTests.Pump(100)
+    End Sub
+
+    Private Sub Click(k As Integer, Optional b As MouseButtons = MouseButtons.Left)
+        ImageVSformTests.Mouse(il, "MouseDown", CellX(k), 40, b)
+        ImageVSformTests.Mouse(il, "MouseUp", CellX(k), 40, b)
+    End Sub
+
+    Private Function Names() As List(Of String)
+        Return New DirectoryInfo(dir).GetFiles().Select(Function(x) x.Name).ToList()
+    End Function
+
+    Private Function Menu(i As Integer) As ToolStripItem
+        Return il.ContextMenuStrip.Items(i)
+    End Function
+
+    <Fact>
+    Public Sub LoadsAFolderAndAClickReportsThePicture()
+        Strip("a.jpg", "b.jpg", "c.jpg")
+        Dim order = Names()
+        Assert.Equal({order(0)}, inits)                        ' the first one is current
+        Click(2)                                               ' cells are placed without any other repaint
+        Assert.Equal({order(2)}, clicked)
+        Assert.Equal({dir & "\" & order(2)}, il.HaveSeletPath)
+        Assert.Equal("yes", ups.Last())
+        f.Close()
+    End Sub
+
+    ''' Only names ending in jpg, bmp or png (any case) are pictures.
+    <Fact>
+    Public Sub LoadsOnlyJpgBmpAndPngNames()
+        Strip("a.jpg", "b.PNG", "c.bmp", "d.jpeg", "e.gif")
+        File.WriteAllText(Path.Combine(dir, "f.txt"), "x")
+        il.LoadImagePath(dir)
+        ImageVSformTests.Pump(300)
+        For k = 0 To 4
+            Click(k)
+        Next
+        Assert.Equal({"a.jpg", "b.PNG", "c.bmp"}, clicked.Distinct().OrderBy(Function(n) n))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CtrlClickAddsToTheSelection()
+        Strip("a.jpg", "b.jpg", "c.jpg")
+        Dim order = Names()
+        Click(0)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(il, New Object() {New KeyEventArgs(Keys.ControlKey)})
+        Click(2)
+        Assert.Equal({dir & "\" & order(0), dir & "\" & order(2)}, il.HaveSeletPath)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DragOverTheStripSelectsTheCellsItCrosses()
+        Strip("a.jpg", "b.jpg", "c.jpg", "d.jpg")
+        Dim order = Names()
+        ImageVSformTests.Mouse(il, "MouseDown", 520, 60)       ' right of the last cell
+        ImageVSformTests.Mouse(il, "MouseMove", 150, 60)       ' back over cells 1..3
+        ImageVSformTests.Mouse(il, "MouseUp", 150, 60)
+        Assert.Equal({1, 2, 3}.Select(Function(k) dir & "\" & order(k)), il.HaveSeletPath)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ScrollMovesTheStripByWholeCells()
+        Strip("a.jpg", "b.jpg", "c.jpg", "d.jpg", "e.jpg", "f.jpg", "g.jpg", "h.jpg", "i.jpg", "j.jpg")
+        Dim order = Names()
+        Dim bar = il.Controls.OfType(Of HScrollBar)().Single()
+        bar.Value = 6                                          ' three units a cell
+        GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, New Object() {New ScrollEventArgs(ScrollEventType.EndScroll, 6)})
+        Click(0)
+        Assert.Equal({order(2)}, clicked)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheSelectedFilesFromDisk()
+        Strip("a.jpg", "b.jpg", "c.jpg")
+        Dim order = Names()
+        Click(1)
+        DirectCast(Menu(0), ToolStripMenuItem).PerformClick()  ' 删除
+        Assert.Equal({order(0), order(2)}.OrderBy(Function(n) n), Names().OrderBy(Function(n) n))
+        Assert.Equal(1, deletes)
+        Assert.Equal(order(0), inits.Last())
+        Click(1)
+        Assert.Equal(order(2), clicked.Last())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CopyPutsThePathOnTheClipboard()
+        Strip("a.jpg", "b.jpg")
+        Dim order = Names()
+        Click(1)
+        DirectCast(Menu(2), ToolStripMenuItem).PerformClick()  ' 复制
+        Assert.Equal({dir & "\" & order(1)}, DirectCast(Clipboard.GetDataObject().GetData("FileNameW"), String()))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RenameTakesTheTypedNameToTheFile()
+        Strip("a.jpg", "b.jpg")
+        Dim order = Names()
+        Click(1)
+        DirectCast(Menu(3), ToolStripMenuItem).PerformClick()  ' 重命名
+        Dim box = il.Controls.OfType(Of TextBox)().Single()
+        Assert.True(box.Visible AndAlso box.Focused)
+        Assert.Equal(Path.GetFileNameWithoutExtension(order(1)), box.Text)
+        box.Text = "renamed"
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, New Object() {New KeyEventArgs(Keys.Enter)})
+        Assert.Equal({order(0), "renamed.jpg"}.OrderBy(Function(n) n), Names().OrderBy(Function(n) n))
+        Click(1)
+        Assert.Equal("renamed.jpg", clicked.Last())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AddImagePathPutsAPictureFirstAndSelectsIt()
+        Strip("a.jpg", "b.jpg")
+        ImageVSformTests.Solid(30, 40, Color.Blue).Save(Path.Combine(dir, "new.png"))
+        ups.Clear()
+        il.AddImagePath("new.png")
+        Assert.Equal("new.png", inits.Last())
+        Assert.Equal({dir & "\new.png"}, il.HaveSeletPath)
+        Assert.Equal({"yes"}, ups)
+        Click(0)
+        Assert.Equal("new.png", clicked.Last())
+        Click(2)
+        Assert.NotEqual("new.png", clicked.Last())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NextOrLastImageMovesTheSelection()
+        Strip("a.jpg", "b.jpg", "c.jpg", "d.jpg", "e.jpg", "f.jpg", "g.jpg", "h.jpg", "i.jpg", "j.jpg")
+        Dim order = Names()
+        For k = 1 To 7
+            il.NextOrLast_Image(k)                             ' past the last visible cell, the strip shifts
+        Next
+        DirectCast(Menu(3), ToolStripMenuItem).PerformClick()  ' 重命名 acts on the selected picture
+        Assert.Equal(Path.GetFileNameWithoutExtension(order(7)), il.Controls.OfType(Of TextBox)().Single().Text)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteImageDropsEntriesButKeepsTheFiles()
+        Strip("a.jpg", "b.jpg", "c.jpg")
+        Dim order = Names()
+        il.DeleteImage(New List(Of String) From {dir & "\" & order(0), dir & "\" & order(2)})
+        Assert.Equal(3, Names().Count)
+        Assert.Equal(order(1), inits.Last())
+        Assert.Equal(1, deletes)
+        il.DeleteImage2(dir & "\" & order(1))
+        Assert.Equal("no", ups.Last())                         ' nothing left
+        Assert.Equal(3, Names().Count)
+        f.Close()
+    End Sub
+End Class
