@@ -79,11 +79,12 @@ Public Class ImageList
     Private renameSuffix As String
 
     ''' <summary>
-    ''' The ANSI entry point is declared, so strings are marshalled as ANSI.
+    ''' The ANSI entry point is declared, so strings are marshalled as ANSI; passed as plain
+    ''' in-only strings, so vbNullString arrives as a null pointer.
     ''' </summary>
     Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" _
-        (ByVal hWnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, _
-        ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+        (ByVal hWnd As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpOperation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFile As String, _
+        <MarshalAs(UnmanagedType.LPStr)> ByVal lpParameters As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     ''' <summary>
     ''' These are public delegate fields, not events. Each must be assigned before the control
