@@ -476,6 +476,22 @@ Public Class ImageListTests
         f.Close()
     End Sub
 
+    ''' A click on the strip commits the box as Enter does; an unchanged name is no rename.
+    <Fact>
+    Public Sub AClickCommitsTheRenameBox()
+        Strip("a.jpg", "b.jpg")
+        Dim order = Names()
+        Click(0)
+        DirectCast(Menu(3), ToolStripMenuItem).PerformClick()
+        Click(1)
+        Assert.Equal(order, Names())
+        DirectCast(Menu(3), ToolStripMenuItem).PerformClick()
+        il.Controls.OfType(Of TextBox)().Single().Text = "z"
+        Click(0)
+        Assert.Contains("z.jpg", Names())
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub AddImagePathPutsAPictureFirstAndSelectsIt()
         Strip("a.jpg", "b.jpg")

@@ -510,13 +510,13 @@ errorLoad:        '图片失败处理流程
             End If
 
             ' Clicking anywhere while the rename box is open commits the typed name, the same way
-            ' Enter does.
+            ' Enter does; an unchanged name leaves the file as it is.
             If isRename Then                                '取消重命名
                 Dim temp As String = pImageObj(renameIndex).path
                 pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
                 TextBox1.Visible = False
                 isRename = False
-                Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
+                If temp <> pImageObj(renameIndex).path Then Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
             End If
             刷新显示()
         End If
@@ -747,7 +747,7 @@ errorLoad:        '图片失败处理流程
             pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
             TextBox1.Visible = False
             isRename = False
-            Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
+            If temp <> pImageObj(renameIndex).path Then Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
         End If
     End Sub
 
