@@ -52,13 +52,15 @@ Public Class ImageVSformTests
         End While
     End Sub
 
-    ''' Answers the pane's open dialog the way a user does: file name typed, Open pressed.
+    ''' Answers the pane's open dialog the way a user does: file name typed, Open pressed (again
+    ''' while the dialog stays; Cancel after 5 s, so a failure ends the test instead of hanging it).
     Private Shared Sub OpenThroughDialog(p As imageVSform.imageVSform, file As String)
-        Dim t As New Timer With {.Interval = 200}
+        Dim t As New Timer With {.Interval = 200}, tries = 0
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
                                    If f.AcceptButton Is Nothing Then Continue For
-                                   t.Stop()
+                                   tries += 1
+                                   If tries > 25 Then DirectCast(f.CancelButton, Button).PerformClick() : Exit For
                                    For Each c As Control In f.Controls
                                        If TypeOf c Is ComboBox AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = file
                                    Next
@@ -68,6 +70,7 @@ Public Class ImageVSformTests
                            End Sub
         t.Start()
         p.OpenImage()
+        t.Stop()
         t.Dispose()
     End Sub
 
@@ -432,6 +435,18 @@ Public Class ImageListTests
         GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, New Object() {New ScrollEventArgs(ScrollEventType.EndScroll, 6)})
         Click(0)
         Assert.Equal({order(2)}, clicked)
+        f.Close()
+    End Sub
+
+    ''' Double-click and the menu's Open hand the picture to the shell (the shell32 stand-in here).
+    <Fact>
+    Public Sub DoubleClickAndOpenHandThePictureToTheShell()
+        Strip("a.jpg", "b.jpg")
+        Dim order = Names()
+        ImageVSformTests.Mouse(il, "MouseDoubleClick", CellX(1), 40, MouseButtons.Left, 2)
+        Assert.Equal({order(1)}, clicked)
+        DirectCast(Menu(1), ToolStripMenuItem).PerformClick()  ' 打开
+        DirectCast(Menu(5), ToolStripMenuItem).PerformClick()  ' 属性
         f.Close()
     End Sub
 
