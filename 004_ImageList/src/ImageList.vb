@@ -79,11 +79,12 @@ Public Class ImageList
     Private renameSuffix As String
 
     ''' <summary>
-    ''' The ANSI entry point is declared, so strings are marshalled as ANSI.
+    ''' The ANSI entry point is declared, so strings are marshalled as ANSI; passed as plain
+    ''' in-only strings, so vbNullString arrives as a null pointer.
     ''' </summary>
     Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" _
-        (ByVal hWnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, _
-        ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+        (ByVal hWnd As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpOperation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFile As String, _
+        <MarshalAs(UnmanagedType.LPStr)> ByVal lpParameters As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     ''' <summary>
     ''' These are public delegate fields, not events. Each must be assigned before the control
@@ -297,7 +298,7 @@ Public Class ImageList
 errorLoad:        '图片失败处理流程
         isLoadOver = True
         isLoad = True
-        Me.BeginInvoke(New EventHandler(AddressOf 委托刷新), Nothing)
+        Me.BeginInvoke(New EventHandler(AddressOf 委托刷新))
     End Sub
 
     Private Sub 委托刷新(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -464,7 +465,7 @@ errorLoad:        '图片失败处理流程
     Private Sub ImageList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         If isLoad Then
             Dim i As Integer, flg As Boolean
-            If isCtrlDown Then
+            If isCtrlDown Or (Control.ModifierKeys And Keys.Control) = Keys.Control Then
                 If e.Button = MouseButtons.Left Then
                     For i = StartIndex To endcount
                         If (e.X > pImageObj(i).mLeft And e.X < pImageObj(i).mRight And e.Y > 3 And e.Y < 128) Then
@@ -509,13 +510,13 @@ errorLoad:        '图片失败处理流程
             End If
 
             ' Clicking anywhere while the rename box is open commits the typed name, the same way
-            ' Enter does.
+            ' Enter does; an unchanged name leaves the file as it is.
             If isRename Then                                '取消重命名
                 Dim temp As String = pImageObj(renameIndex).path
                 pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
                 TextBox1.Visible = False
                 isRename = False
-                Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
+                If temp <> pImageObj(renameIndex).path Then Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
             End If
             刷新显示()
         End If
@@ -595,7 +596,8 @@ errorLoad:        '图片失败处理流程
     End Sub
 
     Private Sub ImageList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        ' Ctrl is tracked only while this control has keyboard focus.
+        ' Ctrl is tracked here only while this control has keyboard focus; MouseDown also reads the
+        ' modifier keys, so a Ctrl-click counts wherever the focus is.
         If e.KeyCode = Keys.ControlKey Then
             isCtrlDown = True
         End If
@@ -726,6 +728,7 @@ errorLoad:        '图片失败处理流程
                 TextBox1.Width = pstrwidth + 2
                 TextBox1.Height = pstrHeight + 2
                 TextBox1.Visible = True
+                TextBox1.Focus()
                 ' The box shows the name up to the last dot. The last four characters are kept as
                 ' the suffix and appended again on commit.
                 TextBox1.Text = pImageObj(i).path.Substring(0, pImageObj(i).path.LastIndexOf("."))
@@ -744,7 +747,7 @@ errorLoad:        '图片失败处理流程
             pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
             TextBox1.Visible = False
             isRename = False
-            Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
+            If temp <> pImageObj(renameIndex).path Then Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
         End If
     End Sub
 
