@@ -372,4 +372,17 @@ Public Class LormeDorTests
         Assert.True(Pump(Function() Process.GetProcessesByName("NimoScreen").Length = 0))
         Finish(f)
     End Sub
+
+    <Fact>
+    Public Sub CompareStartsZenvoRaFromTheProgramFolderAndCloses()
+        Dim before = Process.GetProcessesByName("ZenvoRa").Select(Function(p) p.Id).ToList()
+        Dim f = Start()
+        Click(f, "PictureBox图像比较")
+        Dim started As Process() = {}
+        Assert.True(Pump(Function()
+                             started = Process.GetProcessesByName("ZenvoRa").Where(Function(p) Not before.Contains(p.Id)).ToArray()
+                             Return f.IsDisposed AndAlso started.Length = 1
+                         End Function))
+        started(0).Kill()
+    End Sub
 End Class

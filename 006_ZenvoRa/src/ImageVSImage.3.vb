@@ -98,8 +98,9 @@ Partial Public Class ImageVSImage
 
                 ImgForm(i).左旋转()
             Next
+            ' The video turns the same way as the panes, as it does unlinked.
             If isOpenMainCam Then
-                RoatL()
+                RoatR()
             End If
 
         Else
@@ -122,7 +123,7 @@ Partial Public Class ImageVSImage
                 ImgForm(i).右旋转()
             Next
             If isOpenMainCam Then
-                RoatR()
+                RoatL()
             End If
 
         Else
@@ -230,14 +231,14 @@ Partial Public Class ImageVSImage
             PanelCam.Width = ImgForm(formId).Width - 4
             PanelCam.Height = ImgForm(formId).Height - 4
 
-            ' The camera is opened and VideoFormID is set only when the panel is first shown.
-            ' Later clicks only move and resize the panel onto the selected pane and rebuild the
+            ' The camera is opened only when the panel is first shown. Later clicks move and
+            ' resize the panel onto the selected pane, which then holds the video, and rebuild the
             ' buffers.
             If Not PanelCam.Visible Then
                 委托打开()
                 PanelCam.Visible = True
-                VideoFormID = formId
             End If
+            VideoFormID = formId
 
 
             ' These three buffers always match the camera panel's size, so they are rebuilt on
@@ -248,8 +249,8 @@ Partial Public Class ImageVSImage
             glitterBmp = New Bitmap(PanelCam.Width, PanelCam.Height, Drawing.Imaging.PixelFormat.Format32bppPArgb)
 
             ' The selected pane gets a blank bitmap of its own size once the camera panel covers
-            ' it.
-            Dim tmpFormBmp As New Bitmap(ImgForm(formId).Width, ImgForm(formId).Height, Drawing.Imaging.PixelFormat.Format32bppPArgb)
+            ' it (32-bit ARGB: libgdiplus cannot rotate a premultiplied bitmap once drawn).
+            Dim tmpFormBmp As New Bitmap(ImgForm(formId).Width, ImgForm(formId).Height)
             ImgForm(formId).SetBmp(tmpFormBmp)
         Else
             MsgBox("没有检测到设备")
@@ -352,6 +353,19 @@ Partial Public Class ImageVSImage
             Return tmpObj
         End If
         Return tmpObj
+    End Function
+    ''' <summary>
+    ''' Returns the selected tool's 形状 and copies its 线宽, 颜色 and 透明度 (a percentage) into the
+    ''' form's fields; with no tool selected it returns 0 and leaves them.
+    ''' </summary>
+    Private Function CheckShape() As Byte
+        Dim mObject As pObject = Get_Object()
+        If mObject.chageBackColor Then
+            线宽 = mObject.线宽
+            颜色 = mObject.颜色
+            透明度 = mObject.透明度
+        End If
+        Return mObject.形状
     End Function
     ''' <summary>
     ''' This builds a cursor from the tool's width and colour, but only while painting is on;
