@@ -373,16 +373,25 @@ Public Class LormeDorTests
         Finish(f)
     End Sub
 
+
+    ''' Processes running ZenvoRa.exe (under Mono their name is the runtime's, so the command line tells).
+    Private Shared Function ZenvoRaIds() As List(Of Integer)
+        Return Process.GetProcesses().Select(Function(p) p.Id).Where(Function(id) File.Exists("/proc/" & id & "/cmdline") AndAlso File.ReadAllText("/proc/" & id & "/cmdline").Contains("ZenvoRa.exe")).ToList()
+    End Function
+
     <Fact>
     Public Sub CompareStartsZenvoRaFromTheProgramFolderAndCloses()
-        Dim before = Process.GetProcessesByName("ZenvoRa").Select(Function(p) p.Id).ToList()
+        Dim before = ZenvoRaIds()
         Dim f = Start()
         Click(f, "PictureBox图像比较")
-        Dim started As Process() = {}
+        Dim started As New List(Of Integer)
         Assert.True(Pump(Function()
-                             started = Process.GetProcessesByName("ZenvoRa").Where(Function(p) Not before.Contains(p.Id)).ToArray()
-                             Return f.IsDisposed AndAlso started.Length = 1
+                             started = ZenvoRaIds().Except(before).ToList()
+                             Return f.IsDisposed AndAlso started.Count = 1
                          End Function))
-        started(0).Kill()
+        Threading.Thread.Sleep(1000)
+        Dim zenvora = Process.GetProcessById(started(0))
+        Assert.False(zenvora.HasExited)
+        zenvora.Kill()
     End Sub
 End Class

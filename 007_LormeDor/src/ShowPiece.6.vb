@@ -79,7 +79,7 @@ Partial Public Class ShowPiece
         Dim ss As String
         ' This expects the executable beside this program. If it is missing, Process.Start throws
         ' and the form stays open.
-        ss = My.Application.Info.DirectoryPath & "\" & "ZenvoRa.exe"
+        ss = IO.Path.Combine(My.Application.Info.DirectoryPath, "ZenvoRa.exe")
         System.Diagnostics.Process.Start(ss)
         HideAllPanel()
         Me.Close()
