@@ -1,10 +1,7 @@
-Imports System.Reflection
-Imports Microsoft.Win32
-
 ''' Tests of 006 ZenvoRa: the form ImageVSImage driven as the program drives it, with panes of 001
 ''' and the camera stand-in (stubs/) delivering frames.
 Public Class ZenvoRaTests
-    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Const Flags As Reflection.BindingFlags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
     ''' A field or property of the form (controls are WithEvents properties), or of a pane.
     Private Shared Function G(o As Object, name As String) As Object
@@ -362,7 +359,7 @@ Public Class ZenvoRaTests
     <Fact>
     Public Sub Z8_SavesTheSelectedPaneAsJpgInTheSaveFolder()
         Dim dir = Helpers.NewFolder()
-        Dim key = Registry.CurrentUser.CreateSubKey("ljbpathconfig")
+        Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("ljbpathconfig")
         Dim before = key.GetValue("savepath")
         key.SetValue("savepath", dir)
         Dim f = Start()
