@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' Tests of 002 Board, the screen whiteboard: the form as the program shows it, driven through its
 ''' buttons, the mouse on its canvas Panel2 and its timer; results read from its layers, the
 ''' registry and the saved file. Each test points HKCU\ljbpathconfig\savepath at a new folder.

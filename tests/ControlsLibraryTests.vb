@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' Tests of the Controls library (mColor, LineWidth, LineType, vTrackBar, hTrackBar, ImageText),
 ''' placed on a shown form and driven the way 002, 006 and 007 drive them.
 Public Class ControlsLibraryTests

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' Tests of the picture pane 001 imageVSform, driven as a host form drives it: shown on a form,
 ''' its public methods called, mouse input raised on the control itself.
 Public Class ImageVSformTests

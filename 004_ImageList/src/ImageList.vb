@@ -465,7 +465,7 @@ errorLoad:        '图片失败处理流程
     Private Sub ImageList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         If isLoad Then
             Dim i As Integer, flg As Boolean
-            If isCtrlDown Or (Control.ModifierKeys And Keys.Control) = Keys.Control Then
+            If isCtrlDown Then
                 If e.Button = MouseButtons.Left Then
                     For i = StartIndex To endcount
                         If (e.X > pImageObj(i).mLeft And e.X < pImageObj(i).mRight And e.Y > 3 And e.Y < 128) Then
@@ -596,8 +596,7 @@ errorLoad:        '图片失败处理流程
     End Sub
 
     Private Sub ImageList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        ' Ctrl is tracked here only while this control has keyboard focus; MouseDown also reads the
-        ' modifier keys, so a Ctrl-click counts wherever the focus is.
+        ' Ctrl is tracked only while this control has keyboard focus.
         If e.KeyCode = Keys.ControlKey Then
             isCtrlDown = True
         End If
