@@ -1,5 +1,3 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' Native calls of the cameras (KHCAPDLL.dll, hgbcap2.dll), the image and deskew routines
 ''' (ToBlankWhite.dll), the PDF writer (pdfmake.dll) and the shell, as Scan calls them.
