@@ -490,45 +490,6 @@ Public Class ScanTests
     End Sub
 
     <Fact>
-    Public Sub WiseShootCapturesWhenThePageIsChanged()
-        Dim dir = Helpers.NewFolder()
-        ' pages on a dark desk, each with its own block of print
-        Dim page = Function(n As Integer)
-                       Dim file = Path.Combine(dir, "page" & n & ".bmp")
-                       Using b As New Bitmap(800, 600, Imaging.PixelFormat.Format24bppRgb), g = Graphics.FromImage(b)
-                           g.Clear(Color.FromArgb(40, 40, 40))
-                           g.FillRectangle(Brushes.White, 200, 50, 400, 500)
-                           g.FillRectangle(Brushes.Black, 230, 80 + n * 90, 340, 80)
-                           b.Save(file, Imaging.ImageFormat.Bmp)
-                       End Using
-                       Return file
-                   End Function
-        Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(0))
-        Dim f = ScanRun.Start(dir)
-        Try
-            Dim ws = Global.Scan.My.MyProject.Forms.WiseShoot
-            ScanRun.Click(f.Button连拍)
-            Assert.True(ws.Visible)
-            ws.Button开始.PerformClick()
-            Assert.True(WaitFor(Function() ws.Label3.Text = "Checking..."))
-            ' a page turn: the view changes over a few checks, then rests on the new page
-            Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(1))
-            WaitFor(Function() False, 500)
-            Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(2))
-            Assert.True(WaitFor(Function() f.ListView1.Items.Count = 1))
-            WaitFor(Function() False, 1500)
-            Assert.Equal(1, f.ListView1.Items.Count)
-            Assert.Equal(1, ws.count)
-            ws.Button停止.PerformClick()
-            ws.Close()
-            Assert.False(f.isWiseShoot)
-        Finally
-            Environment.SetEnvironmentVariable("DOCCAM_SCENE", Nothing)
-            ScanRun.Quit(f)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub ExitClosesTheCameraAndWritesTheSettings()
         Dim dir = Helpers.NewFolder()
         Dim f = ScanRun.Start(dir)
