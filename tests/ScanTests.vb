@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports Microsoft.Win32
-
 ''' Runs the Scan program's main form as the program does (the My.Forms default instance that the
 ''' other forms reach as Scan), with the stand-in document camera delivering frames.
 Friend Module ScanRun
