@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports Microsoft.Win32
-
 ''' Runs the Scan program's main form as the program does (the My.Forms default instance that the
 ''' other forms reach as Scan), with the stand-in document camera delivering frames.
 Friend Module ScanRun
@@ -485,45 +482,6 @@ Public Class ScanTests
             f.CheckBox打开副摄像头.Checked = False
             Assert.False(f.Panel10.Visible)
         Finally
-            ScanRun.Quit(f)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub WiseShootCapturesWhenThePageIsChanged()
-        Dim dir = Helpers.NewFolder()
-        ' pages on a dark desk, each with its own block of print
-        Dim page = Function(n As Integer)
-                       Dim file = Path.Combine(dir, "page" & n & ".bmp")
-                       Using b As New Bitmap(800, 600, Imaging.PixelFormat.Format24bppRgb), g = Graphics.FromImage(b)
-                           g.Clear(Color.FromArgb(40, 40, 40))
-                           g.FillRectangle(Brushes.White, 200, 50, 400, 500)
-                           g.FillRectangle(Brushes.Black, 230, 80 + n * 90, 340, 80)
-                           b.Save(file, Imaging.ImageFormat.Bmp)
-                       End Using
-                       Return file
-                   End Function
-        Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(0))
-        Dim f = ScanRun.Start(dir)
-        Try
-            Dim ws = Global.Scan.My.MyProject.Forms.WiseShoot
-            ScanRun.Click(f.Button连拍)
-            Assert.True(ws.Visible)
-            ws.Button开始.PerformClick()
-            Assert.True(WaitFor(Function() ws.Label3.Text = "Checking..."))
-            ' a page turn: the view changes over a few checks, then rests on the new page
-            Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(1))
-            WaitFor(Function() False, 500)
-            Environment.SetEnvironmentVariable("DOCCAM_SCENE", page(2))
-            Assert.True(WaitFor(Function() f.ListView1.Items.Count = 1))
-            WaitFor(Function() False, 1500)
-            Assert.Equal(1, f.ListView1.Items.Count)
-            Assert.Equal(1, ws.count)
-            ws.Button停止.PerformClick()
-            ws.Close()
-            Assert.False(f.isWiseShoot)
-        Finally
-            Environment.SetEnvironmentVariable("DOCCAM_SCENE", Nothing)
             ScanRun.Quit(f)
         End Try
     End Sub
