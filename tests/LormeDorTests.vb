@@ -358,6 +358,12 @@ Public Class LormeDorTests
         Assert.Equal(SaveDir, Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ljbpathconfig").GetValue("savepath"))
         Dim again = Start(keepSettings:=True)
         Assert.Equal(contrast.value, CInt(Fld(Fld(again, "Config"), "对比度值")))
+        ' The camera keeps its properties: put them back for the tests that follow.
+        Click(again, "PictureBox设置")
+        Ctl(again, "Panel设置").Refresh()
+        Click(again, "PictureBox对比默认")
+        Click(again, "PictureBox曝光默认")
+        Click(again, "ImageText曝光")
         Finish(again)
     End Sub
 

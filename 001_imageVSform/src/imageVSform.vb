@@ -424,7 +424,7 @@ Public Class imageVSform
             Lpen.StartCap = LineCap.Round
             Lpen.LineJoin = LineJoin.Round
             If myshape = 3 Then Lpen.DashStyle = DashStyle.Dash
-            If myshape = 4 Then Lpen.EndCap = LineCap.ArrowAnchor Else Lpen.EndCap = LineCap.Round
+            If myshape = 4 Then Lpen.CustomEndCap = New AdjustableArrowCap(2, 2) Else Lpen.EndCap = LineCap.Round
             If myshape = 1 Or myshape = 8 Then
                 LinePath.Reset()
                 shapeState = 1

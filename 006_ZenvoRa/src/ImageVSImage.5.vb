@@ -495,7 +495,7 @@ Partial Public Class ImageVSImage
                 ' 透明度 is a percentage, as in the panes.
                 Lpen = New Pen(Color.FromArgb(255 * 透明度 / 100, 颜色), 线宽)
                 If mshape = shape.虚线 Then Lpen.DashStyle = Drawing2D.DashStyle.Dash
-                If mshape = shape.箭头 Then Lpen.EndCap = Drawing2D.LineCap.ArrowAnchor
+                If mshape = shape.箭头 Then Lpen.CustomEndCap = New Drawing2D.AdjustableArrowCap(2, 2)
                 If mshape = shape.任意线 Or mshape = shape.荧光笔 Then
                     LinePath.Reset()
                     shapeState = 1

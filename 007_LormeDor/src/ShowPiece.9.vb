@@ -271,7 +271,7 @@ Partial Public Class ShowPiece
             ElseIf (mshape = shape.箭头) And (左键按下) Then
                 shapeState = 0
                 myPen.DashStyle = Drawing2D.DashStyle.Solid
-                myPen.EndCap = Drawing2D.LineCap.ArrowAnchor
+                myPen.CustomEndCap = New Drawing2D.AdjustableArrowCap(2, 2)
                 If bm_缓存 IsNot Nothing Then
                     bm_缓存.Dispose()
                 End If
