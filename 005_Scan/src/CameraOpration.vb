@@ -62,20 +62,4 @@ Module CameraOpration
     Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" _
         (ByVal hWnd As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpOperation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFile As String, _
         <MarshalAs(UnmanagedType.LPStr)> ByVal lpParameters As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
-
-    ''' <summary>
-    ''' Copies a packed BGR24 frame (stride w * 3) into a bitmap of its own, so the picture no
-    ''' longer depends on the buffer.
-    ''' </summary>
-    Function FrameBitmap(ByVal w As Integer, ByVal h As Integer, ByVal ptr As IntPtr) As Bitmap
-        Dim bmp As New Bitmap(w, h, Imaging.PixelFormat.Format24bppRgb)
-        Dim data As Imaging.BitmapData = bmp.LockBits(New Rectangle(0, 0, w, h), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format24bppRgb)
-        Dim row(w * 3 - 1) As Byte
-        For y As Integer = 0 To h - 1
-            Marshal.Copy(ptr + y * w * 3, row, 0, w * 3)
-            Marshal.Copy(row, 0, data.Scan0 + y * data.Stride, w * 3)
-        Next
-        bmp.UnlockBits(data)
-        Return bmp
-    End Function
 End Module

@@ -302,21 +302,6 @@ Partial Public Class ImageVSImage
         End If
     End Sub
 
-    ''' <summary>
-    ''' Copies one frame of w by h BGR24 pixels, rows top-down and unpadded, into a bitmap of its
-    ''' own, so that nothing keeps pointing into the camera buffer.
-    ''' </summary>
-    Private Function FrameBitmap(ByVal w As Integer, ByVal h As Integer, ByVal src As IntPtr) As Bitmap
-        Dim b As New Bitmap(w, h, PixelFormat.Format24bppRgb)
-        Dim d As BitmapData = b.LockBits(New Rectangle(0, 0, w, h), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb)
-        Dim row(w * 3 - 1) As Byte
-        For y As Integer = 0 To h - 1
-            Runtime.InteropServices.Marshal.Copy(src + y * w * 3, row, 0, w * 3)
-            Runtime.InteropServices.Marshal.Copy(row, 0, d.Scan0 + y * d.Stride, w * 3)
-        Next
-        b.UnlockBits(d)
-        Return b
-    End Function
     Private Sub 主头处理(ByVal imgptr As System.IntPtr, ByVal size As Integer, ByVal callnum As Integer)
 
         goflag = False

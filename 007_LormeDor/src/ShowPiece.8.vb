@@ -433,25 +433,6 @@ Partial Public Class ShowPiece
         Return streamhander
     End Function
 
-    ''' <summary>
-    ''' Copies a w x h BGR24 frame (stride w * 3) at ptr into old when it has that size, else into
-    ''' a new bitmap, so the picture is held by the runtime and not read in place from the buffer.
-    ''' </summary>
-    Private Function 帧位图(ByVal old As Bitmap, ByVal w As Integer, ByVal h As Integer, ByVal ptr As IntPtr) As Bitmap
-        If old Is Nothing OrElse old.Width <> w OrElse old.Height <> h Then
-            If old IsNot Nothing Then old.Dispose()
-            old = New Bitmap(w, h, Imaging.PixelFormat.Format24bppRgb)
-        End If
-        Dim data As Imaging.BitmapData = old.LockBits(New Rectangle(0, 0, w, h), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format24bppRgb)
-        Dim row(w * 3 - 1) As Byte
-        For y As Integer = 0 To h - 1
-            Runtime.InteropServices.Marshal.Copy(IntPtr.Add(ptr, y * w * 3), row, 0, w * 3)
-            Runtime.InteropServices.Marshal.Copy(row, 0, IntPtr.Add(data.Scan0, y * data.Stride), w * 3)
-        Next
-        old.UnlockBits(data)
-        Return old
-    End Function
-
     '主头处理****************************************
     Private Sub 主头处理(ByVal imgptr As IntPtr, ByVal size As Integer, ByVal callnum As Integer)
         ' goflag is False only while a frame is being handled. Every exit, including the early
@@ -623,9 +604,9 @@ Partial Public Class ShowPiece
                 If (xxptr <> IntPtr.Zero) Then
                     If shapeState = 0 Then gr_All.Clear(Color.FromArgb(50, 50, 50))
                     If RoateCount = 0 Or RoateCount = 2 Then
-                        If shapeState = 0 Then bm = 帧位图(bm, ImgWidth, ImgHeight, xxptr)
+                        If shapeState = 0 Then bm = FrameBitmap(ImgWidth, ImgHeight, xxptr, bm)
                     ElseIf (RoateCount = 1 Or RoateCount = 3) Then
-                        If shapeState = 0 Then bm = 帧位图(bm, ImgHeight, ImgWidth, xxptr)
+                        If shapeState = 0 Then bm = FrameBitmap(ImgHeight, ImgWidth, xxptr, bm)
                     End If
 
                     ' This is a one-shot request. The copy is handed to a new thread so this

@@ -448,9 +448,9 @@ Partial Public Class ShowPiece
             If (RoateCount2 = 0) Or (RoateCount2 = 2) Then
                 ' S_bm takes a copy of the frame buffer. Odd RoateCount2 values swap width and
                 ' height.
-                S_bm = 帧位图(S_bm, mySecCam.width, mySecCam.height, ptr2)
+                S_bm = FrameBitmap(mySecCam.width, mySecCam.height, ptr2, S_bm)
             ElseIf (RoateCount2 = 1) Or (RoateCount2 = 3) Then
-                S_bm = 帧位图(S_bm, mySecCam.height, mySecCam.width, ptr2)
+                S_bm = FrameBitmap(mySecCam.height, mySecCam.width, ptr2, S_bm)
             End If
         End If
         '5. 将图片画在窗体上, 不能用Invalidate(),只能用此画法,前面判定
