@@ -60,7 +60,7 @@ Partial Public Class ImageVSImage
                 If ps.ProcessName = "ZenvoRa" AndAlso ps.Id <> Process.GetCurrentProcess().Id Then
                     ps.Kill()
                 End If
-            Catch ex As Exception
+            Catch ex As InvalidOperationException
             End Try
         Next i
 
@@ -103,7 +103,7 @@ Partial Public Class ImageVSImage
                 If ps.ProcessName = "SyvolioScan_Window_2010" Then
                     ps.CloseMainWindow()
                 End If
-            Catch ex As Exception
+            Catch ex As InvalidOperationException
             End Try
         Next i
 
