@@ -43,9 +43,9 @@ Public Class ControlsLibraryTests
     Public Sub SliderRaisesMouseMoveWithTheNewValueAndMouseUpBeforeClearingIsScroll()
         Dim v As New mTrack.vTrackBar With {.Size = New Size(42, 127)}
         Dim seen As New List(Of String)
+        Dim f = Host(v) ' handlers after the host shows: the pointer over a new window is no test input
         AddHandler v.MouseMove, Sub(s, e) seen.Add("move " & v.value & " " & v.isScroll)
         AddHandler v.MouseUp, Sub(s, e) seen.Add("up " & v.value & " " & v.isScroll)
-        Dim f = Host(v)
         v.minValue = 0
         v.maxValue = 100
         v.setValue(40)
@@ -63,9 +63,9 @@ Public Class ControlsLibraryTests
     Public Sub HorizontalSliderClampsNegativeRangesAndSetValueRaisesNothing()
         Dim h As New hTrackBar.hTrackBar With {.Size = New Size(210, 42), .BackColor = Color.LightGray}
         Dim raised As Integer = 0
+        Dim f = Host(h)
         AddHandler h.MouseMove, Sub(s, e) raised += 1
         AddHandler h.MouseUp, Sub(s, e) raised += 1
-        Dim f = Host(h)
         h.minValue = -13
         h.maxValue = -1
         h.setValue(150)
