@@ -113,14 +113,20 @@ Public Class BoardTests
     End Sub
 
     <Fact>
-    Public Sub LockShowsTheScreenBeneathTheBoardAndUnlockReturns()
+    Public Sub EachLockShowsTheScreenBeneathTheBoardAndUnlockReturns()
         Dim under As New Form With {.BackColor = Color.Red, .FormBorderStyle = FormBorderStyle.None,
                                     .StartPosition = FormStartPosition.Manual, .Bounds = New Rectangle(600, 300, 200, 150)}
         under.Show()
         f.Hide()
         f.Show()
         Settle()
-        Click("PictureBox锁屏")
+        ' Several locks in a row, each with another picture behind the board.
+        For Each c In {Color.Blue, Color.Lime, Color.Yellow, Color.Magenta, Color.Cyan, Color.Red}
+            under.BackColor = c
+            Click("PictureBox锁屏")
+            Assert.Equal(c.ToArgb(), Layer("BackBmp", 700, 375).ToArgb())
+            If c <> Color.Red Then Click("PictureBox锁屏")
+        Next
         under.Close()
         Assert.True(CType(Member("Timer1"), Timer).Enabled)
         Assert.Equal(Color.Red.ToArgb(), Layer("BackBmp", 700, 375).ToArgb())

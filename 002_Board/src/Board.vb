@@ -476,10 +476,20 @@ Public Class Board
             BackBmp = New Bitmap(ArcMouse.X, ArcMouse.Y)
             ' The board is hidden while the screen is captured, so the picture holds what lies
             ' beneath it also where the window is not see-through (Mono ignores TransparencyKey).
-            Me.Hide() : Application.DoEvents() : System.Threading.Thread.Sleep(100) : Application.DoEvents()
-            Using grp = Graphics.FromImage(BackBmp)
+            ' Hiding takes its time on a busy machine: the screen is captured until it no longer
+            ' shows the board (at most two seconds).
+            Dim boardShot = New Bitmap(ArcMouse.X, ArcMouse.Y), waited = Stopwatch.StartNew()
+            Using grp = Graphics.FromImage(boardShot)
                 grp.CopyFromScreen(startPoint, startPoint, ArcMouse)
             End Using
+            Me.Hide()
+            Do
+                Application.DoEvents() : System.Threading.Thread.Sleep(20) : Application.DoEvents()
+                Using grp = Graphics.FromImage(BackBmp)
+                    grp.CopyFromScreen(startPoint, startPoint, ArcMouse)
+                End Using
+            Loop While SameScreen(BackBmp, boardShot) AndAlso waited.ElapsedMilliseconds < 2000
+            boardShot.Dispose()
             Me.Show()
             Panel2.CreateGraphics.DrawImage(BackBmp, 0, 0)
             Timer1.Enabled = True
@@ -1162,6 +1172,22 @@ Public Class Board
                 MColor8.isSelect = True
         End Select
     End Sub
+
+    ''' <summary>
+    ''' True when two screen captures show the same picture.
+    ''' </summary>
+    Private Shared Function SameScreen(ByVal a As Bitmap, ByVal b As Bitmap) As Boolean
+        Return ScreenPixels(a).SequenceEqual(ScreenPixels(b))
+    End Function
+
+    Private Shared Function ScreenPixels(ByVal bmp As Bitmap) As Integer()
+        Dim data = bmp.LockBits(New Rectangle(Point.Empty, bmp.Size), Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format32bppArgb)
+        Dim pixels(bmp.Width * bmp.Height - 1) As Integer
+        Runtime.InteropServices.Marshal.Copy(data.Scan0, pixels, 0, pixels.Length)
+        bmp.UnlockBits(data)
+        Return pixels
+    End Function
+
     ''' <summary>
     ''' Reverse of AssignObjColor, used to highlight the current swatch. Color equality also
     ''' compares whether a colour is named, so only values taken from the Color properties listed
