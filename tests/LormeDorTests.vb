@@ -185,6 +185,44 @@ Public Class LormeDorTests
     End Sub
 
     <Fact>
+    Public Sub SaveWhileFrozenKeepsTheFrozenPictureWithItsDrawing()
+        Dim f = Start()
+        ' An error box from the frame handler is counted and closed, so it cannot hold the test.
+        Dim boxes = 0
+        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler closer.Tick, Sub()
+                                    For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                        boxes += 1
+                                        box.Close()
+                                    Next
+                                End Sub
+        Click(f, "PictureBox实际像素")
+        Click(f, "PictureBox设置")
+        Ctl(f, "Panel设置").Refresh()
+        Click(f, "ImageText冻结视频")
+        Assert.True(Pump(Function() CBool(Fld(f, "isLockVideo"))))
+        Click(f, "PictureBox画笔1")
+        Drag(f, New Point(100, 100), New Point(400, 100))
+        Pump(Function() False, 300)
+        Dim screen = Function(x As Integer, y As Integer) CType(Fld(f, "bm_All"), Bitmap).GetPixel(x, y)
+        Dim picture = screen(250, 300)
+        For n = 1 To 2
+            Click(f, "PictureBox保存")
+            Assert.True(Pump(Function() Pictures().Length = n))
+            ' the file name has one-second resolution
+            Pump(Function() False, 1100)
+            Assert.Equal(picture, screen(250, 300))
+            Assert.True(screen(250, 100).R < 60)
+        Next
+        Click(f, "ImageText冻结视频")
+        Assert.False(CBool(Fld(f, "isLockVideo")))
+        Pump(Function() False, 500)
+        closer.Dispose()
+        Assert.Equal(0, boxes)
+        Finish(f)
+    End Sub
+
+    <Fact>
     Public Sub DrawingToolsDrawEraseAndDelete()
         Dim f = Start()
         Assert.Equal(0, Inked(f))
@@ -236,10 +274,15 @@ Public Class LormeDorTests
         Assert.Equal(Color.Red.ToArgb(), CType(Fld(Fld(f, "画笔对象1"), "颜色"), Color).ToArgb())
         Click(f, "PictureBox透明度")
         Dim bar = CType(Ctl(f, "VTrackBar1"), mTrack.vTrackBar)
-        Raise(bar, "OnMouseDown", Mouse(5, bar.Height \ 3))
-        Raise(bar, "OnMouseUp", Mouse(5, bar.Height \ 3))
-        Assert.NotEqual(100, bar.value)
-        Assert.Equal(bar.value, CInt(Fld(Fld(f, "画笔对象1"), "透明度")))
+        ' The value released is the one the very next stroke's pen takes, also back at 100 %.
+        For Each y In {bar.Height \ 3, 0}
+            Raise(bar, "OnMouseDown", Mouse(5, y))
+            Raise(bar, "OnMouseMove", Mouse(5, y))
+            Raise(bar, "OnMouseUp", Mouse(5, y))
+            Assert.Equal(bar.value, CInt(Fld(Fld(f, "画笔对象1"), "透明度")))
+            Assert.InRange(CInt(CType(Fld(f, "myPen"), Pen).Color.A), 255 * bar.value \ 100 - 1, 255 * bar.value \ 100 + 1)
+        Next
+        Assert.Equal(100, bar.value)
         Finish(f)
     End Sub
 

@@ -678,14 +678,15 @@ Partial Public Class ShowPiece
     End Sub
 
     ''' <summary>
-    ''' The tool's transparency is committed only on release. MouseMove changes only the preview
-    ''' swatch and label.
+    ''' The tool's transparency is committed, and the pen rebuilt with it, only on release.
+    ''' MouseMove changes only the preview swatch and label.
     ''' </summary>
     Private Sub VTrackBar1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles VTrackBar1.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If VTrackBar1.isScroll Then
                 VTrackBar1.isScroll = False
                 AssignObjTransp(VTrackBar1.value)
+                getShapeAndPen()
             End If
         End If
     End Sub
@@ -765,8 +766,9 @@ Partial Public Class ShowPiece
         ' TipSavePath exposes the full path of the last saved file.
         TipSavePath = SavePath & "\" & imgName
         GetBmp.Save((SavePath & "\" & imgName).Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
-        ' GetBmp is unusable after this. A new bitmap must be assigned before the next call.
-        GetBmp.Dispose()
+        ' While the video is frozen GetBmp is the picture the frozen view draws, so it stays.
+        ' Otherwise it is unusable after this, and a new bitmap must be assigned before the next call.
+        If Not isLockVideo Then GetBmp.Dispose()
 
     End Sub
 
