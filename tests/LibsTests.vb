@@ -132,6 +132,27 @@ Public Class ImageVSformTests
     End Sub
 
     <Fact>
+    Public Sub RotatesOpenedJpegBmpAndPngPicturesEachWayWithZoomBetween()
+        Dim dir = Helpers.NewFolder()
+        Dim f As Form = Nothing, p = NewPane(f)
+        For Each kind In {"jpg", "bmp", "png"}
+            Dim b As New Bitmap(400, 300, Imaging.PixelFormat.Format24bppRgb)
+            Using g = Graphics.FromImage(b)
+                g.Clear(Color.Red)
+                g.FillRectangle(Brushes.Blue, 200, 0, 200, 300)
+            End Using
+            Dim file = Path.Combine(dir, "p." & kind)
+            b.Save(file, If(kind = "jpg", Imaging.ImageFormat.Jpeg, If(kind = "bmp", Imaging.ImageFormat.Bmp, Imaging.ImageFormat.Png)))
+            OpenThroughDialog(p, file)
+            p.右旋转() : p.放大() : p.左旋转() : p.缩小() : p.左旋转()      ' a quarter turn left: red at the bottom
+            Assert.InRange(ShownWidth(p, 100), 149, 151)
+            Assert.True(p.显示区域缓冲.GetPixel(150, 150).R > 200, kind)
+            Assert.True(p.显示区域缓冲.GetPixel(150, 50).B > 200, kind)
+        Next
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub ShowsActualSizeAndFitsAgain()
         Dim f As Form = Nothing, p = NewPane(f)
         Dim b = Solid(900, 600, Color.Red)
@@ -218,6 +239,20 @@ Public Class ImageVSformTests
         Assert.Equal(Gray, Px(p, 250, 30))
         p.delete()                                          ' clear
         Assert.Equal(Gray, Px(p, x, y))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DashedLineKeepsItsGaps()
+        Dim f As Form = Nothing, p = NewPane(f)
+        p.EnablePaint(True)
+        p.SetPainting(3, 5, Color.Blue, 100)
+        Mouse(p, "MouseDown", 20, 100)
+        Mouse(p, "MouseMove", 280, 100)
+        Mouse(p, "MouseUp", 280, 100)
+        ' dashes of three widths, gaps of one: about a fifth of the line is background
+        Dim gaps = Enumerable.Range(30, 240).Count(Function(x) Px(p, x, 100) = Gray)
+        Assert.InRange(gaps, 30, 80)
         f.Close()
     End Sub
 

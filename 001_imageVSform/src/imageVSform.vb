@@ -276,7 +276,7 @@ Public Class imageVSform
             ' carried onto another picture.
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             Dim f01 As New FileStream(FolderPath + "\" + imagePath(recPosition), FileMode.Open, FileAccess.Read)
-            mBmpObject.BMP = Image.FromStream(f01, False)
+            mBmpObject.BMP = New Bitmap(Image.FromStream(f01, False))
             适合大小()
             画布刷新()
             f01.Flush()
@@ -297,7 +297,7 @@ Public Class imageVSform
 
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             Dim f01 As New FileStream(FolderPath + "\" + imagePath(recPosition), FileMode.Open, FileAccess.Read)
-            mBmpObject.BMP = Image.FromStream(f01, False)
+            mBmpObject.BMP = New Bitmap(Image.FromStream(f01, False))
             适合大小()
             画布刷新()
             f01.Flush()
@@ -358,7 +358,8 @@ Public Class imageVSform
             Next
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             Dim f01 As New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read)
-            mBmpObject.BMP = Image.FromStream(f01, False)
+            ' The picture is kept as a 32-bit copy: libgdiplus fails to turn 24-bit pictures in place.
+            mBmpObject.BMP = New Bitmap(Image.FromStream(f01, False))
             适合大小()
             f01.Flush()
             f01.Close()
@@ -421,10 +422,11 @@ Public Class imageVSform
         If mIsPaint Then
             If mBmpObject.pBmp Is Nothing Then pBmp_init()
             Lpen = New Pen(Color.FromArgb(255 * 透明度 / 100, 颜色), 线宽)
-            Lpen.StartCap = LineCap.Round
+            ' The dashed pen keeps flat ends: libgdiplus puts the caps on every dash.
+            If myshape <> 3 Then Lpen.StartCap = LineCap.Round
             Lpen.LineJoin = LineJoin.Round
             If myshape = 3 Then Lpen.DashStyle = DashStyle.Dash
-            If myshape = 4 Then Lpen.CustomEndCap = New AdjustableArrowCap(2, 2) Else Lpen.EndCap = LineCap.Round
+            If myshape = 4 Then Lpen.CustomEndCap = New AdjustableArrowCap(2, 2) Else If myshape <> 3 Then Lpen.EndCap = LineCap.Round
             If myshape = 1 Or myshape = 8 Then
                 LinePath.Reset()
                 shapeState = 1
