@@ -116,33 +116,34 @@ Public Class ScanPart2Tests
     End Sub
 
     <Fact>
-    Public Sub WiseShootCapturesOncePerNewPageButNotForSmallChanges()
-        Scene({Page}, {New Rectangle(620, 260, 280, 30), New Rectangle(620, 340, 330, 20)})
+    Public Sub WiseShootCapturesEachPageOnceWhenStillButNotAMovingHandOrASmallMark()
+        Scene({Page}, {New Rectangle(600, 300, 380, 100)})
         Dim f = ScanRun.Start(Helpers.NewFolder())
         Try
             f.Button连拍.PerformClick()
             Dim w = Global.Scan.My.MyProject.Forms.WiseShoot
             Assert.False(f.Button主头拍照.Enabled)
             w.Button开始.PerformClick()
-            ' the first check finds the page different from the empty reference: no shot yet
-            WaitFor(Function() False, 1200)
-            ' a small mark (a tenth of a percent of the picture) is no new page
-            Scene({Page}, {New Rectangle(620, 260, 280, 30), New Rectangle(620, 340, 330, 20), New Rectangle(700, 700, 40, 40)})
-            WaitFor(Function() False, 1500)
-            Assert.Equal(0, w.count)
-            ' each page turn (a hand-over picture, then the next page) gives one shot; once a shot
-            ' has been taken the next one waits for two differing checks, the new page's
-            For Each blocks In {New Rectangle(600, 600, 380, 100), New Rectangle(600, 300, 380, 100)}
-                Dim n = w.count
-                Scene({}, {New Rectangle(400, 300, 800, 600)})
-                WaitFor(Function() False, 600)
-                Scene({Page}, {blocks})
-                Assert.True(WaitFor(Function() w.count = n + 1 AndAlso f.ListView1.Items.Count = n + 1))
+            For i = 1 To 4
+                If i > 1 Then
+                    ' a hand moving over the desk, then the next page laid down
+                    For x = 300 To 1000 Step 100
+                        Scene({}, {New Rectangle(x, 300, 300, 500)})
+                        WaitFor(Function() False, 100)
+                    Next
+                    Scene({Page}, {New Rectangle(600, 150 + i * 150, 380, 100)})
+                End If
+                Assert.True(WaitFor(Function() w.count = i AndAlso f.ListView1.Items.Count = i), "page " & i)
+                ' lying still gives no second capture
                 WaitFor(Function() False, 1000)
-                Assert.Equal(n + 1, w.count)
+                Assert.Equal(i, w.count)
             Next
+            ' a small mark (a tenth of a percent of the picture) is no new page
+            Scene({Page}, {New Rectangle(600, 750, 380, 100), New Rectangle(700, 950, 40, 40)})
+            WaitFor(Function() False, 1500)
+            Assert.Equal(4, w.count)
             Using b = ScanRun.LoadImage(Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(1).Text))
-                Assert.True(b.GetPixel(790, 350).G < 60)
+                Assert.True(b.GetPixel(790, 500).G < 60 AndAlso b.GetPixel(790, 250).G > 150)
             End Using
             w.Button停止.PerformClick()
             w.Button关闭.PerformClick()
@@ -187,36 +188,57 @@ Public Class ScanPart2Tests
     End Function
 
     <Fact>
-    Public Sub CopyAndPrintSelectedReachThePrinterFittedOrStretched()
+    Public Sub CopyAndPrintSelectedReachThePrinterAPageEachAndThePreviewPrintsNothing()
         Dim f = ScanRun.Start(Helpers.NewFolder())
         Try
             Dim jobs = PrintedJobs()
             f.Button打印.PerformClick()
             Assert.True(WaitFor(Function() f.ListView1.Items.Count = 1 AndAlso PrintedJobs() > jobs, 20000), "copy not printed")
-
-            ' print the selected thumbnail, accepting the print dialog
-            jobs = PrintedJobs()
+            ' two pictures told apart by colour, selected against list order
+            ImageVSformTests.Solid(1600, 1200, Color.Red).Save(Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(0).Text), Imaging.ImageFormat.Jpeg)
+            ImageVSformTests.Solid(1600, 1200, Color.Blue).Save(ScanRun.Capture(f), Imaging.ImageFormat.Jpeg)
+            f.ListView1.Items(1).Selected = True
             f.ListView1.Items(0).Selected = True
+
+            ' print the selection, accepting the print dialog; then the preview, closed unprinted
+            jobs = PrintedJobs()
+            Dim pages As New List(Of Boolean)        ' a page each: whether it went to a preview
+            AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages.Add(f.PrintDocument1.PrintController.IsPreview)
+            Dim answer = DialogResult.OK
             Dim accept As New Timer With {.Interval = 300}
             AddHandler accept.Tick, Sub()
                                         For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToArray()
-                                            d.DialogResult = DialogResult.OK
+                                            If answer = DialogResult.OK Then d.AcceptButton.PerformClick() Else d.DialogResult = answer
                                         Next
                                     End Sub
             accept.Start()
             f.ToolStripMenuItem1.PerformClick()
-            accept.Stop()
             Assert.True(WaitFor(Function() PrintedJobs() > jobs, 20000), "selection not printed")
+            Assert.Equal({False, False}, pages)
+            pages.Clear()
+            answer = DialogResult.Cancel
+            accept.Interval = 3000                  ' time for the preview to render
+            f.ToolStripMenuItem2.PerformClick()
+            Assert.True(pages.Count >= 2 AndAlso pages.All(Function(p) p))
+            ' and a print after the preview reaches the printer again
+            jobs = PrintedJobs()
+            answer = DialogResult.OK
+            accept.Interval = 300
+            f.ToolStripMenuItem1.PerformClick()
+            accept.Stop()
+            Assert.True(WaitFor(Function() PrintedJobs() > jobs, 20000), "selection not printed after the preview")
 
-            ' the page: fitted and centred on white, or stretched over the whole paper
+            ' the pages in list order: fitted and centred on white, or stretched over the whole paper
             For Each fit In {True, False}
                 If fit Then f.RadioButton原比例.Checked = True Else f.RadioButton缩放.Checked = True
-                Using page As New Bitmap(827, 1169), g = Graphics.FromImage(page)
-                    g.Clear(Color.White)
-                    f.PrintDocument1_PrintPage(f.PrintDocument1, New Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 827, 1169), New Rectangle(0, 0, 827, 1169), f.PrintDocument1.DefaultPageSettings))
-                    Assert.Equal(fit, page.GetPixel(100, 100).G > 250)
-                    Assert.True(page.GetPixel(50, 584).G < 120)
-                End Using
+                Dim pv As New Printing.PreviewPrintController()
+                f.PrintDocument1.PrintController = pv
+                f.PrintDocument1.Print()
+                Dim shown = pv.GetPreviewPageInfo().Select(Function(p) New Bitmap(p.Image)).ToArray()
+                Assert.Equal(2, shown.Length)
+                Dim w = shown(0).Width, h = shown(0).Height
+                Assert.True(shown(0).GetPixel(w \ 2, h \ 2).R > 200 AndAlso shown(1).GetPixel(w \ 2, h \ 2).B > 200)
+                Assert.Equal(fit, shown(0).GetPixel(w \ 10, h \ 20).G > 250)
             Next
         Finally
             ScanRun.Quit(f)

@@ -53,6 +53,16 @@ Friend Module ScanRun
         Return Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(n).Text)
     End Function
 
+    ''' Runs another program while the message loop goes on; returns what it printed.
+    Function Run(ByVal program As String, ByVal args As String) As String
+        Using p = Process.Start(New ProcessStartInfo(program, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim text = p.StandardOutput.ReadToEndAsync()
+            Assert.True(WaitFor(Function() p.HasExited, 10000), program)
+            WaitFor(Function() False, 200)
+            Return text.Result
+        End Using
+    End Function
+
     ''' Brings the button's tab page, if any, to the front and clicks it.
     Sub Click(ByVal b As Button)
         Dim p As Control = b.Parent
@@ -275,6 +285,9 @@ Public Class ScanTests
             ScanRun.Click(f.Button默认)
             Assert.True(f.CheckBox自动曝光.Checked)
             Assert.True(f.Config.是否自动曝光)
+            ' the default brightness reaches the slider and the kept value, not only the label
+            Assert.NotEqual(60, f.TrackBar亮度.Value)
+            Assert.Equal({f.Label亮度.Text, f.Label亮度.Text}, {CStr(f.TrackBar亮度.Value), CStr(f.Config.亮度值)})
 
             ' the second camera of the stand-in is a listed device too: choosing it reopens at its own modes
             f.ComboBox主摄像头.SelectedIndex = 1
@@ -403,13 +416,20 @@ Public Class ScanTests
             Assert.Equal(2, f.ImageList1.Images.Count)
             Assert.Equal({0, 1}, f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.ImageIndex).ToArray())
 
+            ' rename: the name typed with the pointer moving over the list, ended with Enter
             f.ListView1.Items(0).Selected = True
             f.重命名ToolStripMenuItem.PerformClick()
-            Raise(f.ListView1, "OnAfterLabelEdit", New LabelEditEventArgs(0, "page one"))
+            Dim at = f.ListView1.PointToScreen(New Point(40, 40))
+            Run("xdotool", $"mousemove {at.X} {at.Y} sleep 0.3 mousemove {at.X + 30} {at.Y + 20} sleep 0.3")
+            Run("xdotool", "type --delay 50 ""page one""")
+            Run("xdotool", "key Return")
+            Assert.True(WaitFor(Function() IO.File.Exists(Path.Combine(dir, "page one.jpg")), 5000), String.Join(",", Directory.GetFiles(dir)))
             Assert.Equal("page one.jpg", f.ListView1.Items(0).Text)
-            Assert.True(IO.File.Exists(Path.Combine(dir, "page one.jpg")) AndAlso Not IO.File.Exists(files(1)))
+            Assert.False(IO.File.Exists(files(1)))
+            ' copy: the file list, and the paths as text for another program
             f.复制ToolStripMenuItem.PerformClick()
             Assert.Equal(Path.Combine(dir, "page one.jpg"), Clipboard.GetFileDropList()(0))
+            Assert.Equal(Path.Combine(dir, "page one.jpg"), Run("xclip", "-o -selection clipboard"))
             f.打开ToolStripMenuItem.PerformClick()
             f.属性ToolStripMenuItem.PerformClick()
         Finally

@@ -71,9 +71,10 @@ Partial Public Class Scan
                 mybmp.Dispose()
             End If
         ElseIf ListView1.SelectedItems.Count > 0 Then
-            ' Every selected file is drawn within this single page call with the same page
-            ' geometry. HasMorePages is never set, so the job has one page.
+            ' One selected file a page, in list order, each with the same page geometry:
+            ' printItem counts the pages already printed of this job.
             For Each item As ListViewItem In ListView1.SelectedItems
+                If ListView1.SelectedItems.IndexOf(item) < printItem Then Continue For
                 Dim mybmp As Bitmap = New Bitmap((TextBox文件目录.Text & "\" & item.Text).Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Dim paperwidth, paperheight As Integer      '纸张宽，纸张高
                 Dim printwidth, printheight As Integer      '打印宽，打印高
@@ -116,13 +117,19 @@ Partial Public Class Scan
                     e.Graphics.DrawImage(mybmp, pagerectangle)
                     mybmp.Dispose()
                 End If
+                printItem += 1
+                e.HasMorePages = printItem < ListView1.SelectedItems.Count
+                If Not e.HasMorePages Then printItem = 0
+                Exit For
             Next
         End If
     End Sub
 
     Private Sub ToolStripMenuItem2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem2.Click
+        ' Mono keeps the print controller of an earlier print on the document, and the preview
+        ' would print through it: the document starts without one.
+        PrintDocument1.PrintController = Nothing
         PrintPreviewDialog1.Document = PrintDocument1
-        AddHandler PrintDocument1.PrintPage, AddressOf PrintDocument1_PrintPage
         PrintPreviewDialog1.PrintPreviewControl.Zoom = 1
         PrintPreviewDialog1.WindowState = FormWindowState.Normal
         Dim printclassresult As DialogResult = PrintPreviewDialog1.ShowDialog()
@@ -150,6 +157,8 @@ Partial Public Class Scan
     End Sub
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
         PrintDialog1.Document = PrintDocument1
+        ' After a preview the document holds the preview's controller: it prints through a standard one.
+        PrintDocument1.PrintController = New StandardPrintController()
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
             isCopytoprint = False
             PrintDocument1.Print()
@@ -163,7 +172,8 @@ Partial Public Class Scan
     End Sub
 
     ''' <summary>
-    ''' Puts the files of the selected thumbnails on the clipboard as a file list.
+    ''' Puts the files of the selected thumbnails on the clipboard as a file list, and their paths
+    ''' as text, one a line (Mono's clipboard serves no file list to other programs).
     ''' </summary>
     Private Sub 复制ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 复制ToolStripMenuItem.Click
         Dim paths As New Specialized.StringCollection()
@@ -171,25 +181,32 @@ Partial Public Class Scan
             paths.Add((TextBox文件目录.Text & "\" & item.Text).Replace("\"c, Path.DirectorySeparatorChar))
         Next
         If paths.Count > 0 Then
-            Clipboard.SetFileDropList(paths)
+            Dim data As New DataObject()
+            data.SetFileDropList(paths)
+            data.SetText(String.Join(vbLf, paths.Cast(Of String)()))
+            Clipboard.SetDataObject(data, True)
         End If
     End Sub
 
     Private Sub 重命名ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 重命名ToolStripMenuItem.Click
         If ListView1.SelectedItems.Count > 0 Then
+            isRenaming = True
             ListView1.SelectedItems(0).BeginEdit()
         End If
     End Sub
 
     ''' <summary>
-    ''' The file is renamed with the label; the extension stays as it was.
+    ''' The file is renamed with the label; the extension stays as it was. The line break that
+    ''' Mono's edit box keeps from Enter is no part of the name.
     ''' </summary>
     Private Sub ListView1_AfterLabelEdit(ByVal sender As Object, ByVal e As LabelEditEventArgs) Handles ListView1.AfterLabelEdit
-        If e.Label Is Nothing OrElse e.Label = "" Then
+        isRenaming = False
+        Dim label As String = If(e.Label, "").TrimEnd(ControlChars.Cr, ControlChars.Lf)
+        If label = "" Then
             Exit Sub
         End If
         Dim oldName As String = ListView1.Items(e.Item).Text
-        Dim newName As String = Path.GetFileNameWithoutExtension(e.Label) & Path.GetExtension(oldName)
+        Dim newName As String = Path.GetFileNameWithoutExtension(label) & Path.GetExtension(oldName)
         File.Move(TextBox文件目录.Text & "\" & oldName, TextBox文件目录.Text & "\" & newName)
         e.CancelEdit = True
         ListView1.Items(e.Item).Text = newName
@@ -201,8 +218,12 @@ Partial Public Class Scan
         End If
     End Sub
 
+    ''' <summary>
+    ''' The list takes the focus under the pointer, except while a name is edited: under Mono the
+    ''' edit box does not count as inside the list.
+    ''' </summary>
     Private Sub ListView1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ListView1.MouseMove
-        If Not ListView1.ContainsFocus Then ListView1.Focus()
+        If Not ListView1.ContainsFocus AndAlso Not isRenaming Then ListView1.Focus()
     End Sub
     '命名规则
     Private Sub Button命名规则_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button命名规则.Click
@@ -278,6 +299,8 @@ Partial Public Class Scan
         If isOpenMainCam Then
             CAM_ProSetA(0, 亮度默认值, 2)
             Label亮度.Text = 亮度默认值
+            TrackBar亮度.Value = 亮度默认值
+            Config.亮度值 = 亮度默认值
             If Config.是否自动曝光 = False Then
                 ' Setting Checked raises CheckedChanged, which disables the exposure slider and
                 ' switches to automatic exposure.

@@ -551,8 +551,8 @@ Partial Public Class Scan
                     WiseShoot.Label3.Text = "Checking..."
                     isljb = False
                 Else
-                    ' A shot fires on the second differing check. isljb then blocks further shots
-                    ' until a check reports a match, so one sheet yields one capture.
+                    ' A shot fires on the second unchanged check. isljb then blocks further shots
+                    ' until a check finds the frame changed, so one sheet yields one capture.
                     wisecount += 1
                     If (wisecount > 1) Then
                         If isljb = False Then

@@ -103,6 +103,10 @@ Partial Public Class Scan
     Private isGetSecBmp As Boolean
     Private isPrintScale As Boolean = True
     Private isCopytoprint As Boolean
+    ' Pages of the current print job of selected files already printed.
+    Private printItem As Integer
+    ' A thumbnail's name is being edited (重命名).
+    Private isRenaming As Boolean
 
     '纠偏
     Private 裁边间隔 As Integer

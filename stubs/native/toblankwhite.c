@@ -90,18 +90,19 @@ int biankuang(const unsigned char *buf, int w, int h, int ave, int diff, int *re
 /* Compares cur with the reference frame ref, then keeps cur as the new reference.
    A pixel has changed when its luminance moved by more than xc percent of full scale; the frame
    has changed when more than (100 - rg) tenths of a percent of its pixels did.
-   Returns -1 when the same, else the changed share in tenths of a percent. */
+   Returns -1 when it has changed (or there is no reference), else, the same, the changed share
+   in tenths of a percent. */
 int CompareBuf(const unsigned char *cur, unsigned char *ref, int w, int h, int xc, int rg)
 {
     size_t n = (size_t)w * h, changed = 0;
-    if (!ref) return 0;
+    if (!ref) return -1;
     int thr = xc * 255 / 100;
     for (size_t i = 0; i < n; i++) {
         int d = lum(cur + i * 3) - lum(ref + i * 3);
         if (d > thr || d < -thr) changed++;
     }
     memcpy(ref, cur, n * 3);
-    return changed * 1000 > n * (size_t)(100 - rg) ? (int)(changed * 1000 / n) : -1;
+    return changed * 1000 > n * (size_t)(100 - rg) ? -1 : (int)(changed * 1000 / n);
 }
 
 /* Bilinear resampling of the w*h frame to 3672*2856 (dd = 1: turned, 2856*3672). */
