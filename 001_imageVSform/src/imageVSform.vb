@@ -276,7 +276,7 @@ Public Class imageVSform
             ' carried onto another picture.
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             Dim f01 As New FileStream(FolderPath + "\" + imagePath(recPosition), FileMode.Open, FileAccess.Read)
-            mBmpObject.BMP = New Bitmap(Image.FromStream(f01, False))
+            mBmpObject.BMP = LoadPicture(f01)
             适合大小()
             画布刷新()
             f01.Flush()
@@ -297,13 +297,23 @@ Public Class imageVSform
 
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             Dim f01 As New FileStream(FolderPath + "\" + imagePath(recPosition), FileMode.Open, FileAccess.Read)
-            mBmpObject.BMP = New Bitmap(Image.FromStream(f01, False))
+            mBmpObject.BMP = LoadPicture(f01)
             适合大小()
             画布刷新()
             f01.Flush()
             f01.Close()
         End If
         Return 1
+    End Function
+
+    ''' <summary>
+    ''' The picture in the stream as a 32-bit copy: libgdiplus fails to turn 24-bit pictures in
+    ''' place. The decoded picture is let go at once.
+    ''' </summary>
+    Private Shared Function LoadPicture(ByVal stream As Stream) As Bitmap
+        Using img = Image.FromStream(stream, False)
+            Return New Bitmap(img)
+        End Using
     End Function
 
     Public Sub SetSelectStatus(ByVal mSelect As Boolean)
@@ -358,8 +368,7 @@ Public Class imageVSform
             Next
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             Dim f01 As New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read)
-            ' The picture is kept as a 32-bit copy: libgdiplus fails to turn 24-bit pictures in place.
-            mBmpObject.BMP = New Bitmap(Image.FromStream(f01, False))
+            mBmpObject.BMP = LoadPicture(f01)
             适合大小()
             f01.Flush()
             f01.Close()
