@@ -98,6 +98,35 @@ Public Class ImageVSformTests
     End Sub
 
     <Fact>
+    Public Sub OpensJpegNamesAndKeepsThePictureForAFileThatIsNone()
+        Dim dir = Helpers.NewFolder()
+        Solid(40, 30, Color.Red).Save(Path.Combine(dir, "a.jpeg"), Imaging.ImageFormat.Jpeg)
+        Solid(40, 30, Color.Lime).Save(Path.Combine(dir, "b.png"))
+        File.WriteAllText(Path.Combine(dir, "notes.txt"), "x")
+        Dim order = New DirectoryInfo(dir).GetFiles().Select(Function(x) x.Name).Where(Function(n) n <> "notes.txt").ToList()
+        Dim f As Form = Nothing, p = NewPane(f)
+        OpenThroughDialog(p, Path.Combine(dir, "a.jpeg"))
+        If order(0) = "a.jpeg" Then p.下一张() Else p.上一张()
+        Assert.Equal(Color.Lime.ToArgb(), Px(p, 150, 100))   ' the jpeg is in the folder's list
+        OpenThroughDialog(p, Path.Combine(dir, "notes.txt"))  ' All files: no picture, no exception
+        Assert.Equal(Color.Lime.ToArgb(), Px(p, 150, 100))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub WheelOverThePaneZoomsWhereverItsFormStands()
+        Dim f As Form = Nothing, p = NewPane(f)
+        f.Location = New Point(400, 300) : p.Location = New Point(10, 10)
+        p.SetBmp(Solid(60, 40, Color.Red))
+        Cursor.Position = p.PointToScreen(New Point(150, 100))
+        Pump(200)
+        GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(p, New Object() {New MouseEventArgs(MouseButtons.None, 0, 150, 100, -120)})
+        Assert.Equal(90, ShownWidth(p, 100))
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub ZoomsInAndOutWithinItsLimits()
         Dim f As Form = Nothing, p = NewPane(f)
         p.SetBmp(Solid(60, 40, Color.Red))

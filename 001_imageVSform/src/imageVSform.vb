@@ -124,6 +124,7 @@ Public Class imageVSform
     Public Sub 画布刷新()
         ' Draw order is background, picture, overlay, flash layer, then the selection frame. Each
         ' layer covers the ones before it.
+        If Me.显示区域缓冲 IsNot Nothing Then Me.显示区域缓冲.Dispose()
         Me.显示区域缓冲 = New Bitmap(Me.Width, Me.Height)
         If Me.显示区域缓冲.Equals(Nothing) Then Exit Sub
         Dim G As Graphics = Graphics.FromImage(Me.显示区域缓冲)
@@ -142,7 +143,9 @@ Public Class imageVSform
             G.DrawRectangle(New Pen(Color.Red, 2), New Rectangle(0, 0, Me.Width - 2, Me.Height - 2))
         End If
         ' The result is drawn straight to the screen, so this also serves as the Paint handler.
-        Me.CreateGraphics.DrawImage(Me.显示区域缓冲, 0, 0)
+        Using sg As Graphics = Me.CreateGraphics
+            sg.DrawImage(Me.显示区域缓冲, 0, 0)
+        End Using
         G.Dispose()
     End Sub
 
@@ -346,17 +349,17 @@ Public Class imageVSform
             ' The first pass only counts matches so imagePath can be sized exactly. An empty count
             ' gives ReDim imagePath(-1), which makes an empty array.
             For j As Integer = 0 To farray.Length - 1
-                ' Files are matched on the last three characters of the name, ignoring case.
+                ' Files are matched on the last three characters of the name (four for jpeg), ignoring case.
                 Dim expName As String = Microsoft.VisualBasic.Right(farray(j).Name, 3)
                 expName = expName.ToLower
-                If expName = "jpg" Or expName = "bmp" Or expName = "png" Then num += 1
+                If expName = "jpg" Or expName = "bmp" Or expName = "png" Or farray(j).Name.ToLower.EndsWith(".jpeg") Then num += 1
             Next
             ReDim imagePath(num - 1)
             num = 0
             For j As Integer = 0 To farray.Length - 1
                 Dim expName As String = Microsoft.VisualBasic.Right(farray(j).Name, 3)
                 expName = expName.ToLower
-                If expName = "jpg" Or expName = "bmp" Or expName = "png" Then imagePath(num) = farray(j).Name : num += 1
+                If expName = "jpg" Or expName = "bmp" Or expName = "png" Or farray(j).Name.ToLower.EndsWith(".jpeg") Then imagePath(num) = farray(j).Name : num += 1
             Next
             '打开文件
             For j As Integer = 0 To imagePath.Length - 1
@@ -368,7 +371,13 @@ Public Class imageVSform
             Next
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             Dim f01 As New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read)
-            mBmpObject.BMP = LoadPicture(f01)
+            Try
+                mBmpObject.BMP = LoadPicture(f01)
+            Catch ex As ArgumentException
+                ' Not a picture (All files): the stream is closed and the shown picture stays.
+                f01.Close()
+                Exit Sub
+            End Try
             适合大小()
             f01.Flush()
             f01.Close()
@@ -561,13 +570,13 @@ Public Class imageVSform
         ' zooms out and a negative one zooms in.
         Dim numScrolls1 As Integer = e.Delta * SystemInformation.MouseWheelScrollLines / 150
         If numScrolls1 > 0 Then
-            If Cursor.Position.X > Me.Left And Cursor.Position.X < Me.Left + Me.Width And
-                Cursor.Position.Y > Me.Top And Cursor.Position.Y < Me.Top + Me.Height Then
+            If Me.PointToClient(Cursor.Position).X > 0 And Me.PointToClient(Cursor.Position).X < Me.Width And
+                Me.PointToClient(Cursor.Position).Y > 0 And Me.PointToClient(Cursor.Position).Y < Me.Height Then
                 缩小()
             End If
         Else
-            If Cursor.Position.X > Me.Left And Cursor.Position.X < Me.Left + Me.Width And
-                Cursor.Position.Y > Me.Top And Cursor.Position.Y < Me.Top + Me.Height Then
+            If Me.PointToClient(Cursor.Position).X > 0 And Me.PointToClient(Cursor.Position).X < Me.Width And
+                Me.PointToClient(Cursor.Position).Y > 0 And Me.PointToClient(Cursor.Position).Y < Me.Height Then
                 放大()
             End If
 

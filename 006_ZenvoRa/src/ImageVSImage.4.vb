@@ -883,7 +883,7 @@ Partial Public Class ImageVSImage
         Dim saveBmp As System.Drawing.Bitmap = bm_All
         If Not (PanelCam.Visible And formId = VideoFormID) Then
             ImgForm(formId).SetSelectStatus(False)
-            saveBmp = ImgForm(formId).显示区域缓冲
+            saveBmp = New System.Drawing.Bitmap(ImgForm(formId).显示区域缓冲)
             ImgForm(formId).SetSelectStatus(True)
         End If
         System.IO.Directory.CreateDirectory(SavePath)
