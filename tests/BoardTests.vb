@@ -203,6 +203,36 @@ Public Class BoardTests
     End Sub
 
     <Fact>
+    Public Sub ASeeThroughFreehandStrokeKeepsItsTransparencyOverTicks()
+        Click("PictureBox锁屏", "PictureBox画笔3", "PictureBox透明度")
+        Dim bar = CType(Member("VTrackBar1"), Control)
+        Raise(bar, "MouseDown", Press(20, bar.Height \ 2))
+        Raise(bar, "MouseUp", Press(20, bar.Height \ 2))
+        Dim p2 = Member("Panel2")
+        Raise(p2, "MouseDown", Press(300, 400))
+        Raise(p2, "MouseMove", Press(500, 400))
+        Tick() : Tick()
+        Raise(p2, "MouseMove", Press(700, 400))
+        Tick()
+        Raise(p2, "MouseUp", Press(700, 400))
+        Assert.InRange(CInt(Layer("seeBmp", 400, 400).A), 110, 145)
+    End Sub
+
+    <Fact>
+    Public Sub RepaintedPopupsKeepOneSetOfHandlers()
+        Click("PictureBox锁屏", "PictureBox线宽", "PictureBox线型", "PictureBox颜色", "PictureBox透明度")
+        Dim counts = {"LineWidth1", "LineType1", "MColor1", "VTrackBar1"}.Select(Function(n) Helpers.Handlers(CType(Member(n), Control), "MouseLeave")).ToList()
+        For Each n In {"Panel线宽", "PictureBox线型", "Panel颜色", "Panel透明度"}
+            Dim c = CType(Member(n), Control)
+            Using g = c.CreateGraphics()
+                Raise(c, "Paint", New PaintEventArgs(g, c.ClientRectangle))
+                Raise(c, "Paint", New PaintEventArgs(g, c.ClientRectangle))
+            End Using
+        Next
+        Assert.Equal(counts, {"LineWidth1", "LineType1", "MColor1", "VTrackBar1"}.Select(Function(n) Helpers.Handlers(CType(Member(n), Control), "MouseLeave")).ToList())
+    End Sub
+
+    <Fact>
     Public Sub ClearRemovesTheDrawingAndKeepsTheScreen()
         Click("PictureBox锁屏")
         Stroke(300, 100, 700, 100)

@@ -7,4 +7,12 @@ Public Module Helpers
         Directory.CreateDirectory(dir)
         Return dir
     End Function
+
+    ''' How many handlers the control's event (MouseEnter, Click …) holds, read from its event list
+    ''' under the key that Mono's Control keeps for it.
+    Public Function Handlers(c As Control, eventName As String) As Integer
+        Dim key = GetType(Control).GetField(eventName & "Event", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim list = CType(GetType(ComponentModel.Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(c, Nothing), ComponentModel.EventHandlerList)
+        Return If(list(key) Is Nothing, 0, list(key).GetInvocationList().Length)
+    End Function
 End Module

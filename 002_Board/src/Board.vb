@@ -911,33 +911,45 @@ Public Class Board
         LineWidth1.LinWidth = 1
         LineWidth1.NormalRefresh()
         LineWidth1.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
+        RemoveHandler LineWidth1.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth1.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth1.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth1.MouseLeave, AddressOf Panel1_MouseLeave
 
         LineWidth2.LinWidth = 3
         LineWidth2.NormalRefresh()
         LineWidth2.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
+        RemoveHandler LineWidth2.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth2.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth2.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth2.MouseLeave, AddressOf Panel1_MouseLeave
         LineWidth3.LinWidth = 5
         LineWidth3.NormalRefresh()
         LineWidth3.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
+        RemoveHandler LineWidth3.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth3.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth3.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth3.MouseLeave, AddressOf Panel1_MouseLeave
         LineWidth4.LinWidth = 10
         LineWidth4.NormalRefresh()
         LineWidth4.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
+        RemoveHandler LineWidth4.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth4.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth4.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth4.MouseLeave, AddressOf Panel1_MouseLeave
         LineWidth5.LinWidth = 20
         LineWidth5.NormalRefresh()
         LineWidth5.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
+        RemoveHandler LineWidth5.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth5.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth5.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth5.MouseLeave, AddressOf Panel1_MouseLeave
         LineWidth6.LinWidth = 30
         LineWidth6.NormalRefresh()
         LineWidth6.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
+        RemoveHandler LineWidth6.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth6.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth6.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth6.MouseLeave, AddressOf Panel1_MouseLeave
     End Sub
     Private Sub Panel线宽_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel线宽.Paint
@@ -1027,25 +1039,33 @@ Public Class Board
         LineType1.mStr = "直线"
         LineType1.NormalRefresh()
         LineType1.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
+        RemoveHandler LineType1.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineType1.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineType1.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineType1.MouseLeave, AddressOf Panel1_MouseLeave
         LineType2.LinType = 2
         LineType2.mStr = "虚线"
         LineType2.NormalRefresh()
         LineType2.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
+        RemoveHandler LineType2.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineType2.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineType2.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineType2.MouseLeave, AddressOf Panel1_MouseLeave
         LineType3.LinType = 3
         LineType3.mStr = "箭头"
         LineType3.NormalRefresh()
         LineType3.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
+        RemoveHandler LineType3.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineType3.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineType3.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineType3.MouseLeave, AddressOf Panel1_MouseLeave
         LineType4.LinType = 4
         LineType4.mStr = "任意线"
         LineType4.NormalRefresh()
         LineType4.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
+        RemoveHandler LineType4.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineType4.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
 
     End Sub
@@ -1240,43 +1260,59 @@ Public Class Board
         MColor1.NormalRefresh()
 
         MColor1.ClickEvent = New System.EventHandler(AddressOf ColorClick)
+        RemoveHandler MColor1.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor1.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor1.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor1.MouseLeave, AddressOf Panel1_MouseLeave
 
         MColor2.myColor = "黄色"
         MColor2.NormalRefresh()
         MColor2.ClickEvent = New System.EventHandler(AddressOf ColorClick)
+        RemoveHandler MColor2.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor2.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor2.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor2.MouseLeave, AddressOf Panel1_MouseLeave
         MColor3.myColor = "洋红"
         MColor3.NormalRefresh()
         MColor3.ClickEvent = New System.EventHandler(AddressOf ColorClick)
+        RemoveHandler MColor3.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor3.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor3.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor3.MouseLeave, AddressOf Panel1_MouseLeave
         MColor4.myColor = "青色"
         MColor4.NormalRefresh()
         MColor4.ClickEvent = New System.EventHandler(AddressOf ColorClick)
+        RemoveHandler MColor4.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor4.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor4.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor4.MouseLeave, AddressOf Panel1_MouseLeave
         MColor5.myColor = "蓝色"
         MColor5.NormalRefresh()
         MColor5.ClickEvent = New System.EventHandler(AddressOf ColorClick)
+        RemoveHandler MColor5.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor5.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor5.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor5.MouseLeave, AddressOf Panel1_MouseLeave
         MColor6.myColor = "绿色"
         MColor6.NormalRefresh()
         MColor6.ClickEvent = New System.EventHandler(AddressOf ColorClick)
+        RemoveHandler MColor6.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor6.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor6.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor6.MouseLeave, AddressOf Panel1_MouseLeave
         MColor7.myColor = "红色"
         MColor7.NormalRefresh()
         MColor7.ClickEvent = New System.EventHandler(AddressOf ColorClick)
+        RemoveHandler MColor7.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor7.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor7.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor7.MouseLeave, AddressOf Panel1_MouseLeave
         MColor8.myColor = "黑色"
         MColor8.NormalRefresh()
         MColor8.ClickEvent = New System.EventHandler(AddressOf ColorClick)
+        RemoveHandler MColor8.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor8.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor8.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor8.MouseLeave, AddressOf Panel1_MouseLeave
     End Sub
     Private Sub Panel颜色_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel颜色.Paint
@@ -1320,7 +1356,9 @@ Public Class Board
         VTrackBar1.maxValue = 100
 
 
+        RemoveHandler VTrackBar1.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler VTrackBar1.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler VTrackBar1.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler VTrackBar1.MouseLeave, AddressOf Panel1_MouseLeave
         Dim myColor As Color
         Dim nowTran As Integer
@@ -1616,7 +1654,7 @@ Public Class Board
     End Sub
     ''' <summary>
     ''' Drawing while the left button is held after a press on Panel2. Freehand and highlighter add
-    ''' each segment to LinePath, which Timer1 draws onto their layer; line, dash, arrow, triangle,
+    ''' each segment to LinePath, which Timer1 previews in bufBmp; line, dash, arrow, triangle,
     ''' circle and rectangle draw a preview from startPoint into a new bufBmp, which Timer1 shows
     ''' on top; the eraser clears seeBmp along its way and shows the result itself, as Timer1 is
     ''' stopped for it.
@@ -1672,8 +1710,8 @@ Public Class Board
         End If
     End Sub
     ''' <summary>
-    ''' Ends the stroke: the rest of LinePath goes onto its layer (glitterBmp for the highlighter,
-    ''' seeBmp otherwise) and the preview in bufBmp is committed to seeBmp. Timer1 runs again while
+    ''' Ends the stroke: LinePath goes onto its layer (glitterBmp for the highlighter, seeBmp
+    ''' otherwise), or else the shape's preview in bufBmp is committed to seeBmp. Timer1 runs again while
     ''' the screen is locked.
     ''' </summary>
     Private Sub Panel2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -1683,8 +1721,7 @@ Public Class Board
             If mshape = shape.荧光笔 Then layer = glitterBmp
             Using g As Graphics = Graphics.FromImage(layer)
                 g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-                If LinePath.PointCount > 0 Then g.DrawPath(Lpen, LinePath)
-                g.DrawImage(bufBmp, 0, 0)
+                If LinePath.PointCount > 0 Then g.DrawPath(Lpen, LinePath) Else g.DrawImage(bufBmp, 0, 0)
             End Using
             bufBmp.Dispose()
             bufBmp = New Bitmap(Panel2.Width, Panel2.Height, Imaging.PixelFormat.Format32bppPArgb)
@@ -1743,16 +1780,19 @@ Public Class Board
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
-        ' A freehand stroke is drawn onto seeBmp and a highlighter stroke onto glitterBmp. The
-        ' whole LinePath is drawn again on each tick, not only its newest segment.
+        ' A freehand or highlighter stroke is previewed in bufBmp: the whole LinePath is drawn again
+        ' on each tick onto a cleared bufBmp, so a see-through pen does not darken; the release puts
+        ' it onto its layer.
         If mshape = shape.任意线 And paintdown Then
-            Using g As Graphics = Graphics.FromImage(seeBmp)
+            Using g As Graphics = Graphics.FromImage(bufBmp)
+                g.Clear(Color.Transparent)
                 g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
                 g.DrawPath(Lpen, LinePath)
             End Using
         End If
         If mshape = shape.荧光笔 And paintdown Then
-            Using g As Graphics = Graphics.FromImage(glitterBmp)
+            Using g As Graphics = Graphics.FromImage(bufBmp)
+                g.Clear(Color.Transparent)
                 g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
                 g.DrawPath(Lpen, LinePath)
             End Using
@@ -1824,8 +1864,11 @@ Public Class Board
                     g.Dispose()
                 End Using
                 Dim ao As IntPtr = cirBmp.GetHicon()
+                cirBmp.Dispose()
                 Dim myCursor As New Cursor(ao)
+                Dim oldCursor As Cursor = Me.Cursor
                 Me.Cursor = myCursor
+                If oldCursor IsNot Cursors.Default Then oldCursor.Dispose()
 
 
             Else
@@ -1850,8 +1893,11 @@ Public Class Board
                     g.Dispose()
                 End Using
                 Dim ao As IntPtr = cirBmp.GetHicon()
+                cirBmp.Dispose()
                 Dim myCursor As New Cursor(ao)
+                Dim oldCursor As Cursor = Me.Cursor
                 Me.Cursor = myCursor
+                If oldCursor IsNot Cursors.Default Then oldCursor.Dispose()
             End If
 
         End If
