@@ -394,6 +394,33 @@ Public Class FileBrowseTests
         Assert.Equal("b", node.Nodes(0).Text)
         f.Close()
     End Sub
+    <Fact>
+    Public Sub ExpandTreeTakesTheFolderOnThePathNotASameNamedOneBeside()
+        ' p/q and q/p: whichever of p and q the tree lists first holds the other's name
+        Dim dir = Helpers.NewFolder()
+        Directory.CreateDirectory(Path.Combine(dir, "p", "q"))
+        Directory.CreateDirectory(Path.Combine(dir, "q", "p", "r"))
+        Directory.CreateDirectory(Path.Combine(dir, "p", "s"))
+        Dim f As New Form With {.ClientSize = New Size(300, 500)}
+        Dim fb As New FileBrowse.FileBrowse With {.Dock = DockStyle.Fill}
+        f.Controls.Add(fb)
+        f.Show()
+        Dim tree = DirectCast(fb.Controls(0), TreeView)
+        For Each name In {"q", "p"}
+            Dim walk = Function()
+                           Dim n = Find(tree.Nodes(1).Nodes, "")
+                           For Each part In Path.Combine(dir, name).Split("/"c).Skip(1)
+                               If n IsNot Nothing Then n = Find(n.Nodes, part)
+                           Next
+                           Return n
+                       End Function
+            fb.ExpandTree(Path.Combine(dir, name))
+            ImageVSformTests.Pump(3000, Function() walk() IsNot Nothing AndAlso walk().IsExpanded)
+            Assert.True(walk().IsExpanded, name)
+            Assert.Equal(If(name = "q", {"p"}, {"q", "s"}), walk().Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(n) n))
+        Next
+        f.Close()
+    End Sub
 End Class
 
 ''' Tests of the thumbnail strip 004 ImageList on a shown form, with its four callbacks assigned.

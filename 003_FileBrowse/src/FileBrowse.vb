@@ -14,8 +14,10 @@ Public Class FileBrowse
     Public Sub GetNode(ByVal tc As TreeNodeCollection)
         Dim item As TreeNode
         For Each item In tc
+            Dim hit As Boolean = False
             If isRun = True Then
                 If item.Text.ToString = nodeStr(rCount) Then
+                    hit = True
                     ' Children of a matched node are loaded before the recursion below, so the
                     ' next segment can be found among them; nodes that already have children keep
                     ' them.
@@ -30,7 +32,10 @@ Public Class FileBrowse
                     End If
                 End If
             End If
-            GetNode(item.Nodes)
+            ' Only the node that took the segment is searched further (any node, before the first
+            ' segment is found), so a same-named folder in another loaded branch is never taken.
+            If hit Or rCount = 0 Then GetNode(item.Nodes)
+            If hit Then Exit For
         Next
     End Sub
 
@@ -38,8 +43,10 @@ Public Class FileBrowse
     Public Sub ExpandNode(ByVal tc As TreeNodeCollection)
         Dim item As TreeNode
         For Each item In tc
+            Dim hit As Boolean = False
             If isRun = True Then
                 If item.Text.ToString = nodeStr(rCount) Then
+                    hit = True
                     '展开节点
                     item.Expand()
                     rCount += 1
@@ -49,7 +56,10 @@ Public Class FileBrowse
                     End If
                 End If
             End If
-            ExpandNode(item.Nodes)
+            ' Only the node that took the segment is searched further (any node, before the first
+            ' segment is found), so a same-named folder in another loaded branch is never taken.
+            If hit Or rCount = 0 Then ExpandNode(item.Nodes)
+            If hit Then Exit For
         Next
     End Sub
 
@@ -182,6 +192,7 @@ Public Class FileBrowse
                 tnSubNode.Nodes.Add(tnSub)                      '添加到树节点
                 ' Loading one level ahead gives each shown folder an expand glyph when it has
                 ' subfolders.
+                dInfoSubSub = New DirectoryInfo() {}            ' a folder that denies listing shows no children
                 dInfoSubSub = dInfoSub(i).GetDirectories        '得到子文件的子夹目录
                 tnSub.Nodes.Clear()
                 '----加入二级子节点
@@ -223,6 +234,7 @@ Public Class FileBrowse
                 tnSub.SelectedImageIndex = 4
                 tnSub.ImageIndex = 3
                 tnSubNode.Nodes.Add(tnSub)                      '添加到树节点
+                dInfoSubSub = New DirectoryInfo() {}            ' a folder that denies listing shows no children
                 dInfoSubSub = dInfoSub(i).GetDirectories        '得到子文件的子夹目录
                 tnSub.Nodes.Clear()
                 '----加入二级子节点
