@@ -4,8 +4,11 @@ Partial Public Class ShowPiece
     ''' <summary>
     ''' Rotates the frame into bufo by 翻转角度 (0, 90, 180 or 270) before any processing is queued. Any
     ''' other angle leaves bufo as it was, but processing is still queued when goflag is True.
+    ''' While a queued frame waits or is handled (goflag False) a new frame is dropped, so bufo is
+    ''' not rewritten under it.
     ''' </summary>
     Public Sub callback_do(ByVal ptr As System.IntPtr, ByVal ww As Int32, ByVal hh As Int32)
+        If goflag = False Then Exit Sub
         If 翻转角度 = 0 Then rora0(ptr, ww, hh, bufo)
         If 翻转角度 = 90 Then rora90(ptr, ww, hh, bufo)
         If 翻转角度 = 180 Then rora180(ptr, ww, hh, bufo)
@@ -13,6 +16,7 @@ Partial Public Class ShowPiece
         ' BeginInvoke posts 主头数据处理 to the form's UI thread and returns at once. It throws if the
         ' form's window handle does not exist yet.
         If goflag = True Then
+            goflag = False
             Me.BeginInvoke(New System.EventHandler(AddressOf 主头数据处理))
         End If
     End Sub
@@ -25,11 +29,13 @@ Partial Public Class ShowPiece
     ''' feeds can be rotated independently.
     ''' </summary>
     Public Sub callback_do2(ByVal ptr2 As System.IntPtr, ByVal ww As Int32, ByVal hh As Int32)
+        If goflag2 = False Then Exit Sub
         If 翻转角度2 = 0 Then rora0(ptr2, ww, hh, bufo2)
         If 翻转角度2 = 90 Then rora90(ptr2, ww, hh, bufo2)
         If 翻转角度2 = 180 Then rora180(ptr2, ww, hh, bufo2)
         If 翻转角度2 = 270 Then rora270(ptr2, ww, hh, bufo2)
         If goflag2 = True Then
+            goflag2 = False
             Me.BeginInvoke(New System.EventHandler(AddressOf 副头数据处理))
 
         End If

@@ -435,8 +435,8 @@ Partial Public Class ShowPiece
 
     '主头处理****************************************
     Private Sub 主头处理(ByVal imgptr As IntPtr, ByVal size As Integer, ByVal callnum As Integer)
-        ' goflag is False only while a frame is being handled. Every exit, including the early
-        ' ones and the catch, sets it back to True.
+        ' goflag is False while a frame is queued or being handled. Every exit, including the
+        ' early ones and the catch, sets it back to True.
         goflag = False
         Try
             ' The frame is skipped while the left button is held in shapeState 1 and callnum is 0.
@@ -670,7 +670,11 @@ Partial Public Class ShowPiece
                 bmcopy.Dispose()
             End If
             ' The frame reaches the screen only in shapeState 0.
-            If shapeState = 0 Then Me.CreateGraphics.DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
+            If shapeState = 0 Then
+                Dim gf As Graphics = Me.CreateGraphics
+                gf.DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
+                gf.Dispose()
+            End If
         Catch ex As Exception
             ' Any failure shows a message box. goflag is still reset after it.
             MsgBox(ex.ToString)

@@ -74,12 +74,12 @@ Partial Public Class ShowPiece
         End If
         If mshape = shape.任意线 Then
             If (RoateCount = 0) Or (RoateCount = 2) Then
-                If (bm_缓存.Width <> CInt(ImgWidth / 3)) And (bm_缓存.Height <> CInt(ImgHeight / 3)) Then
+                If (bm_缓存.Width <> CInt(ImgWidth / 3)) Or (bm_缓存.Height <> CInt(ImgHeight / 3)) Then
                     bm_缓存.Dispose()
                     bm_缓存 = New Bitmap(CInt(ImgWidth / 3), CInt(ImgHeight / 3))
                 End If
             ElseIf (RoateCount = 1) Or (RoateCount = 3) Then
-                If (bm_缓存.Width <> CInt(ImgHeight / 3)) And (bm_缓存.Height <> CInt(ImgWidth / 3)) Then
+                If (bm_缓存.Width <> CInt(ImgHeight / 3)) Or (bm_缓存.Height <> CInt(ImgWidth / 3)) Then
                     bm_缓存.Dispose()
                     bm_缓存 = New Bitmap(CInt(ImgHeight / 3), CInt(ImgWidth / 3))
                 End If
@@ -370,7 +370,7 @@ Partial Public Class ShowPiece
             End If
             bm_缓存.Dispose()
             If (RoateCount = 0) Or (RoateCount = 2) Then
-                bm_缓存 = New Bitmap(CInt(ImgWidth / 3), CInt(ImgHeight / 2))
+                bm_缓存 = New Bitmap(CInt(ImgWidth / 3), CInt(ImgHeight / 3))
             ElseIf (RoateCount = 1) Or (RoateCount = 3) Then
                 bm_缓存 = New Bitmap(CInt(ImgHeight / 3), CInt(ImgWidth / 3))
             End If
@@ -435,7 +435,7 @@ Partial Public Class ShowPiece
     End Sub
 
     ''' <summary>
-    ''' Shows one frame from the second camera. goflag2 is False while the frame is drawn.
+    ''' Shows one frame from the second camera. goflag2 is False while the frame is queued or drawn.
     ''' </summary>
     Private Sub 副头处理(ByVal imgptr As IntPtr, ByVal size As Integer)
         goflag2 = False
@@ -457,6 +457,7 @@ Partial Public Class ShowPiece
         Dim g As Graphics = PanelSecCam.CreateGraphics   '不是第二个窗体当前画图的窗体
         ' Drawn straight onto the panel with the size and offsets worked out by 副头适合大小.
         g.DrawImage(S_bm, sec_Left, sec_Top, secShow_W, secShow_H)
+        g.Dispose()
         goflag2 = True
     End Sub
 
