@@ -189,6 +189,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineWidth1.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
+        RemoveHandler LineWidth1.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth1.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth1.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth1.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -197,6 +199,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineWidth2.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
+        RemoveHandler LineWidth2.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth2.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth2.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth2.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -205,6 +209,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineWidth3.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
+        RemoveHandler LineWidth3.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth3.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth3.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth3.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -213,6 +219,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineWidth4.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
+        RemoveHandler LineWidth4.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth4.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth4.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth4.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -221,6 +229,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineWidth5.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
+        RemoveHandler LineWidth5.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth5.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth5.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth5.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -229,6 +239,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineWidth6.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
+        RemoveHandler LineWidth6.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineWidth6.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineWidth6.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineWidth6.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -316,6 +328,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineType1.ClickEvent = AddressOf LineTypeClick
         '赋值鼠标移动事件
+        RemoveHandler LineType1.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineType1.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineType1.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineType1.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -325,6 +339,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineType2.ClickEvent = AddressOf LineTypeClick
         '赋值鼠标移动事件
+        RemoveHandler LineType2.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineType2.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineType2.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineType2.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -334,6 +350,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineType3.ClickEvent = AddressOf LineTypeClick
         '赋值鼠标移动事件
+        RemoveHandler LineType3.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineType3.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineType3.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineType3.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -344,6 +362,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineType4.ClickEvent = AddressOf LineTypeClick
         '赋值鼠标移动事件
+        RemoveHandler LineType4.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler LineType4.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -509,6 +529,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor1.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
+        RemoveHandler MColor1.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor1.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor1.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor1.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -517,6 +539,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor2.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
+        RemoveHandler MColor2.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor2.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor2.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor2.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -525,6 +549,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor3.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
+        RemoveHandler MColor3.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor3.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor3.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor3.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -533,6 +559,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor4.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
+        RemoveHandler MColor4.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor4.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor4.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor4.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -541,6 +569,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor5.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
+        RemoveHandler MColor5.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor5.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor5.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor5.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -549,6 +579,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor6.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
+        RemoveHandler MColor6.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor6.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor6.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor6.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -557,6 +589,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor7.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
+        RemoveHandler MColor7.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor7.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor7.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor7.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -565,6 +599,8 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor8.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
+        RemoveHandler MColor8.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler MColor8.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler MColor8.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler MColor8.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -609,6 +645,8 @@ Partial Public Class ShowPiece
         VTrackBar1.minValue = 0
         VTrackBar1.maxValue = 100
         '加入移动事件
+        RemoveHandler VTrackBar1.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler VTrackBar1.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler VTrackBar1.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler VTrackBar1.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -763,9 +801,13 @@ Partial Public Class ShowPiece
         ' The name has one-second resolution, written as 14 digits from the year down to the
         ' second. Two saves within the same second produce the same file name.
         imgName = "Pic_" & Format(Now(), "yyyyMMddHHmmss") & ".jpg"
-        ' TipSavePath exposes the full path of the last saved file.
-        TipSavePath = SavePath & "\" & imgName
-        GetBmp.Save((SavePath & "\" & imgName).Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
+        ' TipSavePath exposes the full path of the last saved file. A save error is shown.
+        Try
+            GetBmp.Save((SavePath & "\" & imgName).Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
+            TipSavePath = SavePath & "\" & imgName
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
         ' While the video is frozen GetBmp is the picture the frozen view draws, so it stays.
         ' Otherwise it is unusable after this, and a new bitmap must be assigned before the next call.
         If Not isLockVideo Then GetBmp.Dispose()

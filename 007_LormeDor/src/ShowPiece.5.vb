@@ -9,22 +9,30 @@ Partial Public Class ShowPiece
         ' does not fight the user's drag.
         If HTrackBar亮度.isScroll = False Then
             HTrackBar亮度.setValue(Config.亮度值)
+            RemoveHandler HTrackBar亮度.MouseEnter, AddressOf Panel1_MouseEnter
+            RemoveHandler HTrackBar亮度.MouseLeave, AddressOf Panel1_MouseLeave
             AddHandler HTrackBar亮度.MouseEnter, AddressOf Panel1_MouseEnter
             AddHandler HTrackBar亮度.MouseLeave, AddressOf Panel1_MouseLeave
         End If
         If HTrackBar对比度.isScroll = False Then
             HTrackBar对比度.setValue(Config.对比度值)
+            RemoveHandler HTrackBar对比度.MouseEnter, AddressOf Panel1_MouseEnter
+            RemoveHandler HTrackBar对比度.MouseLeave, AddressOf Panel1_MouseLeave
             AddHandler HTrackBar对比度.MouseEnter, AddressOf Panel1_MouseEnter
             AddHandler HTrackBar对比度.MouseLeave, AddressOf Panel1_MouseLeave
         End If
         If HTrackBar饱和度.isScroll = False Then
             HTrackBar饱和度.setValue(Config.饱和度)
+            RemoveHandler HTrackBar饱和度.MouseEnter, AddressOf Panel1_MouseEnter
+            RemoveHandler HTrackBar饱和度.MouseLeave, AddressOf Panel1_MouseLeave
             AddHandler HTrackBar饱和度.MouseEnter, AddressOf Panel1_MouseEnter
             AddHandler HTrackBar饱和度.MouseLeave, AddressOf Panel1_MouseLeave
         End If
 
         If HTrackBar曝光.isScroll = False Then
             HTrackBar曝光.setValue(Config.曝光值)
+            RemoveHandler HTrackBar曝光.MouseEnter, AddressOf Panel1_MouseEnter
+            RemoveHandler HTrackBar曝光.MouseLeave, AddressOf Panel1_MouseLeave
             AddHandler HTrackBar曝光.MouseEnter, AddressOf Panel1_MouseEnter
             AddHandler HTrackBar曝光.MouseLeave, AddressOf Panel1_MouseLeave
         End If
@@ -34,6 +42,8 @@ Partial Public Class ShowPiece
             HTrackBar对焦.minValue = 0
             HTrackBar对焦.maxValue = 100
             HTrackBar对焦.setValue(50)
+            RemoveHandler HTrackBar对焦.MouseEnter, AddressOf Panel1_MouseEnter
+            RemoveHandler HTrackBar对焦.MouseLeave, AddressOf Panel1_MouseLeave
             AddHandler HTrackBar对焦.MouseEnter, AddressOf Panel1_MouseEnter
             AddHandler HTrackBar对焦.MouseLeave, AddressOf Panel1_MouseLeave
         End If
@@ -56,6 +66,8 @@ Partial Public Class ShowPiece
         ImageText曝光.ControlType = 2
         ImageText曝光.txt = "自动曝光"
         ImageText曝光.ClickEvent = AddressOf setPanelClickEvent
+        RemoveHandler ImageText曝光.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler ImageText曝光.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler ImageText曝光.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler ImageText曝光.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -68,6 +80,8 @@ Partial Public Class ShowPiece
         ImageText对焦.txt = "自动对焦"
         ImageText对焦.ControlType = 2
         ImageText对焦.ClickEvent = AddressOf setPanelClickEvent
+        RemoveHandler ImageText对焦.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler ImageText对焦.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler ImageText对焦.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler ImageText对焦.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -75,6 +89,8 @@ Partial Public Class ShowPiece
         ImageText自定目录.txt = "自定义目录"
         ImageText自定目录.ControlType = 2
         ImageText自定目录.ClickEvent = AddressOf setPanelClickEvent
+        RemoveHandler ImageText自定目录.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler ImageText自定目录.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler ImageText自定目录.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler ImageText自定目录.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -87,6 +103,8 @@ Partial Public Class ShowPiece
         End If
         ImageText冻结视频.ControlType = 2
         ImageText冻结视频.ClickEvent = AddressOf setPanelClickEvent
+        RemoveHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -94,6 +112,8 @@ Partial Public Class ShowPiece
         ImageText设备列表.txt = "设备列表"
         ImageText设备列表.ControlType = 2
         ImageText设备列表.ClickEvent = AddressOf setPanelClickEvent
+        RemoveHandler ImageText设备列表.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler ImageText设备列表.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler ImageText设备列表.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler ImageText设备列表.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -101,6 +121,8 @@ Partial Public Class ShowPiece
         ImageText产品信息.txt = "产品信息"
         ImageText产品信息.ControlType = 2
         ImageText产品信息.ClickEvent = AddressOf setPanelClickEvent
+        RemoveHandler ImageText产品信息.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler ImageText产品信息.MouseLeave, AddressOf Panel1_MouseLeave
         AddHandler ImageText产品信息.MouseEnter, AddressOf Panel1_MouseEnter
         AddHandler ImageText产品信息.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -156,6 +178,8 @@ Partial Public Class ShowPiece
                     lockGetBm = True
                 End If
                 ImageText冻结视频.ClickEvent = AddressOf setPanelClickEvent
+                RemoveHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
+                RemoveHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
                 AddHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
                 AddHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -167,6 +191,8 @@ Partial Public Class ShowPiece
 
                 End If
                 ImageText冻结视频.ClickEvent = AddressOf setPanelClickEvent
+                RemoveHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
+                RemoveHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
                 AddHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
                 AddHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
 
@@ -516,9 +542,11 @@ Partial Public Class ShowPiece
                 Exit Sub
             End If
         Catch ex As Exception
-
+            isOpenMainCam = False
+            FilePropertie.isOpen = False
+            MsgBox(ex.Message)
         End Try
-        ' An exception from the open path falls through to here without changing the open flags.
+        ' An exception from the open path clears the open flags as a failed open does, and is shown.
         HideAllPanel()
     End Sub
 
@@ -597,7 +625,9 @@ Partial Public Class ShowPiece
                 Exit Sub
             End If
         Catch ex As Exception
-
+            isOpenMainCam = False
+            FilePropertie.isOpen = False
+            MsgBox(ex.Message)
         End Try
         HideAllPanel()
     End Sub
