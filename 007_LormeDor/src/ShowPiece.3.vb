@@ -28,12 +28,12 @@ Partial Public Class ShowPiece
             Catch ex As InvalidOperationException
             End Try
         Next
-        ' When another copy is running, only the first NimoShow process found in the list is
-        ' killed, and the search then stops.
+        ' When another copy is running, only the first NimoShow process found in the list that is
+        ' not this one is killed, and the search then stops.
         If temp_counter > 1 Then
             For Each ps In System.Diagnostics.Process.GetProcesses
                 Try
-                If ps.ProcessName = "NimoShow" Then
+                If ps.ProcessName = "NimoShow" AndAlso ps.Id <> Process.GetCurrentProcess().Id Then
                     ps.Kill()
                     Exit For
                 End If

@@ -117,13 +117,14 @@ Partial Public Class ShowPiece
             ' Names have one-second resolution (Pic_yyyyMMddHHmmss.jpg), so two snapshots in the
             ' same second use the same file name.
             Dim file As String = "Pic_" & Format(Now, "yyyyMMddHHmmss") & ".jpg"
-            TipSavePath = SavePath & "\" & file
             SavePathBmp.Save((SavePath & "\" & file).Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
-            ' The sound plays only after a successful save. A save error skips it, and the empty
-            ' Catch drops any error silently.
+            TipSavePath = SavePath & "\" & file
+            ' The sound plays and TipSavePath names the file only after a successful save. A save
+            ' error skips both and is shown.
             My.Computer.Audio.Play(My.Application.Info.DirectoryPath & "\" & "snap.wav")
             '存文件图片
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
         HideAllPanel()
         ' GetBmp is disposed even when the save failed, so a fresh bitmap must be supplied before
@@ -452,16 +453,21 @@ Partial Public Class ShowPiece
         Dim height As Integer
         Dim width As Integer
         Dim hh As Integer
-        ' The array holds 2049 bytes, but only 2048 are offered to CAMAPI_CameraName. GetString
-        ' decodes the whole buffer, so the name keeps its trailing NUL characters.
+        ' The array holds 2049 bytes, but only 2048 are offered to CAMAPI_CameraName, so the last
+        ' byte stays NUL. GetString decodes the name up to its first NUL.
         Dim b As [Byte]() = New [Byte](2048) {}
         If s > 0 Then
+            ' Rows of an earlier call (an open that failed, or cameras plugged in again) are
+            ' released before the lists are built again.
+            For Each old As Control In Panel设备列表.Controls.Cast(Of Control)().Concat(Panel开启辅助.Controls.Cast(Of Control)()).ToArray()
+                old.Dispose()
+            Next
             ReDim DeviceTxt(s - 1)
             If s = 1 Then
                 For i = 0 To s - 1
                     CAMAPI_CameraName(i, b, 2048)
                     Dim s1 As String = ""
-                    s1 = System.Text.Encoding.GetEncoding("gb2312").GetString(b)
+                    s1 = System.Text.Encoding.GetEncoding("gb2312").GetString(b, 0, Array.IndexOf(b, CByte(0)))
                     DeviceTxt(i) = New ImageText.ImageText
                     DeviceTxt(i).ControlType = 1
                     DeviceTxt(i).id = i
@@ -486,7 +492,7 @@ Partial Public Class ShowPiece
 
                     CAMAPI_CameraName(i, b, 2048)
                     Dim s1 As String = ""
-                    s1 = System.Text.Encoding.GetEncoding("gb2312").GetString(b)
+                    s1 = System.Text.Encoding.GetEncoding("gb2312").GetString(b, 0, Array.IndexOf(b, CByte(0)))
                     DeviceTxt(i) = New ImageText.ImageText
                     DeviceTxt(i).ControlType = 1
                     DeviceTxt(i).id = i

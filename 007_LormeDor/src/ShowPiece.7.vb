@@ -787,8 +787,8 @@ Partial Public Class ShowPiece
                 Exit Sub
             End If
             '检查副头的长度是否小于0 超越左右边界
-            If PanelSecCam.Left < Me.Left - CInt(PanelSecCam.Width / 2) Then
-                PanelSecCam.Left = Me.Left - CInt(PanelSecCam.Width / 2)
+            If PanelSecCam.Left < 0 - CInt(PanelSecCam.Width / 2) Then
+                PanelSecCam.Left = 0 - CInt(PanelSecCam.Width / 2)
                 Exit Sub
             End If
 
