@@ -378,6 +378,14 @@ Public Class LormeDorTests
         Raise(title, "OnMouseMove", Mouse(60, 40))
         Raise(title, "OnMouseUp", Mouse(60, 40))
         Assert.Equal(New Point(was.X + 50, was.Y + 30), sec.Location)
+        ' Away from the screen's left edge the panel still moves left.
+        f.Left = sec.Right
+        was = sec.Location
+        Raise(title, "OnMouseDown", Mouse(10, 10))
+        Cursor.Position = New Point(600, 400)
+        Raise(title, "OnMouseMove", Mouse(10, 10))
+        Raise(title, "OnMouseUp", Mouse(10, 10))
+        Assert.Equal(New Point(was.X - 50, was.Y - 30), sec.Location)
         Click(f, "PictureBox1")
         Assert.False(sec.Visible)
         Assert.False(CBool(Fld(f, "isOpenSecCam")))
@@ -442,5 +450,96 @@ Public Class LormeDorTests
         Dim zenvora = Process.GetProcessById(started(0))
         Assert.False(zenvora.HasExited)
         zenvora.Kill()
+    End Sub
+
+    ''' Bytes of a camera buffer of ShowPiece.
+    Private Shared Function Buffer(ByVal f As Object, ByVal name As String, ByVal size As Integer) As Byte()
+        Dim b(size - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(CType(Fld(f, name), IntPtr), b, 0, size)
+        Return b
+    End Function
+
+    <Fact>
+    Public Sub AQueuedFrameIsNotRewrittenBeforeItIsHandled()
+        Dim f = Start()
+        Click(f, "PictureBox开启辅助")
+        Raise(Ctl(f, "Panel开启辅助").Controls.OfType(Of ImageText.ImageText)().First(), "OnClick", EventArgs.Empty)
+        Assert.True(Pump(Function() Fld(f, "S_bm") IsNot Nothing))
+        ' The interface thread is held while both cameras deliver frames (20 a second, each with its number).
+        Threading.Thread.Sleep(200)
+        Dim main = Buffer(f, "bufo", 1600 * 1200 * 3), second = Buffer(f, "bufo2", 640 * 480 * 3)
+        Threading.Thread.Sleep(300)
+        Assert.True(main.SequenceEqual(Buffer(f, "bufo", 1600 * 1200 * 3)))
+        Assert.True(second.SequenceEqual(Buffer(f, "bufo2", 640 * 480 * 3)))
+        Finish(f)
+    End Sub
+
+    ''' How many handlers the MouseEnter event of c holds (Mono keeps them under Control.MouseEnterEvent).
+    Private Shared Function EnterHandlers(ByVal c As Control) As Integer
+        Dim key = GetType(Control).GetField("MouseEnterEvent", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim d = CType(Fld(c, "Events"), ComponentModel.EventHandlerList)(key)
+        Return If(d Is Nothing, 0, d.GetInvocationList().Length)
+    End Function
+
+    <Fact>
+    Public Sub PopUpsAndSettingsJoinTheirPointerHandlersOnce()
+        Dim f = Start()
+        Click(f, "PictureBox画笔1")
+        Dim items = {"LineWidth1", "LineType4", "MColor8", "VTrackBar1", "HTrackBar亮度", "HTrackBar对焦", "ImageText曝光", "ImageText产品信息"}
+        Dim first As Integer() = Nothing
+        For n = 1 To 3
+            Click(f, "PictureBox线宽")
+            Ctl(f, "Panel线宽").Refresh()
+            Ctl(f, "PictureBox线型").Refresh()
+            Click(f, "PictureBox颜色")
+            Ctl(f, "Panel颜色").Refresh()
+            Click(f, "PictureBox透明度")
+            Click(f, "PictureBox设置")
+            Ctl(f, "Panel设置").Refresh()
+            Dim now = items.Select(Function(x) EnterHandlers(Ctl(f, x))).ToArray()
+            If first Is Nothing Then first = now
+            Assert.Equal(first, now)
+        Next
+        Assert.Equal(1, EnterHandlers(Ctl(f, "LineWidth1")))
+        Finish(f)
+    End Sub
+
+    <Fact>
+    Public Sub CamerasPluggedInAgainAreListedOnce()
+        Dim f = Start()
+        Try
+            Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", "0")
+            Assert.True(Pump(Function() Not CBool(Fld(f, "isOpenMainCam"))))
+        Finally
+            Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", Nothing)
+        End Try
+        Assert.True(Pump(Function() CBool(Fld(f, "isOpenMainCam"))))
+        Assert.Equal(2, Ctl(f, "Panel设备列表").Controls.Count)
+        Assert.Equal(1, Ctl(f, "Panel开启辅助").Controls.Count)
+        Finish(f)
+    End Sub
+
+    <Fact>
+    Public Sub SnapshotAndSaveThatCannotBeWrittenAreShownAndNotNamed()
+        Dim f = Start()
+        Dim boxes = 0
+        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler closer.Tick, Sub()
+                                    For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                        boxes += 1
+                                        box.Close()
+                                    Next
+                                End Sub
+        ' The save folder's name is taken by a file.
+        Dim taken = Path.Combine(SaveDir, "taken")
+        File.WriteAllText(taken, "")
+        f.GetType().GetField("SavePath", Flags).SetValue(f, taken)
+        Click(f, "PictureBox拍照")
+        Assert.True(Pump(Function() boxes = 1))
+        Click(f, "PictureBox保存")
+        Assert.True(Pump(Function() boxes = 2))
+        closer.Dispose()
+        Assert.Null(f.TipSavePath)
+        Finish(f)
     End Sub
 End Class
