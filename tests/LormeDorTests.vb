@@ -474,13 +474,6 @@ Public Class LormeDorTests
         Finish(f)
     End Sub
 
-    ''' How many handlers the MouseEnter event of c holds (Mono keeps them under Control.MouseEnterEvent).
-    Private Shared Function EnterHandlers(ByVal c As Control) As Integer
-        Dim key = GetType(Control).GetField("MouseEnterEvent", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
-        Dim d = CType(Fld(c, "Events"), ComponentModel.EventHandlerList)(key)
-        Return If(d Is Nothing, 0, d.GetInvocationList().Length)
-    End Function
-
     <Fact>
     Public Sub PopUpsAndSettingsJoinTheirPointerHandlersOnce()
         Dim f = Start()
@@ -496,11 +489,11 @@ Public Class LormeDorTests
             Click(f, "PictureBox透明度")
             Click(f, "PictureBox设置")
             Ctl(f, "Panel设置").Refresh()
-            Dim now = items.Select(Function(x) EnterHandlers(Ctl(f, x))).ToArray()
+            Dim now = items.Select(Function(x) Helpers.Handlers(Ctl(f, x), "MouseEnter")).ToArray()
             If first Is Nothing Then first = now
             Assert.Equal(first, now)
         Next
-        Assert.Equal(1, EnterHandlers(Ctl(f, "LineWidth1")))
+        Assert.Equal(1, Helpers.Handlers(Ctl(f, "LineWidth1"), "MouseEnter"))
         Finish(f)
     End Sub
 
