@@ -527,6 +527,61 @@ Public Class ImageListTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub AWiderStripDrawsAndHitsTheCellsItNowShows()
+        Strip("a.jpg", "b.jpg", "c.jpg", "d.jpg", "e.jpg", "f.jpg", "g.jpg", "h.jpg", "i.jpg")
+        Dim order = Names()
+        f.ClientSize = New Size(1100, 160)
+        ImageVSformTests.Pump(300)
+        Click(8)
+        Assert.Equal({order(8)}, clicked)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnUnreadablePictureKeepsItsCellAndTheRestLoad()
+        Strip("a.jpg")
+        ImageVSformTests.Solid(40, 30, Color.Red).Save(Path.Combine(dir, "b.jpg"))
+        ImageVSformTests.Solid(40, 30, Color.Red).Save(Path.Combine(dir, "c.jpg"))
+        Dim order = Names()
+        File.WriteAllText(Path.Combine(dir, order(0)), "not a picture")
+        inits.Clear()
+        il.LoadImagePath(dir)
+        ImageVSformTests.Pump(5000, Function() inits.Count > 0)
+        ImageVSformTests.Pump(500)
+        Click(2) : Click(1)
+        Assert.Equal({order(2), order(1)}, clicked)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RenameWithNothingSelectedOrOntoATakenNameLeavesFileAndEntry()
+        Strip("a.jpg", "b.jpg")
+        Dim order = Names(), boxes = 0
+        ImageVSformTests.Mouse(il, "MouseDown", 700, 40)       ' a click beside the cells selects none
+        ImageVSformTests.Mouse(il, "MouseUp", 700, 40)
+        DirectCast(Menu(3), ToolStripMenuItem).PerformClick()
+        Click(0)
+        Assert.Equal(order, Names())
+        Click(1)
+        DirectCast(Menu(3), ToolStripMenuItem).PerformClick()
+        il.Controls.OfType(Of TextBox)().Single().Text = Path.GetFileNameWithoutExtension(order(0))
+        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler closer.Tick, Sub()
+                                    For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                        boxes += 1
+                                        box.Close()
+                                    Next
+                                End Sub
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(il.Controls.OfType(Of TextBox)().Single(), New Object() {New KeyEventArgs(Keys.Enter)})
+        closer.Dispose()
+        Assert.Equal(1, boxes)
+        Assert.Equal(order, Names())
+        Click(1)
+        Assert.Equal(order(1), clicked.Last())
+        f.Close()
+    End Sub
+
     ''' Double-click and the menu's Open hand the picture to the shell (the shell32 stand-in here).
     <Fact>
     Public Sub DoubleClickAndOpenHandThePictureToTheShell()

@@ -75,6 +75,8 @@ Public Class ImageList
     Private isCtrlDown As Boolean = False
 
     Private renameIndex As Integer
+    Private loadThread As Thread
+    Private stopLoad As Boolean = False
 
     Private renameSuffix As String
 
@@ -146,6 +148,8 @@ Public Class ImageList
     End Sub
 
     Private Sub ImageList_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+        ' The next redraw counts the visible cells and the scroll range again for the new width.
+        If isLoad Then isLoadOver = True
     End Sub
 
     '界面上对应的结构，包含位置坐标信息，选中状态等，可在控件内定义，因此放在这里合适
@@ -171,6 +175,8 @@ Public Class ImageList
     Public Function LoadImagePath(ByVal mpath As String) As Integer
         '加载图片路径，此时只是把路径放入了关键的对象数组中
         '需要读取文件夹中的图片，并将关键对象的属性初始化，包括文件的路径信息
+        ' A load still running for the previous folder is stopped before its arrays are replaced.
+        If loadThread IsNot Nothing Then stopLoad = True : loadThread.Join() : stopLoad = False
 
         isLoadOver = False
 
@@ -228,8 +234,8 @@ Public Class ImageList
                 ' LoadImage runs on a worker thread. InitEvent is raised from that thread, so its
                 ' handler must marshal any control access. The final redraw goes through
                 ' BeginInvoke.
-                Dim thread As New Thread(AddressOf LoadImage)           '开启另一线程加载图像
-                thread.Start()
+                loadThread = New Thread(AddressOf LoadImage)           '开启另一线程加载图像
+                loadThread.Start()
             End If
         Catch ex As Exception
 
@@ -242,7 +248,8 @@ Public Class ImageList
         ' 只有结束进程才能解除对这个文件的使用，这个文件也就不能删除。 
         '因此这里通过FileStream读取图片，使用完成后关闭流并释放图片
 
-        On Error GoTo errorLoad
+        ' A picture that cannot be read gets an empty thumbnail, and loading goes on.
+        On Error Resume Next
 
         Dim k As Integer
 
@@ -250,9 +257,11 @@ Public Class ImageList
 
         StartIndex = 0
         For k = 0 To pImageObj.Length - 1
+            If stopLoad Then Exit For
             If pImageObj(k).path <> "" Then
                 Dim myFileStream As New FileStream(FolderPath & "\" & pImageObj(k).path, FileMode.Open, FileAccess.Read)
                 Dim myBitMap As Bitmap = Bitmap.FromStream(myFileStream, False)
+                If myBitMap Is Nothing Then myBitMap = New Bitmap(ReWidth, ReHeight)
                 ' 60 / 75 = 0.8, so the thumbnail always fits the 60 x 75 box. A 400 x 600 picture
                 ' gives 50 x 75; a 600 x 400 picture gives 60 x 40.
                 If myBitMap.Width / myBitMap.Height < 0.8 Then
@@ -416,7 +425,10 @@ errorLoad:        '图片失败处理流程
                     pen.Dispose()
                 End If
             End Using
-            Me.CreateGraphics.DrawImage(bmp, 0, 0)
+            Using sg As Graphics = Me.CreateGraphics
+                sg.DrawImage(bmp, 0, 0)
+            End Using
+            bmp.Dispose()
             TempLeft = GrapLeft
 
         Else
@@ -427,7 +439,10 @@ errorLoad:        '图片失败处理流程
                 Dim bCanvas As New SolidBrush(Me.BackColor)
                 g.FillRectangle(bCanvas, New Rectangle(0, 0, Me.Width, Me.Height))
             End Using
-            Me.CreateGraphics.DrawImage(bmp, 0, 0)
+            Using sg As Graphics = Me.CreateGraphics
+                sg.DrawImage(bmp, 0, 0)
+            End Using
+            bmp.Dispose()
         End If
     End Sub
 
@@ -513,10 +528,14 @@ errorLoad:        '图片失败处理流程
             ' Enter does; an unchanged name leaves the file as it is.
             If isRename Then                                '取消重命名
                 Dim temp As String = pImageObj(renameIndex).path
-                pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
                 TextBox1.Visible = False
                 isRename = False
-                If temp <> pImageObj(renameIndex).path Then Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
+                Try
+                    If temp <> TextBox1.Text & renameSuffix Then Rename(FolderPath & "\" & temp, FolderPath & "\" & TextBox1.Text & renameSuffix)
+                    pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
             End If
             刷新显示()
         End If
@@ -714,10 +733,10 @@ errorLoad:        '图片失败处理流程
         If pImageObj Is Nothing Then
             Return
         End If
-        isRename = True
         Dim i As Integer
         For i = StartIndex To endcount
             If pImageObj(i).是否选中 = True Then
+                isRename = True
                 Dim f As New Font("宋体", 9)
                 Dim pstrwidth As Integer = TextRenderer.MeasureText(pImageObj(i).path, f).Width         '每行的宽度
                 Dim pstrHeight As Integer = TextRenderer.MeasureText(pImageObj(i).path, f).Height
@@ -742,11 +761,15 @@ errorLoad:        '图片失败处理流程
         If e.KeyCode = Keys.Enter AndAlso isRename Then
             '此时回车，就用文本框中的文字加上后缀作为新文件名，并重命名文件
             Dim temp As String = pImageObj(renameIndex).path
-            ' The stored name changes before the file is renamed on disk.
-            pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
             TextBox1.Visible = False
             isRename = False
-            If temp <> pImageObj(renameIndex).path Then Rename(FolderPath & "\" & temp, FolderPath & "\" & pImageObj(renameIndex).path)
+            ' The stored name changes only once the file is renamed on disk; a failure is shown.
+            Try
+                If temp <> TextBox1.Text & renameSuffix Then Rename(FolderPath & "\" & temp, FolderPath & "\" & TextBox1.Text & renameSuffix)
+                pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
         End If
     End Sub
 
