@@ -245,6 +245,41 @@ Public Class ScanPart2Tests
         End Try
     End Sub
 
+    ''' Prints as a printer does (no preview), into pictures.
+    Private Class PrintToPictures
+        Inherits Printing.PreviewPrintController
+        Public Overrides ReadOnly Property IsPreview As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+    End Class
+
+    <Fact>
+    Public Sub ThePrintAfterThePreviewOfACopyPrintsTheCopy()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            ImageVSformTests.Solid(1600, 1200, Color.Blue).Save(ScanRun.Capture(f), Imaging.ImageFormat.Jpeg)
+            f.ListView1.Items(0).Selected = True
+            ' a copy waiting to be printed (red), previewed, printed, then the selection (blue)
+            Dim copy = Path.Combine(f.TextBox文件目录.Text, "copy.jpg")
+            ImageVSformTests.Solid(1600, 1200, Color.Red).Save(copy, Imaging.ImageFormat.Jpeg)
+            ScanRun.SetField(f, "printpath", copy)
+            ScanRun.SetField(f, "isCopytoprint", True)
+            Dim red As New List(Of Boolean)
+            For Each c In {New Printing.PreviewPrintController(), New PrintToPictures(), New PrintToPictures()}
+                f.PrintDocument1.PrintController = c
+                f.PrintDocument1.Print()
+                Using page As New Bitmap(c.GetPreviewPageInfo()(0).Image)
+                    red.Add(page.GetPixel(page.Width \ 2, page.Height \ 2).R > 200)
+                End Using
+            Next
+            Assert.Equal({True, True, False}, red)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub SelectedThumbnailsMakeOneMultiPageTiff()
         Dim dir = Helpers.NewFolder()

@@ -104,10 +104,14 @@ Public Class ScanTests
             Assert.Equal("1600*1200", f.ComboBox主头分辨率.Text)
             Assert.Equal(1600, Field(Of Integer)(f, "ImgWidth"))
 
+            ' manual exposure stays manual when the camera opens again
+            f.CheckBox自动曝光.Checked = False
             Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", "0")
             Assert.True(WaitFor(Function() Not f.isOpenMainCam AndAlso f.ComboBox主摄像头.Items.Count = 0))
             Environment.SetEnvironmentVariable("DOCCAM_CAMERAS", "2")
             Assert.True(WaitFor(Function() f.isOpenMainCam))
+            Assert.False(f.CheckBox自动曝光.Checked)
+            Assert.False(f.Config.是否自动曝光)
         Finally
             ScanRun.Quit(f)
         End Try
@@ -156,6 +160,10 @@ Public Class ScanTests
             f.ToolStripButton左旋.PerformClick()
             Assert.True(WaitFor(Function() Field(Of Bitmap)(f, "bm").Width = 1600))
 
+            ' Esc outside full screen leaves the window as it is
+            Dim bounds = f.Bounds
+            Raise(f, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+            Assert.Equal(bounds, f.Bounds)
             f.ToolStripButton全屏.PerformClick()
             Assert.Equal(FormBorderStyle.None, f.FormBorderStyle)
             Assert.Equal(Screen.PrimaryScreen.Bounds.Width, f.Panel11.Width)
@@ -316,6 +324,17 @@ Public Class ScanTests
             Assert.Equal("scan", f.Config.命名规则)
             Assert.Equal(11, f.Config.图像序号)
             Assert.Equal("scan_0012.jpg", Path.GetFileName(ScanRun.Capture(f)))
+
+            ' other files after the prefix are skipped; past 9999 the number goes on in full
+            For Each name In {"img_7.jpg", "img_new.png", "img_10020.jpg"}
+                IO.File.WriteAllText(Path.Combine(dir, name), "")
+            Next
+            f.Button命名规则.PerformClick()
+            nr = Global.Scan.My.MyProject.Forms.NameRule
+            nr.TextBox命名.Text = "img"
+            nr.Button1.PerformClick()
+            Assert.Equal(10020, f.Config.图像序号)
+            Assert.Equal("img_10021.jpg", Path.GetFileName(ScanRun.Capture(f)))
         Finally
             ScanRun.Quit(f)
         End Try
@@ -327,7 +346,9 @@ Public Class ScanTests
         Try
             ScanRun.Capture(f)
             Dim dir2 = Helpers.NewFolder()
-            IO.File.WriteAllText(Path.Combine(dir2, "img_0005.jpg"), "")
+            For Each name In {"img_0005.jpg", "img_3.jpg", "img_x.bmp"}
+                IO.File.WriteAllText(Path.Combine(dir2, name), "")
+            Next
             f.FolderBrowserDialog1.SelectedPath = dir2
             ' the dialog is answered with OK once it is up
             Dim t As New Timer With {.Interval = 300}
@@ -390,6 +411,80 @@ Public Class ScanTests
             Next
             join.Close()
             Assert.False(f.CheckBox图像合并.Checked)
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MergedDeskewedPairIsNamedByTheBarcodeOfItsSecondShot()
+        ' a light page with a barcode on a dark desk
+        Dim scene = Path.Combine(Helpers.NewFolder(), "scene.bmp")
+        Dim writer As New ZXing.BarcodeWriter With {.Format = ZXing.BarcodeFormat.CODE_128}
+        writer.Options.Width = 600
+        writer.Options.Height = 200
+        Using code = writer.Write("DOC-4711"), page As New Bitmap(1600, 1200, Imaging.PixelFormat.Format24bppRgb), g = Graphics.FromImage(page)
+            g.Clear(Color.FromArgb(58, 58, 58))
+            g.FillRectangle(New SolidBrush(Color.FromArgb(232, 234, 234)), 400, 150, 800, 900)
+            g.DrawImage(code, 500, 450)
+            page.Save(scene, Imaging.ImageFormat.Bmp)
+        End Using
+        Environment.SetEnvironmentVariable("DOCCAM_SCENE", scene)
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            Dim join = Global.Scan.My.MyProject.Forms.ImagesJoin
+            f.Config.命名方式 = 3
+            f.CheckBox自动纠偏.Checked = True
+            Assert.True(WaitFor(Function() Field(Of Integer())(f, "return_val")(0) <> 0))
+            f.CheckBox图像合并.Checked = True
+            join.PictureBox1.BackgroundImage = Nothing
+            f.Button主头拍照.PerformClick()
+            Assert.True(WaitFor(Function() join.PictureBox1.BackgroundImage IsNot Nothing))
+            Assert.Equal("DOC-4711.jpg", Path.GetFileName(ScanRun.Capture(f)))
+            join.Close()
+        Finally
+            ScanRun.Quit(f)
+            Environment.SetEnvironmentVariable("DOCCAM_SCENE", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CaptureIntoAMissingFolderListsNothing()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.ComboBox文件类型.SelectedIndex = 4
+            f.TextBox文件目录.Text = Path.Combine(Helpers.NewFolder(), "gone")
+            For Each deskew In {False, True}
+                f.CheckBox自动纠偏.Checked = deskew
+                If deskew Then Assert.True(WaitFor(Function() Field(Of Integer())(f, "return_val")(0) <> 0))
+                f.Button主头拍照.PerformClick()
+                Assert.True(WaitFor(Function() Not Field(Of Boolean)(f, "isGetBmp")))
+                Assert.Equal(0, f.ListView1.Items.Count)
+            Next
+        Finally
+            ScanRun.Quit(f)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CameraFramesWaitInTheirBuffersUntilTheWindowHasShownThem()
+        Dim f = ScanRun.Start(Helpers.NewFolder())
+        Try
+            f.CheckBox打开副摄像头.Checked = True
+            Assert.True(WaitFor(Function() Field(Of Bitmap)(f, "S_bm") IsNot Nothing))
+            ' the window is busy: the frames delivered meanwhile do not overwrite the waiting ones
+            Dim copy = Function() As Byte()()
+                           Dim main(1600 * 1200 * 3 - 1) As Byte, second(640 * 480 * 3 - 1) As Byte
+                           Runtime.InteropServices.Marshal.Copy(Field(Of IntPtr)(f, "bufo"), main, 0, main.Length)
+                           Runtime.InteropServices.Marshal.Copy(Field(Of IntPtr)(f, "bufo2"), second, 0, second.Length)
+                           Return {main, second}
+                       End Function
+            Threading.Thread.Sleep(200)
+            Dim before = copy()
+            Threading.Thread.Sleep(400)
+            Dim after = copy()
+            Assert.True(before(0).SequenceEqual(after(0)), "main frame overwritten")
+            Assert.True(before(1).SequenceEqual(after(1)), "second frame overwritten")
         Finally
             ScanRun.Quit(f)
         End Try
@@ -484,8 +579,10 @@ Public Class ScanTests
             f.CheckBox打开副摄像头.Checked = True
             Assert.True(WaitFor(Function() f.Panel10.Visible AndAlso Field(Of Bitmap)(f, "S_bm") IsNot Nothing))
             Assert.Equal("USB2.0 PC Camera", f.ComboBox副摄像头.Text.TrimEnd(ChrW(0)))
+            f.Config.图像序号 = 10000
             f.Button副头拍照.PerformClick()
             Assert.True(WaitFor(Function() f.ListView1.Items.Count = 1))
+            Assert.Equal("img_10001.png", f.ListView1.Items(0).Text)
             Using b = ScanRun.LoadImage(Path.Combine(f.TextBox文件目录.Text, f.ListView1.Items(0).Text))
                 Assert.Equal(New Size(640, 480), b.Size)
             End Using

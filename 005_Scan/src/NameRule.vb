@@ -68,11 +68,10 @@ Public Class NameRule
                     If p > 2 Then
                         leftname = Microsoft.VisualBasic.Left(filearray(i).Name, p - 1)
                         If leftname = TextBox命名.Text Then
-                            ' Example: for abc_0012.jpg p is 4, Substring(4, 4) gives 0012 and num
-                            ' is 12. The four characters after the underscore must be digits.
-                            fname = filearray(i).Name.Substring(p, 4)
-                            num = CInt(fname)
-                            If num > m Then
+                            ' Example: for abc_0012.jpg p is 4, the part after the underscore is
+                            ' 0012 and num is 12. A file whose part there is no number is skipped.
+                            fname = Mid(System.IO.Path.GetFileNameWithoutExtension(filearray(i).Name), p + 1)
+                            If Integer.TryParse(fname, num) AndAlso num > m Then
                                 m = num
                             End If
                         End If

@@ -59,8 +59,6 @@ Partial Public Class Scan
         For temp_i = 0 To listPaths.Count - 1
             Dim fs As New FileStream(listPaths(temp_i), FileMode.Open, FileAccess.Read)
             Dim image_temp As Bitmap = Image.FromStream(fs, False)
-            fs.Flush()
-            fs.Close()
             Dim newImg As Bitmap = New Bitmap(image_temp.Width, image_temp.Height)
             Using g As Graphics = Graphics.FromImage(newImg)
                 g.Clear(Color.White)
@@ -69,6 +67,9 @@ Partial Public Class Scan
                 ' export reuses and overwrites the same names.
                 newImg.Save((temp_directory & temp_c & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
             End Using
+            ' The picture may be decoded only when drawn, so the stream stays open until then.
+            fs.Flush()
+            fs.Close()
             pdfpage_list.Add(temp_directory & temp_c & ".jpg")
             temp_c = temp_c + 1
         Next
@@ -440,11 +441,11 @@ Partial Public Class Scan
     End Sub
 
     ''' <summary>
-    ''' Esc (key value 27) runs the same restore steps as 退出全屏, so change both together. The saved
-    ''' bounds are only set by 全屏, and until then they are all 0.
+    ''' Esc (key value 27) in full screen runs the same restore steps as 退出全屏, so change both
+    ''' together. The saved bounds are only set by 全屏, so Esc does nothing outside full screen.
     ''' </summary>
     Private Sub frmDefineBank_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyValue = 27 Then
+        If e.KeyValue = 27 And Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
             Me.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
             Me.Top = ScanFormTop
             Me.Left = ScanFormLeft

@@ -69,7 +69,7 @@ Partial Public Class Scan
                 CAM_CtlGetA(&H4, 曝光最小值, 曝光最大值, ste, 曝光默认值, 0, 0) '读取摄像头参数：曝光值，若设置值大于99（即创建配置文件里没有数据时，用默认值）
                 TrackBar曝光.Minimum = 曝光最小值 'min
                 TrackBar曝光.Maximum = 曝光最大值 'max 
-                Config.曝光值 = min + 2
+                Config.曝光值 = 曝光最小值 + 2
                 If (Config.曝光值 < 曝光最小值 Or Config.曝光值 > 曝光最大值) Then
                     Config.曝光值 = 曝光默认值
                 End If
@@ -100,7 +100,7 @@ Partial Public Class Scan
             Label曝光.Text = Config.曝光值
             CheckBox自动曝光.Checked = True
         End If
-        CheckBox自动曝光.Checked = True
+        CheckBox自动曝光.Checked = Config.是否自动曝光
 
     End Sub
 

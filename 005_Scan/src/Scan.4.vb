@@ -160,6 +160,7 @@ Partial Public Class Scan
                 Timer图像合并.Enabled = True
                 takePhotoCount = 0
             End If
+            cropbmp.Dispose()
 
         Else
 
@@ -179,7 +180,7 @@ Partial Public Class Scan
                 If Config.图像序号 >= 100 And Config.图像序号 < 1000 Then
                     numstr = "0" + CStr(Config.图像序号)
                 End If
-                If Config.图像序号 >= 1000 And Config.图像序号 < 10000 Then
+                If Config.图像序号 >= 1000 Then
                     numstr = CStr(Config.图像序号)
                 End If
             End If
@@ -515,7 +516,7 @@ Partial Public Class Scan
                 If Config.图像序号 >= 100 And Config.图像序号 < 1000 Then
                     numstr = "0" + CStr(Config.图像序号)
                 End If
-                If Config.图像序号 >= 1000 And Config.图像序号 < 10000 Then
+                If Config.图像序号 >= 1000 Then
                     numstr = CStr(Config.图像序号)
                 End If
             End If
@@ -572,12 +573,11 @@ Partial Public Class Scan
                 fileEx = ".bmp"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                ' A failed save is ignored, so the thumbnail and list entry are still added for
-                ' that name.
+                ' A failed save clears PathItems, so nothing is listed or printed for that name.
                 Try
                     CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Bmp)
                 Catch ex As Exception
-
+                    PathItems = ""
                 End Try
             ElseIf Me.ComboBox文件类型.SelectedIndex = 2 Then
                 fileEx = ".tif"
@@ -586,7 +586,7 @@ Partial Public Class Scan
                 Try
                     CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Tiff)
                 Catch ex As Exception
-
+                    PathItems = ""
                 End Try
             ElseIf Me.ComboBox文件类型.SelectedIndex = 3 Then
                 fileEx = ".pdf"
@@ -600,7 +600,7 @@ Partial Public Class Scan
                 Try
                     CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
                 Catch ex As Exception
-
+                    PathItems = ""
                 End Try
             ElseIf Me.ComboBox文件类型.SelectedIndex = 5 Then
                 fileEx = ".gif"
@@ -609,12 +609,13 @@ Partial Public Class Scan
                 Try
                     CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Gif)
                 Catch ex As Exception
-
+                    PathItems = ""
                 End Try
             End If
 
 
             Try
+                If PathItems = "" Then Exit Try
                 Dim t_Bitmap1 As Bitmap = GenThumbnail(CAM1_img)
                 Me.ImageList1.Images.Add(t_Bitmap1)
                 Me.ListView1.Items.Add(Str1, Me.ListView1.Items.Count)
@@ -625,7 +626,7 @@ Partial Public Class Scan
 
             If Me.isCopy = True Then
                 Me.printpath = PathItems
-                CopyToPrint(PathItems)
+                If PathItems <> "" Then CopyToPrint(PathItems)
                 Me.isCopy = False
             End If
         End If

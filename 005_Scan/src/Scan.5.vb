@@ -145,7 +145,11 @@ Partial Public Class Scan
                                         Dim fs_l As System.IO.FileStream = _
                                                     New System.IO.FileStream(My.Application.Info.DirectoryPath + "\SFZ_out.jpg", _
                                                     System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                                        Bmp_1 = Image.FromStream(fs_l, False)
+                                        ' Copied while the stream is open; the crop it replaces is freed.
+                                        Bmp_1.Dispose()
+                                        Using fsBmp As Image = Image.FromStream(fs_l, False)
+                                            Bmp_1 = New Bitmap(fsBmp)
+                                        End Using
                                         fs_l.Flush()
                                         fs_l.Close()
                                         ' The output is deleted after reading. While SFZ_out.jpg
@@ -194,7 +198,11 @@ Partial Public Class Scan
                                         Dim fs_l As System.IO.FileStream = _
                                                     New System.IO.FileStream(My.Application.Info.DirectoryPath + "\SFZ_out.jpg", _
                                                     System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                                        Bmp_1 = Image.FromStream(fs_l, False)
+                                        ' Copied while the stream is open; the crop it replaces is freed.
+                                        Bmp_1.Dispose()
+                                        Using fsBmp As Image = Image.FromStream(fs_l, False)
+                                            Bmp_1 = New Bitmap(fsBmp)
+                                        End Using
                                         fs_l.Flush()
                                         fs_l.Close()
                                         System.IO.File.Delete(My.Application.Info.DirectoryPath + "\SFZ_out.jpg")
@@ -269,8 +277,8 @@ Partial Public Class Scan
                         If Config.命名方式 = 1 Then
                             Config.图像序号 += 1
                             ' Pads the sequence number to 4 digits, e.g. 7 becomes "0007" and 42
-                            ' becomes "0042". Values of 0 or less, or 10000 and above, leave
-                            ' fs_name empty, so the name ends in "_".
+                            ' becomes "0042"; 10000 and above are written in full. Values of 0 or
+                            ' less leave fs_name empty, so the name ends in "_".
                             If Config.图像序号 > 0 And Config.图像序号 < 10 Then
                                 fs_name = "000" & Config.图像序号
                             End If
@@ -280,7 +288,7 @@ Partial Public Class Scan
                             If Config.图像序号 >= 100 And Config.图像序号 < 1000 Then
                                 fs_name = "0" & Config.图像序号
                             End If
-                            If Config.图像序号 >= 1000 And Config.图像序号 < 10000 Then
+                            If Config.图像序号 >= 1000 Then
                                 fs_name = Config.图像序号
                             End If
                         End If
@@ -323,8 +331,7 @@ Partial Public Class Scan
                         End If
                         Dim houzui As String
                         ' Combo index mapping: 0 bmp, 1 jpg, 2 tif, 3 pdf, 4 png, 5 gif. Any other
-                        ' index saves no file, but the thumbnail is still listed under a name with
-                        ' no extension.
+                        ' index saves no file and lists nothing.
                         If ComboBox文件类型.SelectedIndex = 1 Then
                             houzui = ".jpg"
                             文件名称 += houzui
@@ -351,12 +358,12 @@ Partial Public Class Scan
                             houzui = ".bmp"
                             文件名称 += houzui
                             file_path = TextBox文件目录.Text & "\" & 文件名称
-                            ' Save errors for bmp, tif, png and gif are swallowed, so the
-                            ' thumbnail is still listed when no file was written. The jpg save has
-                            ' no Try, so its errors propagate.
+                            ' A failed bmp, tif, png or gif save clears file_path, so nothing is
+                            ' listed or printed. The jpg save has no Try, so its errors propagate.
                             Try
                                 Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
                             Catch ex As Exception
+                                file_path = ""
                             End Try
                         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
                             houzui = ".tif"
@@ -365,6 +372,7 @@ Partial Public Class Scan
                             Try
                                 Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Tiff)
                             Catch ex As Exception
+                                file_path = ""
                             End Try
                         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
                             houzui = ".pdf"
@@ -378,6 +386,7 @@ Partial Public Class Scan
                             Try
                                 Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Png)
                             Catch ex As Exception
+                                file_path = ""
                             End Try
 
                         ElseIf ComboBox文件类型.SelectedIndex = 5 Then
@@ -387,10 +396,12 @@ Partial Public Class Scan
                             Try
                                 Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
                             Catch ex As Exception
+                                file_path = ""
                             End Try
                         End If
 
                         Try
+                            If file_path = "" Then Exit Try
                             Dim newBmp_1 As Bitmap = GenThumbnail(Bmp_1)
                             ImageList1.Images.Add(newBmp_1)
                             ' The image index is the item count, which points at the image just
@@ -403,7 +414,7 @@ Partial Public Class Scan
                         '拷贝到内存以供打印
                         If isCopy = True Then
                             printpath = file_path
-                            CopyToPrint(file_path)
+                            If file_path <> "" Then CopyToPrint(file_path)
                             isCopy = False
                         End If
                     End If
@@ -601,7 +612,7 @@ Partial Public Class Scan
             If Config.图像序号 >= 100 And Config.图像序号 < 1000 Then
                 fs_name = "0" & Config.图像序号
             End If
-            If Config.图像序号 >= 1000 And Config.图像序号 < 10000 Then
+            If Config.图像序号 >= 1000 Then
                 fs_name = Config.图像序号
             End If
         End If
@@ -614,7 +625,8 @@ Partial Public Class Scan
         ElseIf Config.命名方式 = 3 Then
             Dim arr As New ArrayList
 
-            BarcodeImaging.FullScanPage(arr, CAM1_img, iScans)
+            ' The second shot of the pair: the frame it came from is freed once that shot is taken.
+            BarcodeImaging.FullScanPage(arr, twoBmp, iScans)
             If arr.Count > 0 Then '获取到条码
                 For Each item In arr '可能会超过一个条码
                     文件名称 += item

@@ -11,9 +11,9 @@ Partial Public Class Scan
     Public Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         'Sender：触发此事件的对象   e：包含事件数据的对象
         If isCopytoprint Then
-            ' Cleared on first use. Any later PrintPage for this document, such as Print after the
-            ' preview, takes the selected-items branch.
-            isCopytoprint = False
+            ' Cleared once printed; a preview leaves it, so Print after the preview prints the
+            ' same picture. Any later PrintPage for this document takes the selected-items branch.
+            If Not PrintDocument1.PrintController.IsPreview Then isCopytoprint = False
             ' New Bitmap(path) keeps the file locked until the Dispose below.
             Dim mybmp As Bitmap = New Bitmap(printpath.Replace("\"c, IO.Path.DirectorySeparatorChar))
             Dim paperwidth, paperheight As Integer      '纸张宽，纸张高
@@ -261,13 +261,12 @@ Partial Public Class Scan
                         ' Only files whose prefix equals the current naming rule exactly count
                         ' toward the sequence.
                         If quan = Config.命名规则 Then
-                            ' InStr is 1-based, so index xuhao in Substring is the first character
+                            ' InStr is 1-based, so Mid from xuhao + 1 starts at the first character
                             ' after the underscore. For "Doc_0012.jpg": xuhao = 4, prefix "Doc",
-                            ' Substring(4, 4) = "0012", sh = 12. A matching prefix must be
-                            ' followed by four digits, otherwise Substring or CInt throws.
-                            Dim kk As String = FilesInfo(cir).Name.Substring(xuhao, 4)
-                            sh = CInt(kk)
-                            If sh > CurrentNumber Then
+                            ' number part "0012", sh = 12. A file whose part there is no number
+                            ' is skipped.
+                            Dim kk As String = Mid(Path.GetFileNameWithoutExtension(FilesInfo(cir).Name), xuhao + 1)
+                            If Integer.TryParse(kk, sh) AndAlso sh > CurrentNumber Then
                                 CurrentNumber = sh
                             End If
                         End If
@@ -697,8 +696,8 @@ Partial Public Class Scan
 
 
         ' The counter rises before use, so names continue from the folder scan's maximum. Names
-        ' are padded to four digits: 7 gives "0007", 123 gives "0123". From 10000 up, imgName
-        ' stays empty and the name is just the rule plus "_".
+        ' are padded to four digits: 7 gives "0007", 123 gives "0123". From 10000 up the number is
+        ' written in full.
         Dim imgName As String = ""
         If Config.命名方式 = 1 Then
             Config.图像序号 += 1
@@ -712,7 +711,7 @@ Partial Public Class Scan
             If Config.图像序号 >= 100 And Config.图像序号 < 1000 Then
                 imgName = "0" & Config.图像序号
             End If
-            If Config.图像序号 >= 1000 And Config.图像序号 < 10000 Then
+            If Config.图像序号 >= 1000 Then
                 imgName = Config.图像序号
             End If
 
@@ -815,7 +814,8 @@ Partial Public Class Scan
                     Next
                     mySecCam.width = sImgWidth(bt)
                     mySecCam.height = sImgHeight(bt)
-                    rr = OpenCamera2(mySecCam.id, myMainCam.videoMode, mySecCam.width, mySecCam.height)
+                    rr = OpenCamera2(mySecCam.id, mySecCam.videoMode, mySecCam.width, mySecCam.height)
+                    If rr = 0 Then isOpenSecCam = True
                     ComboBox副头分辨率.SelectedIndex = bt
                     Exit Sub
                 End If

@@ -279,11 +279,11 @@ Partial Public Class Scan
         End If
         ' Panel10 moves only when it would overrun the panel. It is then pulled back so its right
         ' or bottom edge meets Panel11's.
-        If Config.secCamLeft + Panel10.Width > Panel11.Width Then
+        If Config.secCamLeft + Panel10.Width > Panel11.Left + Panel11.Width Then
             Config.secCamLeft = Panel11.Left + Panel11.Width - Panel10.Width
             Panel10.Left = Config.secCamLeft
         End If
-        If Config.secCamTop + Panel10.Height > Panel11.Height Then
+        If Config.secCamTop + Panel10.Height > Panel11.Top + Panel11.Height Then
             Config.secCamTop = Panel11.Top + Panel11.Height - Panel10.Height
             Panel10.Top = Config.secCamTop
         End If
@@ -339,12 +339,11 @@ Partial Public Class Scan
 
         Dim formatnum As Integer = 0
         Dim temp As Integer = 0
-        ' formats holds triples (format code, width, height), formatCount of them. Distinct codes
-        ' are summed only across consecutive runs, so codes 1,1,2,2 give 3, and a code that
-        ' reappears after another is added again.
+        ' formats holds triples (format code, width, height), formatCount of them. The codes are
+        ' flags (1, 2, 4) joined with Or, so codes 1,1,2,2 give 3, and so do 1,2,1,2.
         For i = 0 To formatCount * 3 - 1 Step 3
             If formats(i) <> temp Then
-                formatnum += formats(i)
+                formatnum = formatnum Or formats(i)
                 temp = formats(i)
             End If
         Next

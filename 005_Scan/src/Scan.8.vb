@@ -4,8 +4,9 @@ Partial Public Class Scan
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Runs once per main-camera frame. goflag is False while the frame is being handled, and every
-    ''' exit path sets it back to True, including the early return when minimized.
+    ''' Runs once per main-camera frame. goflag is False from the callback's copy into the buffer
+    ''' until the frame is handled, and every exit path sets it back to True, including the early
+    ''' return when minimized.
     ''' </summary>
     Private Sub 主头处理(ByVal imgptr As IntPtr, ByVal size As Integer)
         goflag = False
@@ -218,7 +219,9 @@ Partial Public Class Scan
             gr_All.DrawString(临时文字, f, s, myF1)
         End If
         ' The frame is composed off-screen in bm_All and shown in a single draw.
-        Panel11.CreateGraphics().DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
+        Using g As Graphics = Panel11.CreateGraphics()
+            g.DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
+        End Using
         goflag = True
 
     End Sub
@@ -500,7 +503,9 @@ Partial Public Class Scan
                     t.Start()
                 End If
             End If
-            Panel10.CreateGraphics().DrawImage(S_bm, 0, 0, Panel10.Width, Panel10.Height)
+            Using g As Graphics = Panel10.CreateGraphics()
+                g.DrawImage(S_bm, 0, 0, Panel10.Width, Panel10.Height)
+            End Using
         End If
 
         goflag2 = True

@@ -155,6 +155,8 @@ Partial Public Class Scan
                 rora270(ptr, ww, hh, bufo)
             End If
             ' BeginInvoke queues the work on the form's UI thread and returns without waiting.
+            ' goflag stays False until that handler has used bufo, so no later frame overwrites it.
+            goflag = False
             Me.BeginInvoke(New EventHandler(AddressOf 主头数据处理))
         End If
     End Sub
@@ -178,6 +180,7 @@ Partial Public Class Scan
             If rora = 270 Then
                 rora270(ptr2, ww, hh, bufo2)
             End If
+            goflag2 = False
             Me.BeginInvoke(New EventHandler(AddressOf 副头数据处理))
         End If
     End Sub

@@ -74,6 +74,8 @@ Public Class WiseShoot
         Me.Button暂停.Enabled = False
         Me.Button停止.Enabled = False
         Me.Label3.Visible = False
+        isStop = False
+        Me.Button暂停.Text = "Pause"
     End Sub
 
     Private Sub Button关闭_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button关闭.Click
