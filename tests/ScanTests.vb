@@ -452,15 +452,21 @@ Public Class ScanTests
     Public Sub CaptureIntoAMissingFolderListsNothing()
         Dim f = ScanRun.Start(Helpers.NewFolder())
         Try
-            f.ComboBox文件类型.SelectedIndex = 4
+            Dim dir = f.TextBox文件目录.Text
             f.TextBox文件目录.Text = Path.Combine(Helpers.NewFolder(), "gone")
             For Each deskew In {False, True}
                 f.CheckBox自动纠偏.Checked = deskew
                 If deskew Then Assert.True(WaitFor(Function() Field(Of Integer())(f, "return_val")(0) <> 0))
-                f.Button主头拍照.PerformClick()
-                Assert.True(WaitFor(Function() Not Field(Of Boolean)(f, "isGetBmp")))
-                Assert.Equal(0, f.ListView1.Items.Count)
+                For Each type In {4, 1}
+                    f.ComboBox文件类型.SelectedIndex = type
+                    f.Button主头拍照.PerformClick()
+                    Assert.True(WaitFor(Function() Not Field(Of Boolean)(f, "isGetBmp")))
+                    Assert.Equal(0, f.ListView1.Items.Count)
+                Next
             Next
+            ' the preview goes on: the next capture into the folder is saved
+            f.TextBox文件目录.Text = dir
+            Assert.True(IO.File.Exists(ScanRun.Capture(f)))
         Finally
             ScanRun.Quit(f)
         End Try

@@ -566,7 +566,11 @@ Partial Public Class Scan
                     End If
                 Next
                 If Not PathItems = "" Or Not jpegICI Is Nothing Then
-                    CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), jpegICI, ep)
+                    Try
+                        CAM1_img.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), jpegICI, ep)
+                    Catch ex As Exception
+                        PathItems = ""
+                    End Try
                 End If
 
             ElseIf Me.ComboBox文件类型.SelectedIndex = 0 Then

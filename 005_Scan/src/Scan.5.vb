@@ -352,14 +352,17 @@ Partial Public Class Scan
                                 End If
                             Next
                             If file_path <> "" Or ImgCodeInfo IsNot Nothing Then
-                                Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImgCodeInfo, Params)
+                                Try
+                                    Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImgCodeInfo, Params)
+                                Catch ex As Exception
+                                    file_path = ""
+                                End Try
                             End If
                         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
                             houzui = ".bmp"
                             文件名称 += houzui
                             file_path = TextBox文件目录.Text & "\" & 文件名称
-                            ' A failed bmp, tif, png or gif save clears file_path, so nothing is
-                            ' listed or printed. The jpg save has no Try, so its errors propagate.
+                            ' A failed save clears file_path, so nothing is listed or printed.
                             Try
                                 Bmp_1.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
                             Catch ex As Exception
