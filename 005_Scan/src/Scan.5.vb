@@ -520,11 +520,12 @@ Partial Public Class Scan
         End If
     End Sub
     ''' <summary>
-    ''' Acts as a one-shot timer, running one merge for each completed pair.
+    ''' Acts as a one-shot timer, running one merge for each completed pair; it stops before the
+    ''' merge, so a save that throws does not run the merge again on every tick.
     ''' </summary>
     Private Sub Timer图像合并_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer图像合并.Tick
-        图像合并函数()
         Timer图像合并.Enabled = False
+        图像合并函数()
     End Sub
 
     ''' <summary>
