@@ -398,4 +398,25 @@ Public Class ZenvoRaTests
         Assert.True(f.IsDisposed)
         Assert.False(CBool(G(f, "isOpenMainCam")))
     End Sub
+
+    <Fact>
+    Public Sub Z10_RepaintedPopupsKeepOneSetOfHandlers()
+        Dim f = Start()
+        Try
+            Dim items = {"LineWidth1", "LineType1", "MColor1"}
+            Dim repaint = Sub()
+                              For Each n In {"Panel线宽_Paint", "PictureBox线型_Paint", "Panel颜色_Paint"}
+                                  Using g = f.CreateGraphics()
+                                      C(f, n, Nothing, New PaintEventArgs(g, f.ClientRectangle))
+                                  End Using
+                              Next
+                          End Sub
+            repaint()
+            Dim counts = items.Select(Function(n) Helpers.Handlers(CType(G(f, n), Control), "MouseEnter")).ToList()
+            repaint() : repaint()
+            Assert.Equal(counts, items.Select(Function(n) Helpers.Handlers(CType(G(f, n), Control), "MouseEnter")).ToList())
+        Finally
+            f.Close()
+        End Try
+    End Sub
 End Class

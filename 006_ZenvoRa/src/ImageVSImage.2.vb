@@ -24,7 +24,9 @@ Partial Public Class ImageVSImage
                 rora270(ptr, ww, hh, bufo)
             End If
             ' BeginInvoke queues 主头数据处理 on the form's UI thread and returns without waiting, so
-            ' bufo is read later on that thread.
+            ' bufo is read later on that thread; goflag stays False until then, so no later frame
+            ' overwrites bufo.
+            goflag = False
             Me.BeginInvoke(New EventHandler(AddressOf 主头数据处理))
         End If
     End Sub

@@ -392,10 +392,14 @@ Partial Public Class ImageVSImage
                     g.Dispose()
                 End Using
 
-                ' A new icon handle and Cursor are created each time the cursor is rebuilt.
+                ' A new icon handle and Cursor are created each time the cursor is rebuilt; the
+                ' bitmap and the cursor it replaces are released.
                 Dim cursorHandle As IntPtr = tmpcursor.GetHicon
+                tmpcursor.Dispose()
+                Dim oldCursor As Cursor = Me.Cursor
                 myCursor = New Cursor(cursorHandle)
                 Me.Cursor = myCursor
+                If oldCursor IsNot Cursors.Default Then oldCursor.Dispose()
             Else
                 ' All other shapes get a cross cursor. For 线宽 = 4, cHeight is 14, each bar is
                 ' CInt(3.5) = 4 px thick, and each bar starts at CInt(5.25) = 5.
@@ -421,8 +425,11 @@ Partial Public Class ImageVSImage
                 End Using
 
                 Dim cursorHandle As IntPtr = tmpcursor.GetHicon
+                tmpcursor.Dispose()
+                Dim oldCursor As Cursor = Me.Cursor
                 myCursor = New Cursor(cursorHandle)
                 Me.Cursor = myCursor
+                If oldCursor IsNot Cursors.Default Then oldCursor.Dispose()
 
             End If
         End If

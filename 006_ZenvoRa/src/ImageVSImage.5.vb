@@ -408,7 +408,9 @@ Partial Public Class ImageVSImage
         End If
 
         ' The whole frame is composed off screen and drawn to the panel in one call.
-        PanelCam.CreateGraphics.DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
+        Using g As Graphics = PanelCam.CreateGraphics
+            g.DrawImage(bm_All, 0, 0, bm_All.Width, bm_All.Height)
+        End Using
         goflag = True
 
     End Sub
