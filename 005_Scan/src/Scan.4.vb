@@ -239,19 +239,31 @@ Partial Public Class Scan
                     End If
                 Next
                 If Not PathItems = "" Or Not jpegICI Is Nothing Then
-                    cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), jpegICI, ep)
+                    Try
+                        cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), jpegICI, ep)
+                    Catch ex As Exception
+                        PathItems = ""
+                    End Try
                 End If
 
             ElseIf Me.ComboBox文件类型.SelectedIndex = 0 Then
                 fileEx = ".bmp"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Bmp)
+                Try
+                    cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Bmp)
+                Catch ex As Exception
+                    PathItems = ""
+                End Try
             ElseIf Me.ComboBox文件类型.SelectedIndex = 2 Then
                 fileEx = ".tif"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Tiff)
+                Try
+                    cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Tiff)
+                Catch ex As Exception
+                    PathItems = ""
+                End Try
             ElseIf Me.ComboBox文件类型.SelectedIndex = 3 Then
                 fileEx = ".pdf"
                 Str1 = Str1 + fileEx
@@ -261,18 +273,27 @@ Partial Public Class Scan
                 fileEx = ".png"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
+                Try
+                    cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Png)
+                Catch ex As Exception
+                    PathItems = ""
+                End Try
             ElseIf Me.ComboBox文件类型.SelectedIndex = 5 Then
                 fileEx = ".gif"
                 Str1 = Str1 + fileEx
                 PathItems = Me.TextBox文件目录.Text + "\" + Str1
-                cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Gif)
+                Try
+                    cropbmp.Save(PathItems.Replace("\"c, IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Gif)
+                Catch ex As Exception
+                    PathItems = ""
+                End Try
             End If
 
 
             ' The image index passed is the item count before the add. This matches the image just
             ' added only while ImageList1 and ListView1 hold the same number of entries.
             Try
+                If PathItems = "" Then Exit Try
                 Dim t_Bitmap1 As Bitmap = GenThumbnail(cropbmp)
                 Me.ImageList1.Images.Add(t_Bitmap1)
                 Me.ListView1.Items.Add(Str1, Me.ListView1.Items.Count)
@@ -283,7 +304,7 @@ Partial Public Class Scan
             ' isCopy applies to one shot only and is cleared once the file has been copied.
             If Me.isCopy = True Then
                 Me.printpath = PathItems
-                CopyToPrint(PathItems)
+                If PathItems <> "" Then CopyToPrint(PathItems)
                 Me.isCopy = False
             End If
             If Me.isOpenMainCam = True Then

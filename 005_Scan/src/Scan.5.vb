@@ -669,20 +669,31 @@ Partial Public Class Scan
                 End If
             Next
             If file_path <> "" Or ImgCodeInfo IsNot Nothing Then
-                combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImgCodeInfo, Params)
+                Try
+                    combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImgCodeInfo, Params)
+                Catch ex As Exception
+                    file_path = ""
+                End Try
             End If
         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
             houzui = ".bmp"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            ' Unlike single pages, merged saves are not wrapped in Try, so a failed save throws
-            ' out of the timer tick.
-            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
+            ' A failed save clears file_path, so nothing is listed, as for single pages.
+            Try
+                combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Bmp)
+            Catch ex As Exception
+                file_path = ""
+            End Try
         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
             houzui = ".tif"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Tiff)
+            Try
+                combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Tiff)
+            Catch ex As Exception
+                file_path = ""
+            End Try
         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
             houzui = ".pdf"
             文件名称 += houzui
@@ -692,15 +703,24 @@ Partial Public Class Scan
             houzui = ".png"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Png)
+            Try
+                combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Png)
+            Catch ex As Exception
+                file_path = ""
+            End Try
         ElseIf ComboBox文件类型.SelectedIndex = 5 Then
             houzui = ".gif"
             文件名称 += houzui
             file_path = TextBox文件目录.Text & "\" & 文件名称
-            combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
+            Try
+                combineImage.Save(file_path.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Gif)
+            Catch ex As Exception
+                file_path = ""
+            End Try
         End If
 
         Try
+            If file_path = "" Then Exit Try
             Dim newBmp_1 As Bitmap = GenThumbnail(combineImage)
             ImageList1.Images.Add(newBmp_1)
             ListView1.Items.Add(文件名称, ListView1.Items.Count)

@@ -731,22 +731,34 @@ Partial Public Class Scan
         End If
 
         ' Indices must follow the item order of ComboBox文件类型: 0 bmp, 1 jpg, 2 tif, 3 pdf, 4 png, 5
-        ' gif. Any other index saves nothing, yet a thumbnail is still added.
+        ' gif. Any other index saves nothing, yet a thumbnail is still added; a failed save adds none.
         If ComboBox文件类型.SelectedIndex = 1 Then
             ext = ".jpg"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
+            Try
+                secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
+            Catch ex As Exception
+                FilePath2 = ""
+            End Try
         ElseIf ComboBox文件类型.SelectedIndex = 0 Then
             ext = ".bmp"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
+            Try
+                secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Bmp)
+            Catch ex As Exception
+                FilePath2 = ""
+            End Try
         ElseIf ComboBox文件类型.SelectedIndex = 2 Then
             ext = ".tif"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Tiff)
+            Try
+                secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Tiff)
+            Catch ex As Exception
+                FilePath2 = ""
+            End Try
         ElseIf ComboBox文件类型.SelectedIndex = 3 Then
             ext = ".pdf"
             ImageName2 = ImageName2 & ext
@@ -756,15 +768,24 @@ Partial Public Class Scan
             ext = ".png"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Png)
+            Try
+                secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Png)
+            Catch ex As Exception
+                FilePath2 = ""
+            End Try
         ElseIf ComboBox文件类型.SelectedIndex = 5 Then
             ext = ".gif"
             ImageName2 = ImageName2 & ext
             FilePath2 = TextBox文件目录.Text & "\" & ImageName2
-            secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Gif)
+            Try
+                secIMGcopy.Save(FilePath2.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Gif)
+            Catch ex As Exception
+                FilePath2 = ""
+            End Try
         End If
 
         Try
+            If FilePath2 = "" Then Exit Try
             Dim newthumb As Bitmap
             newthumb = GenThumbnail(secIMGcopy)
             ImageList1.Images.Add(newthumb)
