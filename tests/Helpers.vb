@@ -8,6 +8,18 @@ Public Module Helpers
         Return dir
     End Function
 
+    ''' A running timer that closes each message box the program opens, calling closed for each.
+    Public Function MessageBoxCloser(closed As Action) As Timer
+        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler closer.Tick, Sub()
+                                    For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                        closed()
+                                        box.Close()
+                                    Next
+                                End Sub
+        Return closer
+    End Function
+
     ''' How many handlers the control's event (MouseEnter, Click …) holds, read from its event list
     ''' under the key that Mono's Control keeps for it.
     Public Function Handlers(c As Control, eventName As String) As Integer

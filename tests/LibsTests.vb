@@ -566,13 +566,7 @@ Public Class ImageListTests
         Click(1)
         DirectCast(Menu(3), ToolStripMenuItem).PerformClick()
         il.Controls.OfType(Of TextBox)().Single().Text = Path.GetFileNameWithoutExtension(order(0))
-        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
-        AddHandler closer.Tick, Sub()
-                                    For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
-                                        boxes += 1
-                                        box.Close()
-                                    Next
-                                End Sub
+        Dim closer = Helpers.MessageBoxCloser(Sub() boxes += 1)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(il.Controls.OfType(Of TextBox)().Single(), New Object() {New KeyEventArgs(Keys.Enter)})
         closer.Dispose()
         Assert.Equal(1, boxes)

@@ -189,13 +189,7 @@ Public Class LormeDorTests
         Dim f = Start()
         ' An error box from the frame handler is counted and closed, so it cannot hold the test.
         Dim boxes = 0
-        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
-        AddHandler closer.Tick, Sub()
-                                    For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
-                                        boxes += 1
-                                        box.Close()
-                                    Next
-                                End Sub
+        Dim closer = Helpers.MessageBoxCloser(Sub() boxes += 1)
         Click(f, "PictureBox实际像素")
         Click(f, "PictureBox设置")
         Ctl(f, "Panel设置").Refresh()
@@ -516,13 +510,7 @@ Public Class LormeDorTests
     Public Sub SnapshotAndSaveThatCannotBeWrittenAreShownAndNotNamed()
         Dim f = Start()
         Dim boxes = 0
-        Dim closer As New Timer With {.Interval = 100, .Enabled = True}
-        AddHandler closer.Tick, Sub()
-                                    For Each box In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
-                                        boxes += 1
-                                        box.Close()
-                                    Next
-                                End Sub
+        Dim closer = Helpers.MessageBoxCloser(Sub() boxes += 1)
         ' The save folder's name is taken by a file.
         Dim taken = Path.Combine(SaveDir, "taken")
         File.WriteAllText(taken, "")

@@ -569,14 +569,14 @@ Public Class imageVSform
         ' With a delta of 120 and 3 scroll lines this gives 120 * 3 / 150 = 2. A positive value
         ' zooms out and a negative one zooms in.
         Dim numScrolls1 As Integer = e.Delta * SystemInformation.MouseWheelScrollLines / 150
+        ' The pointer in the pane's own coordinates, wherever the pane and its form stand.
+        Dim pointer As Point = Me.PointToClient(Cursor.Position)
         If numScrolls1 > 0 Then
-            If Me.PointToClient(Cursor.Position).X > 0 And Me.PointToClient(Cursor.Position).X < Me.Width And
-                Me.PointToClient(Cursor.Position).Y > 0 And Me.PointToClient(Cursor.Position).Y < Me.Height Then
+            If pointer.X > 0 And pointer.X < Me.Width And pointer.Y > 0 And pointer.Y < Me.Height Then
                 缩小()
             End If
         Else
-            If Me.PointToClient(Cursor.Position).X > 0 And Me.PointToClient(Cursor.Position).X < Me.Width And
-                Me.PointToClient(Cursor.Position).Y > 0 And Me.PointToClient(Cursor.Position).Y < Me.Height Then
+            If pointer.X > 0 And pointer.X < Me.Width And pointer.Y > 0 And pointer.Y < Me.Height Then
                 放大()
             End If
 
