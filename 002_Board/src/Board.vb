@@ -825,9 +825,9 @@ Public Class Board
     ''' The sender's ToString text is converted to Byte. Text that is not a whole number from 0 to
     ''' 255 throws on this line.
     ''' </summary>
-    Private Sub LineWidthClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
+    Private Sub LineWidthClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim LWid As Byte
-        LWid = seder.ToString()
+        LWid = sender.ToString()
         AssignObjLinWidth(LWid)
         Panel线宽.Visible = False
     End Sub
@@ -984,10 +984,10 @@ Public Class Board
     ''' <summary>
     ''' The same Byte conversion as in LineWidthClick applies to the line-type text.
     ''' </summary>
-    Private Sub LineTypeClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
+    Private Sub LineTypeClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim LinType As Byte
-        LinType = seder.ToString()
+        LinType = sender.ToString()
         AssignObjLinType(LinType)
 
         Panel线型.Visible = False
@@ -1099,10 +1099,10 @@ Public Class Board
         Panel透明度.Visible = False
 
     End Sub
-    Private Sub ColorClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
+    Private Sub ColorClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim Col As String
-        Col = seder.ToString()
+        Col = sender.ToString()
         AssignObjColor(Col)
 
         Panel颜色.Visible = False
