@@ -1511,21 +1511,21 @@ Public Class Board
     ''' when Dir does not find it, and the result is always True.
     ''' </summary>
     Public Function ReadRegistry2(ByVal savefolder As String) As Boolean
-        Dim ccrum As Microsoft.Win32.RegistryKey
-        ccrum = My.Computer.Registry.CurrentUser
-        Dim xxoo As Microsoft.Win32.RegistryKey
-        xxoo = ccrum.OpenSubKey("ljbpathconfig", True)
-        If xxoo Is Nothing Then
+        Dim userKey As Microsoft.Win32.RegistryKey
+        userKey = My.Computer.Registry.CurrentUser
+        Dim pathKey As Microsoft.Win32.RegistryKey
+        pathKey = userKey.OpenSubKey("ljbpathconfig", True)
+        If pathKey Is Nothing Then
             If Dir(savefolder, FileAttribute.Normal) = "" Then
                 System.IO.Directory.CreateDirectory(savefolder)
             End If
             SavePath = savefolder
-            xxoo = ccrum.CreateSubKey("ljbpathconfig")
-            xxoo.SetValue("savepath", SavePath)
+            pathKey = userKey.CreateSubKey("ljbpathconfig")
+            pathKey.SetValue("savepath", SavePath)
         Else
-            If xxoo.ValueCount > 0 Then
+            If pathKey.ValueCount > 0 Then
                 Dim storedPath
-                storedPath = xxoo.GetValue("savepath")
+                storedPath = pathKey.GetValue("savepath")
                 SavePath = storedPath.ToString()
                 If Dir(SavePath, FileAttribute.Normal) = "" Then
                     System.IO.Directory.CreateDirectory(SavePath)
@@ -1535,7 +1535,7 @@ Public Class Board
                     System.IO.Directory.CreateDirectory(savefolder)
                 End If
                 SavePath = savefolder
-                xxoo.SetValue("savepath", SavePath)
+                pathKey.SetValue("savepath", SavePath)
             End If
 
         End If
