@@ -274,10 +274,10 @@ Public Class Board
             End If
         Next
         If cou > 1 Then
-            Dim sdsd As System.Diagnostics.Process
-            For Each sdsd In System.Diagnostics.Process.GetProcessesByName("ScreenBoard")
-                If sdsd.ProcessName = "ScreenBoard" Then
-                    sdsd.Kill()
+            Dim boardProcess As System.Diagnostics.Process
+            For Each boardProcess In System.Diagnostics.Process.GetProcessesByName("ScreenBoard")
+                If boardProcess.ProcessName = "ScreenBoard" Then
+                    boardProcess.Kill()
                     Exit For
                 End If
             Next
