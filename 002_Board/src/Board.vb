@@ -1766,7 +1766,7 @@ Public Class Board
     ''' <summary>
     ''' Escape closes the board the same way the 退出 button does.
     ''' </summary>
-    Private Sub frmDefineBank_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Board_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             running = False
             System.Threading.Thread.Sleep(50)
