@@ -471,22 +471,22 @@ Public Class Board
 
             ' The screen is captured into BackBmp and drawn once onto Panel2. After that, Timer1's
             ' redraws keep it visible.
-            Dim startPoint As New Drawing.Point(0, 0), ArcMouse As Drawing.Point
-            ArcMouse = New Point(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height)
-            BackBmp = New Bitmap(ArcMouse.X, ArcMouse.Y)
+            Dim startPoint As New Drawing.Point(0, 0), screenSize As Drawing.Point
+            screenSize = New Point(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height)
+            BackBmp = New Bitmap(screenSize.X, screenSize.Y)
             ' The board is hidden while the screen is captured, so the picture holds what lies
             ' beneath it also where the window is not see-through (Mono ignores TransparencyKey).
             ' Hiding takes its time on a busy machine: the screen is captured until it no longer
             ' shows the board (at most two seconds).
-            Dim boardShot = New Bitmap(ArcMouse.X, ArcMouse.Y), waited = Stopwatch.StartNew()
+            Dim boardShot = New Bitmap(screenSize.X, screenSize.Y), waited = Stopwatch.StartNew()
             Using grp = Graphics.FromImage(boardShot)
-                grp.CopyFromScreen(startPoint, startPoint, ArcMouse)
+                grp.CopyFromScreen(startPoint, startPoint, screenSize)
             End Using
             Me.Hide()
             Do
                 Application.DoEvents() : System.Threading.Thread.Sleep(20) : Application.DoEvents()
                 Using grp = Graphics.FromImage(BackBmp)
-                    grp.CopyFromScreen(startPoint, startPoint, ArcMouse)
+                    grp.CopyFromScreen(startPoint, startPoint, screenSize)
                 End Using
             Loop While SameScreen(BackBmp, boardShot) AndAlso waited.ElapsedMilliseconds < 2000
             boardShot.Dispose()
