@@ -1884,11 +1884,11 @@ Public Class Board
                             mycolor = mObject.颜色
                     End Select
 
-                    Dim myPen As New SolidBrush(mycolor)
+                    Dim myBrush As New SolidBrush(mycolor)
                     ' Each bar is a quarter of the size thick and centred. With width 5 the size
                     ' is 11, so each bar is CInt(2.75) = 3 thick and starts at CInt(4.125) = 4.
-                    g.FillRectangle(myPen, New Rectangle(0, CInt((eWidh - eWidh / 4) / 2), eWidh, CInt(eWidh / 4)))
-                    g.FillRectangle(myPen, New Rectangle(CInt((eWidh - eWidh / 4) / 2), 0, CInt(eWidh / 4), eWidh))
+                    g.FillRectangle(myBrush, New Rectangle(0, CInt((eWidh - eWidh / 4) / 2), eWidh, CInt(eWidh / 4)))
+                    g.FillRectangle(myBrush, New Rectangle(CInt((eWidh - eWidh / 4) / 2), 0, CInt(eWidh / 4), eWidh))
 
                     g.Dispose()
                 End Using
