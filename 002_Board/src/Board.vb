@@ -1863,9 +1863,9 @@ Public Class Board
                     g.DrawEllipse(myPen, 2, 2, eWidh - 4, eWidh - 4)
                     g.Dispose()
                 End Using
-                Dim ao As IntPtr = cirBmp.GetHicon()
+                Dim hIcon As IntPtr = cirBmp.GetHicon()
                 cirBmp.Dispose()
-                Dim myCursor As New Cursor(ao)
+                Dim myCursor As New Cursor(hIcon)
                 Dim oldCursor As Cursor = Me.Cursor
                 Me.Cursor = myCursor
                 If oldCursor IsNot Cursors.Default Then oldCursor.Dispose()
@@ -1892,9 +1892,9 @@ Public Class Board
 
                     g.Dispose()
                 End Using
-                Dim ao As IntPtr = cirBmp.GetHicon()
+                Dim hIcon As IntPtr = cirBmp.GetHicon()
                 cirBmp.Dispose()
-                Dim myCursor As New Cursor(ao)
+                Dim myCursor As New Cursor(hIcon)
                 Dim oldCursor As Cursor = Me.Cursor
                 Me.Cursor = myCursor
                 If oldCursor IsNot Cursors.Default Then oldCursor.Dispose()
