@@ -1846,9 +1846,9 @@ Public Class Board
 
             If mObject.形状 = 9 Then
 
-                Dim eWidh As Integer = mObject.线宽 + 10
+                Dim cursorSize As Integer = mObject.线宽 + 10
 
-                Dim cirBmp As New Bitmap(eWidh, eWidh)
+                Dim cirBmp As New Bitmap(cursorSize, cursorSize)
                 Using g As Graphics = Graphics.FromImage(cirBmp)
                     Dim mycolor As Color
                     Select Case mObject.颜色
@@ -1860,7 +1860,7 @@ Public Class Board
 
                     Dim myPen As New Pen(mycolor, 2)
 
-                    g.DrawEllipse(myPen, 2, 2, eWidh - 4, eWidh - 4)
+                    g.DrawEllipse(myPen, 2, 2, cursorSize - 4, cursorSize - 4)
                     g.Dispose()
                 End Using
                 Dim hIcon As IntPtr = cirBmp.GetHicon()
@@ -1872,9 +1872,9 @@ Public Class Board
 
 
             Else
-                Dim eWidh As Integer = mObject.线宽 + 6
+                Dim cursorSize As Integer = mObject.线宽 + 6
 
-                Dim cirBmp As New Bitmap(eWidh, eWidh)
+                Dim cirBmp As New Bitmap(cursorSize, cursorSize)
                 Using g As Graphics = Graphics.FromImage(cirBmp)
                     Dim mycolor As Color
                     Select Case mObject.颜色
@@ -1887,8 +1887,8 @@ Public Class Board
                     Dim myBrush As New SolidBrush(mycolor)
                     ' Each bar is a quarter of the size thick and centred. With width 5 the size
                     ' is 11, so each bar is CInt(2.75) = 3 thick and starts at CInt(4.125) = 4.
-                    g.FillRectangle(myBrush, New Rectangle(0, CInt((eWidh - eWidh / 4) / 2), eWidh, CInt(eWidh / 4)))
-                    g.FillRectangle(myBrush, New Rectangle(CInt((eWidh - eWidh / 4) / 2), 0, CInt(eWidh / 4), eWidh))
+                    g.FillRectangle(myBrush, New Rectangle(0, CInt((cursorSize - cursorSize / 4) / 2), cursorSize, CInt(cursorSize / 4)))
+                    g.FillRectangle(myBrush, New Rectangle(CInt((cursorSize - cursorSize / 4) / 2), 0, CInt(cursorSize / 4), cursorSize))
 
                     g.Dispose()
                 End Using
