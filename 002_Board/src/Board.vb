@@ -62,9 +62,7 @@ Public Class Board
         Panel图形.Visible = False
         Panel透明度.Visible = False
     End Sub
-    Private Sub AssignObjLinWidth(ByVal LW As Byte)
-        Dim LWidth As Byte
-        LWidth = LW
+    Private Sub AssignObjLinWidth(ByVal LWidth As Byte)
         If 画笔对象1.chageBackColor Then
             画笔对象1.线宽 = LWidth
         ElseIf 画笔对象2.chageBackColor Then
@@ -83,10 +81,8 @@ Public Class Board
     ''' Only the three pens take a line type; with any other tool selected the call changes nothing.
     ''' A value outside 1 to 4 is stored in 线型 but leaves 形状 and the button image as they were.
     ''' </summary>
-    Private Sub AssignObjLinType(ByVal LT As Byte)
+    Private Sub AssignObjLinType(ByVal LType As Byte)
 
-        Dim LType As Byte
-        LType = LT
         If 画笔对象1.chageBackColor Then
             画笔对象1.线型 = LType
             Select Case LType
@@ -141,10 +137,7 @@ Public Class Board
     ''' Maps one of the eight names used by the swatches to a Color. An unknown name leaves the
     ''' colour unchanged. 橡皮刷对象 is not in this chain, so with it selected nothing changes.
     ''' </summary>
-    Private Sub AssignObjColor(ByVal mColor As String)
-
-        Dim Col As String
-        Col = mColor
+    Private Sub AssignObjColor(ByVal Col As String)
 
         If 画笔对象1.chageBackColor Then
             Select Case Col
@@ -246,8 +239,7 @@ Public Class Board
     ''' <summary>
     ''' 橡皮刷对象 is not in this chain either, so its opacity stays at the 100 set on load.
     ''' </summary>
-    Private Sub AssignObjTransp(ByVal tran As Integer)
-        Dim ttrans As Integer = tran
+    Private Sub AssignObjTransp(ByVal ttrans As Integer)
 
         If 画笔对象1.chageBackColor Then
             画笔对象1.透明度 = ttrans
@@ -709,8 +701,7 @@ Public Class Board
     ''' Only 三角, 圆形 and 矩形 change the highlight; any other value leaves it as it is.
     ''' </summary>
     Private Sub check_geometric(ByVal geo As Byte)
-        Dim mgeo As Byte = geo
-        Select Case mgeo
+        Select Case geo
             Case shape.三角
                 PictureBox三角.BackColor = Color.LightGreen
                 PictureBox圆形.BackColor = Color.Transparent
@@ -837,8 +828,7 @@ Public Class Board
     ''' Only the six widths offered, 1, 3, 5, 10, 20 and 30, select a row. Any other width leaves
     ''' every isSelect flag as it was.
     ''' </summary>
-    Private Sub Check_Lwidth(ByVal w As Byte)
-        Dim LineWid As Byte = w
+    Private Sub Check_Lwidth(ByVal LineWid As Byte)
         Select Case LineWid
             Case 1
                 LineWidth1.isSelect = True
@@ -993,8 +983,7 @@ Public Class Board
         Panel线型.Visible = False
 
     End Sub
-    Private Sub Check_Ltype(ByVal type As Byte)
-        Dim LinType As Byte = type
+    Private Sub Check_Ltype(ByVal LinType As Byte)
         Select Case LinType
             Case 1
                 LineType1.isSelect = True
@@ -1101,9 +1090,7 @@ Public Class Board
     End Sub
     Private Sub ColorClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Dim Col As String
-        Col = sender.ToString()
-        AssignObjColor(Col)
+        AssignObjColor(sender.ToString())
 
         Panel颜色.Visible = False
     End Sub
@@ -1113,8 +1100,7 @@ Public Class Board
     ''' Highlights the swatch whose name matches. An unknown name leaves every isSelect flag as it
     ''' was.
     ''' </summary>
-    Private Sub Check_Color(ByVal colstr As String)
-        Dim Col As String = colstr
+    Private Sub Check_Color(ByVal Col As String)
         Select Case Col
             Case "白色"
                 MColor1.isSelect = True
@@ -1497,8 +1483,6 @@ Public Class Board
     ''' </summary>
     Private Sub GetSavePath()
         Dim CurrentPath As String
-        Dim publicPath As String
-        publicPath = My.Application.Info.DirectoryPath & "\publicPath.dat"
         CurrentPath = My.Application.Info.DirectoryPath & "\MyIMG"
         SavePath = CurrentPath
         ReadRegistry2(CurrentPath)
@@ -1524,9 +1508,7 @@ Public Class Board
             pathKey.SetValue("savepath", SavePath)
         Else
             If pathKey.ValueCount > 0 Then
-                Dim storedPath
-                storedPath = pathKey.GetValue("savepath")
-                SavePath = storedPath.ToString()
+                SavePath = pathKey.GetValue("savepath").ToString()
                 If Dir(SavePath, FileAttribute.Normal) = "" Then
                     System.IO.Directory.CreateDirectory(SavePath)
                 End If
