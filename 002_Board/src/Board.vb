@@ -2,8 +2,7 @@ Public Class Board
 
     ''' <summary>
     ''' Values 1 to 4 are the same numbers as the line-type choices, so a pen's 线型 n gives 形状 n in
-    ''' AssignObjLinType. The values are stored in Byte fields and compared with plain literals such
-    ''' as 9 in ChangCursor.
+    ''' AssignObjLinType. The values are stored in Byte fields.
     ''' </summary>
     Public Enum shape As Integer
         直线 = 1
@@ -305,48 +304,47 @@ Public Class Board
         glitterBmp = New Bitmap(Panel2.Width, Panel2.Height, Imaging.PixelFormat.Format32bppPArgb)
         AllBmp = New Bitmap(Panel2.Width, Panel2.Height, Imaging.PixelFormat.Format32bppPArgb)
         bufBmp = New Bitmap(Panel2.Width, Panel2.Height, Imaging.PixelFormat.Format32bppPArgb)
-        ' Defaults for each tool. For the pens, 线型 and 形状 are set in matching pairs, 1/1, 2/2 and
-        ' 4/4. The 形状 values 8, 9 and 6 below are shape.荧光笔, shape.橡皮刷 and shape.圆形.
+        ' Defaults for each tool. For the pens, 形状 is the shape with the same number as 线型.
         With 画笔对象1
             .透明度 = 100
             .线宽 = 5
             .线型 = 1
-            .形状 = 1
+            .形状 = shape.直线
             .颜色 = Color.Black
         End With
         With 画笔对象2
             .透明度 = 100
             .线宽 = 5
             .线型 = 2
-            .形状 = 2
+            .形状 = shape.虚线
             .颜色 = Color.Black
         End With
         With 画笔对象3
             .透明度 = 100
             .线宽 = 5
             .线型 = 4
-            .形状 = 4
+            .形状 = shape.任意线
             .颜色 = Color.Black
         End With
         With 荧光笔对象
             .透明度 = 100
             .线宽 = 5
             .线型 = 1
-            .形状 = 8
+            .形状 = shape.荧光笔
             .颜色 = Color.LightGreen
         End With
         With 橡皮刷对象
             .透明度 = 100
             .线宽 = 5
             .线型 = 1
-            .形状 = 9
+            .形状 = shape.橡皮刷
             .颜色 = Color.Black
         End With
         With 图形对象
             .透明度 = 100
             .线宽 = 5
             .线型 = 1
-            .形状 = 6
+            .形状 = shape.圆形
             .颜色 = Color.Black
         End With
 
@@ -1826,7 +1824,7 @@ Public Class Board
     Private Sub ChangCursor(ByVal mObject As pObject)
         If isLockScreen Then
 
-            If mObject.形状 = 9 Then
+            If mObject.形状 = shape.橡皮刷 Then
 
                 Dim cursorSize As Integer = mObject.线宽 + 10
 
