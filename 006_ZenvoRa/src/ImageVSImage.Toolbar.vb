@@ -47,7 +47,7 @@ Partial Public Class ImageVSImage
 
             Next
             If isOpenMainCam Then
-                ZoomOut()
+                ZoomIn()
             End If
         Else
             ' Every pane except the camera pane gets the command directly. On the camera pane, the
@@ -56,7 +56,7 @@ Partial Public Class ImageVSImage
             If formId <> VideoFormID Then ImgForm(formId).放大()
             If formId = VideoFormID Then
                 If PanelCam.Visible Then
-                    If isOpenMainCam Then ZoomOut()
+                    If isOpenMainCam Then ZoomIn()
                 Else
                     ImgForm(formId).放大()
                 End If
@@ -74,7 +74,7 @@ Partial Public Class ImageVSImage
                 ImgForm(i).缩小()
             Next
             If isOpenMainCam Then
-                ZoomIn()
+                ZoomOut()
             End If
 
 
@@ -82,7 +82,7 @@ Partial Public Class ImageVSImage
             If formId <> VideoFormID Then ImgForm(formId).缩小()
             If formId = VideoFormID Then
                 If PanelCam.Visible Then
-                    If isOpenMainCam Then ZoomIn()
+                    If isOpenMainCam Then ZoomOut()
                 Else
                     ImgForm(formId).缩小()
                 End If

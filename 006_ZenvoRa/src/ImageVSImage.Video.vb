@@ -51,7 +51,7 @@ Partial Public Class ImageVSImage
         橡皮刷 = 9
     End Enum
 
-    Private Sub ZoomOut()
+    Private Sub ZoomIn()
         Dim tmpWidth, tmpHeight As Integer
         Dim tmpW, tmpH As Integer
         If RoateCount = 0 Or RoateCount = 2 Then
@@ -87,7 +87,7 @@ Partial Public Class ImageVSImage
             图片起始Y = (tmpHeight - Me.PanelCam.Height) / 2
         End If
     End Sub '放大
-    Private Sub ZoomIn()
+    Private Sub ZoomOut()
         Dim tmpWidth, tmpHeight As Integer
         Dim tmpW, tmpH As Integer
         If RoateCount = 0 Or RoateCount = 2 Then
@@ -98,7 +98,7 @@ Partial Public Class ImageVSImage
             tmpW = ImgHeight
             tmpH = ImgWidth
         End If
-        ' Mirror of ZoomOut: magnification drops by 10, never below 10.
+        ' Mirror of ZoomIn: magnification drops by 10, never below 10.
         放大倍数 -= 10
         If 放大倍数 < 10 Then 放大倍数 = 10
         tmpWidth = (tmpW * 放大倍数 / 100)
@@ -399,7 +399,7 @@ Partial Public Class ImageVSImage
         If bufBmp IsNot Nothing Then
             gr_All.DrawImage(bufBmp, 0, 0, PanelCam.Width, PanelCam.Height)
         End If
-        ' The zoom percentage set in ZoomOut stays on screen for 3000 ms.
+        ' The zoom percentage set in ZoomIn stays on screen for 3000 ms.
         If GetTickCount - 临时文字时间 < 3000 Then
             Dim f As Font = New Font("黑体", 48)
             Dim b As New SolidBrush(Color.Red)
@@ -619,14 +619,14 @@ Partial Public Class ImageVSImage
                     ImgForm(i).缩小()
                 Next
                 If isOpenMainCam Then
-                    ZoomIn()
+                    ZoomOut()
                 End If
             Else
                 If isOpenMainCam Then
                     ' Without linkage, zoom applies only while the cursor is strictly inside the
                     ' video form's bounds.
                     If Cursor.Position.X > ImgForm(VideoFormID).Left And Cursor.Position.X < ImgForm(VideoFormID).Left + ImgForm(VideoFormID).Width And Cursor.Position.Y > ImgForm(VideoFormID).Top And Cursor.Position.Y < ImgForm(VideoFormID).Top + ImgForm(VideoFormID).Height Then
-                        ZoomIn()
+                        ZoomOut()
                     End If
                 End If
             End If
@@ -638,12 +638,12 @@ Partial Public Class ImageVSImage
                     ImgForm(i).放大()
                 Next
                 If isOpenMainCam Then
-                    ZoomOut()
+                    ZoomIn()
                 End If
             Else
                 If isOpenMainCam Then
                     If Cursor.Position.X > ImgForm(VideoFormID).Left And Cursor.Position.X < ImgForm(VideoFormID).Left + ImgForm(VideoFormID).Width And Cursor.Position.Y > ImgForm(VideoFormID).Top And Cursor.Position.Y < ImgForm(VideoFormID).Top + ImgForm(VideoFormID).Height Then
-                        ZoomOut()
+                        ZoomIn()
                     End If
                 End If
             End If
