@@ -100,14 +100,14 @@ Partial Public Class ImageVSImage
             Next
             ' The video turns the same way as the panes, as it does unlinked.
             If isOpenMainCam Then
-                RoatR()
+                RotateLeft()
             End If
 
         Else
             If formId <> VideoFormID Then ImgForm(formId).左旋转()
             If formId = VideoFormID Then
                 If PanelCam.Visible Then
-                    If isOpenMainCam Then RoatR()
+                    If isOpenMainCam Then RotateLeft()
                 Else
                     ImgForm(formId).左旋转()
                 End If
@@ -123,14 +123,14 @@ Partial Public Class ImageVSImage
                 ImgForm(i).右旋转()
             Next
             If isOpenMainCam Then
-                RoatL()
+                RotateRight()
             End If
 
         Else
             If formId <> VideoFormID Then ImgForm(formId).右旋转()
             If formId = VideoFormID Then
                 If PanelCam.Visible Then
-                    If isOpenMainCam Then RoatL()
+                    If isOpenMainCam Then RotateRight()
                 Else
                     ImgForm(formId).右旋转()
                 End If

@@ -110,7 +110,7 @@ Partial Public Class ImageVSImage
         If tmpWidth >= PanelCam.Width Then 图片起始X = 图片起始X * 100 / 放大倍数
         If tmpHeight >= PanelCam.Height Then 图片起始Y = 图片起始Y * 100 / 放大倍数
     End Sub '缩小
-    Private Sub RoatL()
+    Private Sub RotateRight()
         ' RoateCount counts up through 0..3 and wraps, and 翻转角度 is RoateCount*90.
         RoateCount += 1
         If RoateCount > 3 Then
@@ -142,11 +142,11 @@ Partial Public Class ImageVSImage
         tmpY = 图片起始Y - CInt(tmpWidth / 2)
         图片起始X = tmpX + CInt(tmpWidth / 2)
         图片起始Y = tmpY + CInt(tmpHeight / 2)
-    End Sub '左转
+    End Sub '右转
 
-    Private Sub RoatR()
+    Private Sub RotateLeft()
 
-        ' This counts down through 3..0 and wraps, mirroring RoatL.
+        ' This counts down through 3..0 and wraps, mirroring RotateRight.
         RoateCount -= 1
         If RoateCount < 0 Then
             RoateCount = 3
@@ -176,7 +176,7 @@ Partial Public Class ImageVSImage
         图片起始X = tmpX + CInt(tmpWidth / 2)
         图片起始Y = tmpY + CInt(tmpHeight / 2)
 
-    End Sub '右转
+    End Sub '左转
     Public Sub TakePhoto()
         Me.Invoke(New EventHandler(AddressOf 拍照))
     End Sub
