@@ -172,15 +172,15 @@ Partial Public Class ImageVSImage
     ''' </summary>
     Private Sub check_geometric(ByVal geo As Byte)
         Select Case geo
-            Case 5 '三角
+            Case shape.三角
                 PictureBox三角.BackColor = System.Drawing.Color.LightGreen
                 PictureBox圆形.BackColor = System.Drawing.Color.Transparent
                 PictureBox矩形.BackColor = System.Drawing.Color.Transparent
-            Case 6 '圆形
+            Case shape.圆形
                 PictureBox三角.BackColor = System.Drawing.Color.Transparent
                 PictureBox圆形.BackColor = System.Drawing.Color.LightGreen
                 PictureBox矩形.BackColor = System.Drawing.Color.Transparent
-            Case 7 '矩形
+            Case shape.矩形
                 PictureBox三角.BackColor = System.Drawing.Color.Transparent
                 PictureBox圆形.BackColor = System.Drawing.Color.Transparent
                 PictureBox矩形.BackColor = System.Drawing.Color.LightGreen
@@ -203,7 +203,7 @@ Partial Public Class ImageVSImage
         PictureBox三角.BackColor = System.Drawing.Color.LightGreen
         PictureBox圆形.BackColor = System.Drawing.Color.Transparent
         PictureBox矩形.BackColor = System.Drawing.Color.Transparent
-        图形对象.形状 = 5
+        图形对象.形状 = shape.三角
         ' Code 5 is now stored. Painting is re-enabled with the existing mIsPaint, which the shape
         ' button's Click set to True before the pop-up opened.
         Panel图形.Visible = False
@@ -222,7 +222,7 @@ Partial Public Class ImageVSImage
         PictureBox三角.BackColor = System.Drawing.Color.Transparent
         PictureBox圆形.BackColor = System.Drawing.Color.LightGreen
         PictureBox矩形.BackColor = System.Drawing.Color.Transparent
-        图形对象.形状 = 6
+        图形对象.形状 = shape.圆形
         ' Code 6 is now stored; painting keeps the existing mIsPaint.
         Panel图形.Visible = False
         EnableImgformPaint(mIsPaint)
@@ -240,7 +240,7 @@ Partial Public Class ImageVSImage
         PictureBox三角.BackColor = System.Drawing.Color.Transparent
         PictureBox圆形.BackColor = System.Drawing.Color.Transparent
         PictureBox矩形.BackColor = System.Drawing.Color.LightGreen
-        图形对象.形状 = 7
+        图形对象.形状 = shape.矩形
         ' Code 7 is now stored; painting keeps the existing mIsPaint.
         Panel图形.Visible = False
         EnableImgformPaint(mIsPaint)

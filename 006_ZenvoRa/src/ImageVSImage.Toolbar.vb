@@ -377,7 +377,7 @@ Partial Public Class ImageVSImage
 
             ' Shape 9 gets a ring cursor. For 线宽 = 4 the bitmap is 14x14 and the ring is drawn at
             ' (2, 2) with a size of 10x10.
-            If mObject.形状 = 9 Then
+            If mObject.形状 = shape.橡皮刷 Then
                 Dim cHeight As Integer = mObject.线宽 + 10
                 Dim tmpcursor As New Bitmap(cHeight, cHeight)
                 Using g As Graphics = Graphics.FromImage(tmpcursor)
@@ -413,7 +413,7 @@ Partial Public Class ImageVSImage
                     End If
                     ' For shape 8, a LightGreen setting is drawn as Green in the cursor; the
                     ' tool's stored colour is not changed.
-                    If mObject.形状 = 8 Then
+                    If mObject.形状 = shape.荧光笔 Then
                         If bColor = Color.LightGreen Then
                             bColor = Color.Green
                         End If
@@ -478,16 +478,16 @@ Partial Public Class ImageVSImage
             Select Case SelLineType
                 Case 1
                     PictureBox画笔1.BackgroundImage = My.Resources.PenLine_Normal_0
-                    画笔对象1.形状 = 2
+                    画笔对象1.形状 = shape.直线
                 Case 2
                     PictureBox画笔1.BackgroundImage = My.Resources.PenDash_Normal_0
-                    画笔对象1.形状 = 3
+                    画笔对象1.形状 = shape.虚线
                 Case 3
                     PictureBox画笔1.BackgroundImage = My.Resources.PenArrow_Normal_0
-                    画笔对象1.形状 = 4
+                    画笔对象1.形状 = shape.箭头
                 Case 4
                     PictureBox画笔1.BackgroundImage = My.Resources.PenCurve_Normal_0
-                    画笔对象1.形状 = 1
+                    画笔对象1.形状 = shape.任意线
             End Select
             Exit Sub
         End If
@@ -496,16 +496,16 @@ Partial Public Class ImageVSImage
             Select Case SelLineType
                 Case 1
                     PictureBox画笔2.BackgroundImage = My.Resources.PenLine_Normal_0
-                    画笔对象2.形状 = 2
+                    画笔对象2.形状 = shape.直线
                 Case 2
                     PictureBox画笔2.BackgroundImage = My.Resources.PenDash_Normal_0
-                    画笔对象2.形状 = 3
+                    画笔对象2.形状 = shape.虚线
                 Case 3
                     PictureBox画笔2.BackgroundImage = My.Resources.PenArrow_Normal_0
-                    画笔对象2.形状 = 4
+                    画笔对象2.形状 = shape.箭头
                 Case 4
                     PictureBox画笔2.BackgroundImage = My.Resources.PenCurve_Normal_0
-                    画笔对象2.形状 = 1
+                    画笔对象2.形状 = shape.任意线
             End Select
             Exit Sub
         End If
@@ -514,16 +514,16 @@ Partial Public Class ImageVSImage
             Select Case SelLineType
                 Case 1
                     PictureBox画笔3.BackgroundImage = My.Resources.PenLine_Normal_0
-                    画笔对象3.形状 = 2
+                    画笔对象3.形状 = shape.直线
                 Case 2
                     PictureBox画笔3.BackgroundImage = My.Resources.PenDash_Normal_0
-                    画笔对象3.形状 = 3
+                    画笔对象3.形状 = shape.虚线
                 Case 3
                     PictureBox画笔3.BackgroundImage = My.Resources.PenArrow_Normal_0
-                    画笔对象3.形状 = 4
+                    画笔对象3.形状 = shape.箭头
                 Case 4
                     PictureBox画笔3.BackgroundImage = My.Resources.PenCurve_Normal_0
-                    画笔对象3.形状 = 1
+                    画笔对象3.形状 = shape.任意线
                 Case Else
             End Select
             Exit Sub
