@@ -56,7 +56,7 @@ Partial Public Class ImageVSImage
         ' This ends every other process named "ZenvoRa" by force, without asking it to close. A
         ' process that ends during the scan is skipped.
         For i = 0 To mProcess.Length - 1
-            ps = CType(mProcess(i), Process)
+            ps = mProcess(i)
 
             Try
                 If ps.ProcessName = "ZenvoRa" AndAlso ps.Id <> Process.GetCurrentProcess().Id Then
@@ -95,7 +95,7 @@ Partial Public Class ImageVSImage
 
         ' CloseMainWindow only asks these programs to close; they may refuse or keep running.
         For i = 0 To mProcess.Length - 1
-            ps = CType(mProcess(i), Process)
+            ps = mProcess(i)
 
             Try
                 If ps.ProcessName = "SyvolioShow" Then

@@ -359,7 +359,7 @@ Partial Public Class ImageVSImage
             w = (ImgHeight * 放大倍数 / 100)
             h = (ImgWidth * 放大倍数 / 100)
         End If
-        If ptr <> CType(0, IntPtr) Then
+        If ptr <> IntPtr.Zero Then
 
 
             gr_All.Clear(Color.FromArgb(50, 50, 50))
