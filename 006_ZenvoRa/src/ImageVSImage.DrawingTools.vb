@@ -303,9 +303,7 @@ Partial Public Class ImageVSImage
     ''' throw before the width is assigned, so the panel stays open.
     ''' </summary>
     Private Sub LineWidthClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
-        Dim x As Byte
-        x = CByte(seder.ToString())
-        AssignObjLinWidth(x)
+        AssignObjLinWidth(CByte(seder.ToString()))
         Panel线宽.Visible = False
         SetPainting()
 
@@ -472,9 +470,7 @@ Partial Public Class ImageVSImage
     ''' CByte throws before anything is assigned or hidden.
     ''' </summary>
     Private Sub LineTypeClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
-        Dim x As Byte
-        x = CByte(seder.ToString())
-        AssignObjLinType(x)
+        AssignObjLinType(CByte(seder.ToString()))
         Panel线型.Visible = False
         SetPainting()
 
@@ -603,9 +599,7 @@ Partial Public Class ImageVSImage
     ''' names Check_Color knows.
     ''' </summary>
     Private Sub ColorClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
-        Dim x As String
-        x = seder.ToString()
-        AssignObjColor(x)
+        AssignObjColor(seder.ToString())
         Panel颜色.Visible = False
         SetPainting()
 
@@ -614,10 +608,8 @@ Partial Public Class ImageVSImage
     ''' The name must equal one of the eight strings exactly. Any other name changes no flag and
     ''' leaves the previous swatch marked.
     ''' </summary>
-    Private Sub Check_Color(ByVal colstr As String)
+    Private Sub Check_Color(ByVal xColor As String)
 
-        Dim xColor As String
-        xColor = colstr
         Select Case xColor
             Case "白色"
                 Me.MColor1.isSelect = True
@@ -704,10 +696,8 @@ Partial Public Class ImageVSImage
     ''' </summary>
     Private Function getColorName(ByVal xColor As System.Drawing.Color) As String
         Dim cname As String = "黑色"
-        Dim mColor As System.Drawing.Color
-        mColor = xColor
 
-        Select Case mColor
+        Select Case xColor
             Case System.Drawing.Color.White
                 cname = "白色"
             Case System.Drawing.Color.Yellow

@@ -46,7 +46,6 @@ Partial Public Class ImageVSImage
     End Sub
 
     Private Sub ImageVSImage_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim ii As Integer = 0
 
         Dim ps As Process
         Dim i As Integer
@@ -86,7 +85,6 @@ Partial Public Class ImageVSImage
     End Sub
 
     Public Sub WindowInit()
-        Dim ii As Integer = 0
 
         Dim ps As Process
         Dim i As Integer

@@ -329,28 +329,22 @@ Partial Public Class ImageVSImage
     Private Function Get_Object() As pObject
         Dim tmpObj As New pObject
         If 画笔对象1.chageBackColor Then
-            tmpObj = 画笔对象1
-            Return tmpObj
+            Return 画笔对象1
         End If
         If 画笔对象2.chageBackColor Then
-            tmpObj = 画笔对象2
-            Return tmpObj
+            Return 画笔对象2
         End If
         If 画笔对象3.chageBackColor Then
-            tmpObj = 画笔对象3
-            Return tmpObj
+            Return 画笔对象3
         End If
         If 荧光笔对象.chageBackColor Then
-            tmpObj = 荧光笔对象
-            Return tmpObj
+            Return 荧光笔对象
         End If
         If 橡皮刷对象.chageBackColor Then
-            tmpObj = 橡皮刷对象
-            Return tmpObj
+            Return 橡皮刷对象
         End If
         If 图形对象.chageBackColor Then
-            tmpObj = 图形对象
-            Return tmpObj
+            Return 图形对象
         End If
         Return tmpObj
     End Function
@@ -439,8 +433,7 @@ Partial Public Class ImageVSImage
     ''' The width goes only to the first selected tool, the eraser included. A Byte limits it to
     ''' 0–255.
     ''' </summary>
-    Private Sub AssignObjLinWidth(ByVal LW As Byte)
-        Dim SelLineWidth As Byte = LW
+    Private Sub AssignObjLinWidth(ByVal SelLineWidth As Byte)
         If 画笔对象1.chageBackColor = True Then
             画笔对象1.线宽 = SelLineWidth
             Exit Sub
@@ -471,8 +464,7 @@ Partial Public Class ImageVSImage
     ''' icon. Any other type sets 线型 but leaves 形状 and the icon unchanged. For the highlighter,
     ''' eraser or shape tool, nothing happens.
     ''' </summary>
-    Private Sub AssignObjLinType(ByVal LT As Byte)
-        Dim SelLineType As Byte = LT
+    Private Sub AssignObjLinType(ByVal SelLineType As Byte)
         If 画笔对象1.chageBackColor Then
             画笔对象1.线型 = SelLineType
             Select Case SelLineType
@@ -535,8 +527,7 @@ Partial Public Class ImageVSImage
     ''' The colour name must match one of the eight literals exactly; any other string leaves the
     ''' colour unchanged. "绿色" is stored as LightGreen, not Green. The eraser takes no colour.
     ''' </summary>
-    Private Sub AssignObjColor(ByVal mColor As String)
-        Dim SelColor As String = mColor
+    Private Sub AssignObjColor(ByVal SelColor As String)
         If 画笔对象1.chageBackColor Then
             Select Case SelColor
                 Case "白色"
@@ -649,8 +640,7 @@ Partial Public Class ImageVSImage
     ''' The transparency goes to the first selected tool among the three pens, the highlighter and
     ''' the shape tool. The eraser is never given one.
     ''' </summary>
-    Private Sub AssignObjTransp(ByVal tran As Integer)
-        Dim SelTransp As Integer = tran
+    Private Sub AssignObjTransp(ByVal SelTransp As Integer)
         If 画笔对象1.chageBackColor Then
             画笔对象1.透明度 = SelTransp
 

@@ -204,9 +204,7 @@ Partial Public Class ImageVSImage
         ' Requests three bytes per pixel for 24bpp frames, minus one; for example, 640x480 gives
         ' 921599.
         bufo = getbuf(ImgWidth * ImgHeight * 3 - 1)
-        Dim state As Integer
-        state = previewDeviceA(mMainCam.id, mMainCam.videoMode, ImgWidth, ImgHeight, callback)
-        Return state
+        Return previewDeviceA(mMainCam.id, mMainCam.videoMode, ImgWidth, ImgHeight, callback)
     End Function
 
     Private Sub CamControl_Load()
