@@ -302,8 +302,8 @@ Partial Public Class ImageVSImage
     ''' CByte needs the sender's text to be a whole number from 0 to 255. Any other text makes CByte
     ''' throw before the width is assigned, so the panel stays open.
     ''' </summary>
-    Private Sub LineWidthClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
-        AssignObjLinWidth(CByte(seder.ToString()))
+    Private Sub LineWidthClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        AssignObjLinWidth(CByte(sender.ToString()))
         Panel线宽.Visible = False
         SetPainting()
 
@@ -469,8 +469,8 @@ Partial Public Class ImageVSImage
     ''' Same rule as LineWidthClick: the sender's text must convert to a Byte from 0 to 255, or
     ''' CByte throws before anything is assigned or hidden.
     ''' </summary>
-    Private Sub LineTypeClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
-        AssignObjLinType(CByte(seder.ToString()))
+    Private Sub LineTypeClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        AssignObjLinType(CByte(sender.ToString()))
         Panel线型.Visible = False
         SetPainting()
 
@@ -598,8 +598,8 @@ Partial Public Class ImageVSImage
     ''' The sender's text is passed on as the colour name as is, with no check against the eight
     ''' names Check_Color knows.
     ''' </summary>
-    Private Sub ColorClick(ByVal seder As System.Object, ByVal e As System.EventArgs)
-        AssignObjColor(seder.ToString())
+    Private Sub ColorClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        AssignObjColor(sender.ToString())
         Panel颜色.Visible = False
         SetPainting()
 
