@@ -424,12 +424,12 @@ Partial Public Class ImageVSImage
                 ' In linked mode this view and the first ScreenType comparison forms move by the
                 ' same delta. ImgForm must hold at least ScreenType entries.
                 If isAllMove Then
-                    Dim xxx As Integer = e.X - 上次坐标.X
-                    Dim yyy As Integer = e.Y - 上次坐标.Y
-                    视频联动移动(xxx, yyy)
+                    Dim dx As Integer = e.X - 上次坐标.X
+                    Dim dy As Integer = e.Y - 上次坐标.Y
+                    视频联动移动(dx, dy)
                     Dim i As Integer
                     For i = 0 To ScreenType - 1
-                        ImgForm(i).Linkage(xxx, yyy)
+                        ImgForm(i).Linkage(dx, dy)
                     Next
                     上次坐标 = e.Location
                 Else
