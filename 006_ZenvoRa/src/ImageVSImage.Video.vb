@@ -221,16 +221,16 @@ Partial Public Class ImageVSImage
     Private Function GetCamFormat(ByVal id As Integer) As Integer
         Dim formats(1023) As Integer
         Dim names(1023) As Byte
-        Dim hxcount As Integer = CAM_EnumFormat(id, formats, names)
-        Dim tempFor As Integer = 0
-        Dim myformatcount As Integer = 0
-        For i As Integer = 0 To hxcount * 3 - 1 Step 3
-            If formats(i) <> tempFor Then
-                myformatcount += formats(i)
-                tempFor = formats(i)
+        Dim entryCount As Integer = CAM_EnumFormat(id, formats, names)
+        Dim lastFormat As Integer = 0
+        Dim formatSum As Integer = 0
+        For i As Integer = 0 To entryCount * 3 - 1 Step 3
+            If formats(i) <> lastFormat Then
+                formatSum += formats(i)
+                lastFormat = formats(i)
             End If
         Next
-        Return myformatcount
+        Return formatSum
     End Function
 
     Private Function GetCamPixWidths(ByVal id As Integer, ByVal format As Integer) As Integer()
@@ -248,9 +248,9 @@ Partial Public Class ImageVSImage
     Private Function GetCamPix(ByVal id As Integer, ByVal format As Integer, ByVal offset As Integer) As Integer()
         Dim formats(1023) As Integer
         Dim names(1023) As Byte
-        Dim hxcount As Integer = CAM_EnumFormat(id, formats, names)
+        Dim entryCount As Integer = CAM_EnumFormat(id, formats, names)
         Dim pix As New List(Of Integer)
-        For i As Integer = 0 To hxcount * 3 - 1 Step 3
+        For i As Integer = 0 To entryCount * 3 - 1 Step 3
             If formats(i) = format Then pix.Add(formats(i + offset))
         Next
         Return pix.ToArray()
