@@ -255,13 +255,13 @@ Partial Public Class ImageVSImage
     End Sub
 
     ''' <summary>
-    ''' Clears drawings on screens 0 to ScreenType - 1. With ScreenType at 0 or below, the loop does
+    ''' Clears drawings on screens 0 to PaneCount - 1. With PaneCount at 0 or below, the loop does
     ''' not run and no screen is cleared. The 50 ms pause blocks the UI thread for that time.
     ''' </summary>
     Private Sub PictureBox删除_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox删除.Click
         System.Threading.Thread.Sleep(50)
         HidePanel()
-        For i As Integer = 0 To ScreenType - 1
+        For i As Integer = 0 To PaneCount - 1
             ImgForm(i).delete() '删除所有对象
         Next
 

@@ -260,9 +260,9 @@ Partial Public Class ImageVSImage
         ' sender.ToString must be the pane ID as a whole number, or CInt throws.
         Me.formId = CInt(sender.ToString)
 
-        ' Only the first ScreenType panes are touched; removed panes stay in ImgForm but are
+        ' Only the first PaneCount panes are touched; removed panes stay in ImgForm but are
         ' skipped.
-        For i As Integer = 0 To ScreenType - 1
+        For i As Integer = 0 To PaneCount - 1
             If i = Me.formId Then
                 ImgForm(i).SetSelectStatus(True)
             Else
@@ -311,7 +311,7 @@ Partial Public Class ImageVSImage
         tValue = CInt(tID.Substring(tmid + 1, tID.Length - tmid - 1))
 
         ' Every live pane gets the change, including the one that raised it.
-        For i = 0 To ScreenType - 1
+        For i = 0 To PaneCount - 1
             ImgForm(i).Linkage(thIndex, tValue)
         Next
 
@@ -339,7 +339,7 @@ Partial Public Class ImageVSImage
 
         ' Asking for the current count returns at once, so nothing is re-laid out or cleared.
         Select Case fcount
-            Case Me.ScreenType
+            Case Me.PaneCount
                 Exit Sub
             Case Else
                 ' The Controls collection cannot change while For Each walks it, so each removal
@@ -361,10 +361,10 @@ Partial Public Class ImageVSImage
         End Select
 
         '添加控件
-        If fcount > Me.ScreenType Then
+        If fcount > Me.PaneCount Then
             ' Only panes from the old count upward are created; panes below it are kept and just
             ' moved.
-            For i As Integer = Me.ScreenType To fcount - 1
+            For i As Integer = Me.PaneCount To fcount - 1
                 ImgForm(i) = New imageVSform.imageVSform
                 ImgForm(i).ID = i
 
@@ -382,7 +382,7 @@ Partial Public Class ImageVSImage
             Next
         End If
 
-        ScreenType = fcount
+        PaneCount = fcount
 
         Dim tImgformtop As Integer = 0
         Dim tImgformLeft As Integer = 0
@@ -397,36 +397,36 @@ Partial Public Class ImageVSImage
         ' Only 1, 2, 3, 4, 6, 8, 16, 32 and 64 have a layout here; any other count leaves tWidth
         ' and tHeight at 0. Columns x rows: 4 = 2x2, 6 = 3x2, 8 = 4x2, 16 = 4x4, 32 = 8x4, 64 =
         ' 8x8.
-        If Me.ScreenType = 1 Then
+        If Me.PaneCount = 1 Then
             tHeight = Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height
             tWidth = Me.Width - 6 - Me.Panel14.Width
-        ElseIf Me.ScreenType = 2 Then
+        ElseIf Me.PaneCount = 2 Then
             tHeight = Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height
             tWidth = (Me.Width - 6 - Me.Panel14.Width) / 2
-        ElseIf Me.ScreenType = 3 Then
+        ElseIf Me.PaneCount = 3 Then
             tHeight = Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height
             tWidth = (Me.Width - 6 - Me.Panel14.Width) / 3
-        ElseIf Me.ScreenType = 4 Then
+        ElseIf Me.PaneCount = 4 Then
             tHeight = (Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height) / 2
             tWidth = (Me.Width - 6 - Me.Panel14.Width) / 2
             tOffset = 2
-        ElseIf Me.ScreenType = 6 Then
+        ElseIf Me.PaneCount = 6 Then
             tHeight = (Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height) / 2
             tWidth = (Me.Width - 6 - Me.Panel14.Width) / 3
             tOffset = 3
-        ElseIf Me.ScreenType = 8 Then
+        ElseIf Me.PaneCount = 8 Then
             tHeight = (Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height) / 2
             tWidth = (Me.Width - 6 - Me.Panel14.Width) / 4
             tOffset = 4
-        ElseIf Me.ScreenType = 16 Then
+        ElseIf Me.PaneCount = 16 Then
             tHeight = (Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height) / 4
             tWidth = (Me.Width - 6 - Me.Panel14.Width) / 4
             tOffset = 4
-        ElseIf Me.ScreenType = 32 Then
+        ElseIf Me.PaneCount = 32 Then
             tHeight = (Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height) / 4
             tWidth = (Me.Width - 6 - Me.Panel14.Width) / 8
             tOffset = 8
-        ElseIf Me.ScreenType = 64 Then
+        ElseIf Me.PaneCount = 64 Then
             tHeight = (Me.Height - Me.Panel7.Height - Me.ToolStrip1.Height) / 8
             tWidth = (Me.Width - 6 - Me.Panel14.Width) / 8
             tOffset = 8
@@ -435,8 +435,8 @@ Partial Public Class ImageVSImage
 
         tImgformLeft = 0
         tImgformtop = 0
-        For i As Integer = 0 To Me.ScreenType - 1
-            If Me.ScreenType > 3 Then
+        For i As Integer = 0 To Me.PaneCount - 1
+            If Me.PaneCount > 3 Then
                 ' tOffset is the column count, and every tOffset panes start a new row. With 16
                 ' panes (4 columns), pane 4 goes to row 1, column 0. Layouts of 1 to 3 panes stay
                 ' in one row.
@@ -480,7 +480,7 @@ Partial Public Class ImageVSImage
 
 
         ' The selected pane was removed, so selection falls back to pane 0.
-        If Me.formId > ScreenType - 1 Then
+        If Me.formId > PaneCount - 1 Then
             Me.formId = 0
             ImgForm(0).SetSelectStatus(True)
         End If

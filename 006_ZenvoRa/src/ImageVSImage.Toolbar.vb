@@ -39,9 +39,9 @@ Partial Public Class ImageVSImage
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
 
         If isAllMove Then
-            ' Linked mode sends the command to each of the first ScreenType panes, so ImgForm must
+            ' Linked mode sends the command to each of the first PaneCount panes, so ImgForm must
             ' hold at least that many forms. The camera also gets it, but only if it opened.
-            For i As Integer = 0 To ScreenType - 1
+            For i As Integer = 0 To PaneCount - 1
 
                 ImgForm(i).放大()
 
@@ -69,7 +69,7 @@ Partial Public Class ImageVSImage
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
 
         If isAllMove Then
-            For i As Integer = 0 To ScreenType - 1
+            For i As Integer = 0 To PaneCount - 1
 
                 ImgForm(i).缩小()
             Next
@@ -94,7 +94,7 @@ Partial Public Class ImageVSImage
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
 
         If isAllMove Then
-            For i As Integer = 0 To ScreenType - 1
+            For i As Integer = 0 To PaneCount - 1
 
                 ImgForm(i).左旋转()
             Next
@@ -118,7 +118,7 @@ Partial Public Class ImageVSImage
     End Sub
     Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         If isAllMove Then
-            For i As Integer = 0 To ScreenType - 1
+            For i As Integer = 0 To PaneCount - 1
 
                 ImgForm(i).右旋转()
             Next
@@ -140,7 +140,7 @@ Partial Public Class ImageVSImage
     End Sub
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
         If isAllMove Then
-            For i As Integer = 0 To ScreenType - 1
+            For i As Integer = 0 To PaneCount - 1
 
                 ImgForm(i).实际大小()
             Next
@@ -163,7 +163,7 @@ Partial Public Class ImageVSImage
     End Sub
     Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
         If isAllMove Then
-            For i As Integer = 0 To ScreenType - 1
+            For i As Integer = 0 To PaneCount - 1
 
                 ImgForm(i).适合大小()
             Next
@@ -675,25 +675,25 @@ Partial Public Class ImageVSImage
         Dim i As Integer
         If isEnable Then
             Dim tmpshape As Byte = CheckShape()
-            For i = 0 To ScreenType - 1
+            For i = 0 To PaneCount - 1
                 ImgForm(i).EnablePaint(True)
                 ImgForm(i).SetPainting(tmpshape, 线宽, 颜色, 透明度)
             Next
         Else
-            For i = 0 To ScreenType - 1
+            For i = 0 To PaneCount - 1
                 ImgForm(i).EnablePaint(False)
                 ImgForm(i).SetPainting(mshape, 线宽, 颜色, 透明度)
             Next
         End If
     End Sub
     ''' <summary>
-    ''' This pushes the current painting settings to the first ScreenType panes without changing
+    ''' This pushes the current painting settings to the first PaneCount panes without changing
     ''' whether painting is enabled.
     ''' </summary>
     Public Sub SetPainting()
         Dim i As Integer
         Dim tmpshape As Byte = CheckShape()
-        For i = 0 To ScreenType - 1
+        For i = 0 To PaneCount - 1
             ImgForm(i).SetPainting(tmpshape, 线宽, 颜色, 透明度)
         Next
     End Sub

@@ -421,14 +421,14 @@ Partial Public Class ImageVSImage
 
         If isOpenMainCam Then
             If e.Button = Windows.Forms.MouseButtons.Left And 左键按下 And Not mIsPaint Then
-                ' In linked mode this view and the first ScreenType comparison forms move by the
-                ' same delta. ImgForm must hold at least ScreenType entries.
+                ' In linked mode this view and the first PaneCount comparison forms move by the
+                ' same delta. ImgForm must hold at least PaneCount entries.
                 If isAllMove Then
                     Dim dx As Integer = e.X - 上次坐标.X
                     Dim dy As Integer = e.Y - 上次坐标.Y
                     视频联动移动(dx, dy)
                     Dim i As Integer
-                    For i = 0 To ScreenType - 1
+                    For i = 0 To PaneCount - 1
                         ImgForm(i).Linkage(dx, dy)
                     Next
                     上次坐标 = e.Location
@@ -613,7 +613,7 @@ Partial Public Class ImageVSImage
 
             Dim i As Integer
             If isAllMove Then
-                For i = 0 To ScreenType - 1
+                For i = 0 To PaneCount - 1
                     ImgForm(i).缩小()
                 Next
                 If isOpenMainCam Then
@@ -632,7 +632,7 @@ Partial Public Class ImageVSImage
 
             Dim i As Integer
             If isAllMove Then
-                For i = 0 To ScreenType - 1
+                For i = 0 To PaneCount - 1
                     ImgForm(i).放大()
                 Next
                 If isOpenMainCam Then
@@ -660,13 +660,13 @@ Partial Public Class ImageVSImage
         If isAllMove = False Then
             isAllMove = True
             Me.PictureBox联动.BackgroundImage = My.Resources.bound_down
-            For i = 0 To ScreenType - 1
+            For i = 0 To PaneCount - 1
                 ImgForm(i).SetIsLinkage(True)
             Next
         Else
             isAllMove = False
             Me.PictureBox联动.BackgroundImage = My.Resources.bound_up
-            For i = 0 To ScreenType - 1
+            For i = 0 To PaneCount - 1
                 ImgForm(i).SetIsLinkage(False)
             Next
         End If

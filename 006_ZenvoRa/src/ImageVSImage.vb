@@ -70,7 +70,7 @@ Partial Public Class ImageVSImage
     Dim goflag As Boolean = True
     Dim isHaveOpen As Boolean = False
     Dim selectPanel As Byte = 8 '选择工具条
-    Public ScreenType As Byte = 2 '截图类型0单帧 1全屏 2当前窗口 3数字摄像头 4模拟摄像头
+    Public PaneCount As Byte = 2 ' panes shown: 1, 2, 3, 4, 6, 8, 16, 32 or 64
     Dim SavePath As String
     Public tipsPath As String
     ''' <summary>
