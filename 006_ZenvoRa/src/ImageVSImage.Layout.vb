@@ -9,23 +9,23 @@ Partial Public Class ImageVSImage
 
     Sub callback_do(ByVal ptr As IntPtr, ByVal ww As Integer, ByVal hh As Integer)
         If goflag Then
-            ' Only 0, 90, 180 and 270 fill bufo; any other angle leaves bufo as it was, yet the UI
+            ' Only 0, 90, 180 and 270 fill frameBuffer; any other angle leaves frameBuffer as it was, yet the UI
             ' update is still queued.
             If Me.翻转角度 = 0 Then
-                rora0(ptr, ww, hh, bufo)
+                rora0(ptr, ww, hh, frameBuffer)
             End If
             If Me.翻转角度 = 90 Then
-                rora90(ptr, ww, hh, bufo)
+                rora90(ptr, ww, hh, frameBuffer)
             End If
             If Me.翻转角度 = 180 Then
-                rora180(ptr, ww, hh, bufo)
+                rora180(ptr, ww, hh, frameBuffer)
             End If
             If Me.翻转角度 = 270 Then
-                rora270(ptr, ww, hh, bufo)
+                rora270(ptr, ww, hh, frameBuffer)
             End If
             ' BeginInvoke queues 主头数据处理 on the form's UI thread and returns without waiting, so
-            ' bufo is read later on that thread; goflag stays False until then, so no later frame
-            ' overwrites bufo.
+            ' frameBuffer is read later on that thread; goflag stays False until then, so no later frame
+            ' overwrites frameBuffer.
             goflag = False
             Me.BeginInvoke(New EventHandler(AddressOf 主头数据处理))
         End If
@@ -33,7 +33,7 @@ Partial Public Class ImageVSImage
 
     'UI接口
     Public Sub 主头数据处理(ByVal sender As Object, ByVal e As System.EventArgs)
-        主头处理(bufo, 0, 0)
+        主头处理(frameBuffer, 0, 0)
     End Sub
 
     Sub HidePanel()

@@ -203,7 +203,7 @@ Partial Public Class ImageVSImage
         callback = New CamCallFunc(AddressOf callback_do)
         ' Requests three bytes per pixel for 24bpp frames, minus one; for example, 640x480 gives
         ' 921599.
-        bufo = getbuf(ImgWidth * ImgHeight * 3 - 1)
+        frameBuffer = getbuf(ImgWidth * ImgHeight * 3 - 1)
         Return previewDeviceA(mMainCam.id, mMainCam.videoMode, ImgWidth, ImgHeight, callback)
     End Function
 

@@ -25,7 +25,7 @@ Partial Public Class ImageVSImage
     ''' <summary>
     ''' Stays IntPtr.Zero until assigned, and is passed as it is to rora0 through rora270.
     ''' </summary>
-    Dim bufo As IntPtr
+    Dim frameBuffer As IntPtr
 
     ''' <summary>
     ''' The delegate given to native code must be held in a field such as callback for as long as
