@@ -89,7 +89,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z1_StartShowsTwoPanesAndListsTheCameras()
+    Public Sub StartShowsTwoPanesAndListsTheCameras()
         Dim f = Start()
         Try
             Assert.Equal(2, Panes(f).Count)
@@ -110,7 +110,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z2_LayoutsArrangeThePanesInTheirGridAndAPaneCanBeSelected()
+    Public Sub LayoutsArrangeThePanesInTheirGridAndAPaneCanBeSelected()
         Dim f = Start()
         Try
             For Each l In {({"PictureBox9", 4, 2}), ({"PictureBox2", 16, 4}), ({"PictureBox10", 6, 3}), ({"PictureBox4", 64, 8}),
@@ -135,7 +135,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z3_OpensAnImageIntoTheSelectedPaneAndPagesThroughItsFolder()
+    Public Sub OpensAnImageIntoTheSelectedPaneAndPagesThroughItsFolder()
         Dim dir = Helpers.NewFolder()
         Dim cols As New Dictionary(Of String, Color) From {{"p0.bmp", Color.Red}, {"p1.bmp", Color.Blue}, {"p2.bmp", Color.Green}}
         For Each kv In cols
@@ -164,7 +164,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z4_ZoomRotateSizeAndPanActOnTheSelectedPaneOrOnAllWhenLinked()
+    Public Sub ZoomRotateSizeAndPanActOnTheSelectedPaneOrOnAllWhenLinked()
         Dim f = Start()
         Try
             Pane(f, 0).SetBmp(Filled(200, 100, Color.Red))
@@ -240,7 +240,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z5_ShowsLiveVideoInThePaneAndChangesItsResolution()
+    Public Sub ShowsLiveVideoInThePaneAndChangesItsResolution()
         Dim f = Start()
         Try
             C(Pane(f, 1), "OnClick", EventArgs.Empty)
@@ -290,7 +290,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z6_SnapshotPutsTheFrameIntoThePaneAndClosesTheVideo()
+    Public Sub SnapshotPutsTheFrameIntoThePaneAndClosesTheVideo()
         Dim f = Start()
         Try
             StartVideo(f)
@@ -306,7 +306,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z7_DrawsOnTheVideoWithEveryToolWidthTypeColourAndTransparencyAndClears()
+    Public Sub DrawsOnTheVideoWithEveryToolWidthTypeColourAndTransparencyAndClears()
         Dim f = Start()
         Try
             StartVideo(f)
@@ -357,7 +357,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z8_SavesTheSelectedPaneAsJpgInTheSaveFolder()
+    Public Sub SavesTheSelectedPaneAsJpgInTheSaveFolder()
         Dim dir = Helpers.NewFolder()
         Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("ljbpathconfig")
         Dim before = key.GetValue("savepath")
@@ -390,7 +390,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z9_ClosesWithTheCamera()
+    Public Sub ClosesWithTheCamera()
         Dim f = Start()
         StartVideo(f)
         C(f, "PictureBox12_Click", Nothing, EventArgs.Empty)
@@ -400,7 +400,7 @@ Public Class ZenvoRaTests
     End Sub
 
     <Fact>
-    Public Sub Z10_RepaintedPopupsKeepOneSetOfHandlers()
+    Public Sub RepaintedPopupsKeepOneSetOfHandlers()
         Dim f = Start()
         Try
             Dim items = {"LineWidth1", "LineType1", "MColor1"}
