@@ -299,25 +299,25 @@ Partial Public Class ImageVSImage
         Dim i As Integer
         Dim tmid As Integer
         Dim tID As String
-        Dim thIndex As Integer
-        Dim tValue As Integer
+        Dim dx As Integer
+        Dim dy As Integer
 
         tID = sender.ToString
         tmid = tID.LastIndexOf("*")
 
-        ' The sender text is "index*value", split at the last '*'. For example, "2*150" gives
-        ' thIndex 2 and tValue 150. Text without '*' makes Substring throw.
-        thIndex = CInt(tID.Substring(0, tmid))
-        tValue = CInt(tID.Substring(tmid + 1, tID.Length - tmid - 1))
+        ' The sender text is "dx*dy", split at the last '*'. For example, "2*150" gives
+        ' dx 2 and dy 150. Text without '*' makes Substring throw.
+        dx = CInt(tID.Substring(0, tmid))
+        dy = CInt(tID.Substring(tmid + 1, tID.Length - tmid - 1))
 
         ' Every live pane gets the change, including the one that raised it.
         For i = 0 To PaneCount - 1
-            ImgForm(i).Linkage(thIndex, tValue)
+            ImgForm(i).Linkage(dx, dy)
         Next
 
         ' The live video follows the same zoom or pan only while the camera is open.
         If Me.isOpenMainCam Then
-            视频联动移动(thIndex, tValue)
+            视频联动移动(dx, dy)
         End If
     End Sub
 
