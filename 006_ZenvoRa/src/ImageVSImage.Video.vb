@@ -775,8 +775,8 @@ Partial Public Class ImageVSImage
     ''' </summary>
     Private Sub Timer_check_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_check.Tick
         DevCount = CAM_GetDevCount()
-        If DevCount <> AllDevCount Then
-            AllDevCount = DevCount
+        If DevCount <> lastDevCount Then
+            lastDevCount = DevCount
             ComboBox1.Items.Clear()
             Dim CameraName(2048) As Byte
             For i As Integer = 0 To DevCount - 1

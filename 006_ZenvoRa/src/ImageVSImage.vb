@@ -119,7 +119,7 @@ Partial Public Class ImageVSImage
     Dim bbbb As Integer = 0
     Dim mMainCam As mainCam
     Dim DevCount As Integer
-    Dim AllDevCount As Integer = 0
+    Dim lastDevCount As Integer = 0
     Dim isOpenMainCam As Boolean = False
     ''' <summary>
     ''' Nothing until ReDim gives it a size, and indexing before that throws NullReferenceException.
