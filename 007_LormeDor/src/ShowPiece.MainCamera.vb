@@ -241,7 +241,7 @@ Partial Public Class ShowPiece
     ''' <summary>
     ''' Each call lowers the zoom by 10 points, never below 10%.
     ''' </summary>
-    Private Sub ZoomIn()
+    Private Sub ZoomOut()
         Dim myW, myH As Integer
         If RoateCount = 0 Or RoateCount = 2 Then
             myW = ImgWidth
@@ -276,7 +276,7 @@ Partial Public Class ShowPiece
     ''' <summary>
     ''' Each call raises the zoom by 10 points, never above 400%.
     ''' </summary>
-    Private Sub ZoomOut()
+    Private Sub ZoomIn()
         Dim myW, myH As Integer
         If RoateCount = 0 Or RoateCount = 2 Then
             myW = ImgWidth

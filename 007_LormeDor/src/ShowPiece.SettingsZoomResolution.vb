@@ -384,12 +384,12 @@ Partial Public Class ShowPiece
         Dim Num As Integer
         ' Only the sign of Num matters. With Delta 120 and 3 scroll lines, 360 / 150 = 2.4 is
         ' stored as 2, and -120 gives -2. A result of 0, for example Delta 30 with 1 line giving
-        ' 0.2, falls to the ZoomIn branch.
+        ' 0.2, falls to the ZoomOut branch.
         Num = e.Delta * SystemInformation.MouseWheelScrollLines / 150
         If Num > 0 Then
-            ZoomOut()
-        Else
             ZoomIn()
+        Else
+            ZoomOut()
 
         End If
     End Sub
@@ -400,7 +400,7 @@ Partial Public Class ShowPiece
         ' HideAllPanel runs even when the camera is closed, so clicking the button always
         ' dismisses open panels.
         If isOpenMainCam = True Then
-            ZoomOut()
+            ZoomIn()
         End If
         HideAllPanel()
     End Sub
@@ -419,7 +419,7 @@ Partial Public Class ShowPiece
     Private Sub PictureBox缩小_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox缩小.Click
         shapeState = 0
         If isOpenMainCam = True Then
-            ZoomIn()
+            ZoomOut()
         End If
         HideAllPanel()
     End Sub
