@@ -747,7 +747,7 @@ Partial Public Class ShowPiece
         ' otherwise.
         If isOpenSecCam Then
             PanelSecCam.Refresh()
-            RoatR2()                    '顺时针旋转副头画面
+            RotateLeft2()               '逆时针旋转副头画面
             副头适合大小()
         End If
     End Sub
@@ -755,7 +755,7 @@ Partial Public Class ShowPiece
     Private Sub PictureBox4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox4.Click
         If isOpenSecCam Then
             PanelSecCam.Refresh()
-            RoatL2()                            '逆时针旋转副头画面
+            RotateRight2()                      '顺时针旋转副头画面
             副头适合大小()
         End If
     End Sub

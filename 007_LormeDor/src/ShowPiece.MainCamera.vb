@@ -304,7 +304,7 @@ Partial Public Class ShowPiece
             图片起始Y = (xH - Me.Height) / 2
         End If
     End Sub
-    Private Sub RoatL() '图片逆时针旋转
+    Private Sub RotateRight() '图片顺时针旋转
         ' The turn cycles 0→1→2→3→0, and 翻转角度 is the turn times 90.
         RoateCount += 1
         If RoateCount > 3 Then RoateCount = 0
@@ -338,7 +338,7 @@ Partial Public Class ShowPiece
         图片起始X = 顶点X + CInt(imgW / 2)
         图片起始Y = 顶点Y + CInt(imgH / 2)
     End Sub
-    Private Sub RoatL2() '图片逆时针旋转2
+    Private Sub RotateRight2() '图片顺时针旋转2
         ' This is the same cycle for the second angle, with no offset change.
         RoateCount2 += 1
         If RoateCount2 > 3 Then RoateCount2 = 0
@@ -352,7 +352,7 @@ Partial Public Class ShowPiece
             翻转角度2 = 270
         End If
     End Sub
-    Private Sub RoatR() '图片顺时针旋转
+    Private Sub RotateLeft() '图片逆时针旋转
         RoateCount -= 1
         If RoateCount < 0 Then RoateCount = 3
         If RoateCount = 0 Then
@@ -380,7 +380,7 @@ Partial Public Class ShowPiece
         图片起始X = 顶点X + CInt(imgW / 2)
         图片起始Y = 顶点Y + CInt(imgH / 2)
     End Sub
-    Private Sub RoatR2() '图片顺时针旋转2
+    Private Sub RotateLeft2() '图片逆时针旋转2
         RoateCount2 -= 1
         If RoateCount2 < 0 Then RoateCount2 = 3
         If RoateCount2 = 0 Then

@@ -43,7 +43,7 @@ Partial Public Class ShowPiece
         shapeState = 0
         If isOpenMainCam = True Then
             isRoateL = True '左旋
-            RoatR() ''左旋
+            RotateLeft() ''左旋
         End If
 
         HideAllPanel()
@@ -62,7 +62,7 @@ Partial Public Class ShowPiece
         shapeState = 0
         If isOpenMainCam = True Then
             isRoateR = True '右旋
-            RoatL() ''右旋
+            RotateRight() ''右旋
         End If
         HideAllPanel()
     End Sub
