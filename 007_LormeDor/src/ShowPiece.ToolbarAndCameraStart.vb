@@ -401,7 +401,7 @@ Partial Public Class ShowPiece
 
     End Sub
 
-    Private Sub frmDefineBank_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub ShowPiece_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Escape
                 '按下Esc键退出
