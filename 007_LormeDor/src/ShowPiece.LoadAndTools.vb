@@ -81,32 +81,32 @@ Partial Public Class ShowPiece
         画笔对象1.透明度 = 100
         画笔对象1.线宽 = 3
         画笔对象1.线型 = 1
-        画笔对象1.形状 = 1
+        画笔对象1.形状 = shape.直线
         画笔对象1.颜色 = Color.Black
         画笔对象2.透明度 = 100
         画笔对象2.线宽 = 3
         画笔对象2.线型 = 2
-        画笔对象2.形状 = 2
+        画笔对象2.形状 = shape.虚线
         画笔对象2.颜色 = Color.Black
         画笔对象3.透明度 = 100
         画笔对象3.线宽 = 3
         画笔对象3.线型 = 4
-        画笔对象3.形状 = 4
+        画笔对象3.形状 = shape.任意线
         画笔对象3.颜色 = Color.Black
         荧光笔对象.透明度 = 100
         荧光笔对象.线宽 = 3
         荧光笔对象.线型 = 1
-        荧光笔对象.形状 = 8
+        荧光笔对象.形状 = shape.荧光笔
         荧光笔对象.颜色 = Color.LightGreen
         橡皮刷对象.透明度 = 100
         橡皮刷对象.线宽 = 3
         橡皮刷对象.线型 = 1
-        橡皮刷对象.形状 = 9
+        橡皮刷对象.形状 = shape.橡皮刷
         橡皮刷对象.颜色 = Color.Black
         图形对象.透明度 = 100
         图形对象.线宽 = 3
         图形对象.线型 = 1
-        图形对象.形状 = 6
+        图形对象.形状 = shape.圆形
         图形对象.颜色 = Color.Black
     End Sub
 
@@ -202,16 +202,16 @@ Partial Public Class ShowPiece
             Select Case LT
                 Case 1
                     PictureBox画笔1.BackgroundImage = My.Resources.PenLine_Normal_0
-                    画笔对象1.形状 = 1
+                    画笔对象1.形状 = shape.直线
                 Case 2
                     PictureBox画笔1.BackgroundImage = My.Resources.PenDash_Normal_0
-                    画笔对象1.形状 = 2
+                    画笔对象1.形状 = shape.虚线
                 Case 3
                     PictureBox画笔1.BackgroundImage = My.Resources.PenArrow_Normal_0
-                    画笔对象1.形状 = 3
+                    画笔对象1.形状 = shape.箭头
                 Case 4
                     PictureBox画笔1.BackgroundImage = My.Resources.PenCurve_Normal_0
-                    画笔对象1.形状 = 4
+                    画笔对象1.形状 = shape.任意线
                 Case Else
 
             End Select
@@ -222,16 +222,16 @@ Partial Public Class ShowPiece
             Select Case LT
                 Case 1
                     PictureBox画笔2.BackgroundImage = My.Resources.PenLine_Normal_0
-                    画笔对象2.形状 = 1
+                    画笔对象2.形状 = shape.直线
                 Case 2
                     PictureBox画笔2.BackgroundImage = My.Resources.PenDash_Normal_0
-                    画笔对象2.形状 = 2
+                    画笔对象2.形状 = shape.虚线
                 Case 3
                     PictureBox画笔2.BackgroundImage = My.Resources.PenArrow_Normal_0
-                    画笔对象2.形状 = 3
+                    画笔对象2.形状 = shape.箭头
                 Case 4
                     PictureBox画笔2.BackgroundImage = My.Resources.PenCurve_Normal_0
-                    画笔对象2.形状 = 4
+                    画笔对象2.形状 = shape.任意线
                 Case Else
 
             End Select
@@ -242,16 +242,16 @@ Partial Public Class ShowPiece
             Select Case LT
                 Case 1
                     PictureBox画笔3.BackgroundImage = My.Resources.PenLine_Normal_0
-                    画笔对象3.形状 = 1
+                    画笔对象3.形状 = shape.直线
                 Case 2
                     PictureBox画笔3.BackgroundImage = My.Resources.PenDash_Normal_0
-                    画笔对象3.形状 = 2
+                    画笔对象3.形状 = shape.虚线
                 Case 3
                     PictureBox画笔3.BackgroundImage = My.Resources.PenArrow_Normal_0
-                    画笔对象3.形状 = 3
+                    画笔对象3.形状 = shape.箭头
                 Case 4
                     PictureBox画笔3.BackgroundImage = My.Resources.PenCurve_Normal_0
-                    画笔对象3.形状 = 4
+                    画笔对象3.形状 = shape.任意线
                 Case Else
 
             End Select
@@ -711,15 +711,15 @@ Partial Public Class ShowPiece
         Dim temp As Byte
         temp = geo
         Select Case temp
-            Case 5
+            Case shape.三角
                 PictureBox三角.BackColor = Color.LightGreen
                 PictureBox圆形.BackColor = Color.Transparent
                 PictureBox矩形.BackColor = Color.Transparent
-            Case 6
+            Case shape.圆形
                 PictureBox三角.BackColor = Color.Transparent
                 PictureBox圆形.BackColor = Color.LightGreen
                 PictureBox矩形.BackColor = Color.Transparent
-            Case 7
+            Case shape.矩形
                 PictureBox三角.BackColor = Color.Transparent
                 PictureBox圆形.BackColor = Color.Transparent
                 PictureBox矩形.BackColor = Color.LightGreen
@@ -741,7 +741,7 @@ Partial Public Class ShowPiece
         PictureBox三角.BackColor = Color.LightGreen
         PictureBox圆形.BackColor = Color.Transparent
         PictureBox矩形.BackColor = Color.Transparent
-        图形对象.形状 = 5
+        图形对象.形状 = shape.三角
         Panel图形.Visible = False
         ' Refreshes mshape so the new shape is used straight away.
         painting()
