@@ -33,7 +33,7 @@ Partial Public Class ShowPiece
             For c = 0 To DeviceTxt.Length - 1
                 If DeviceTxt(c).id <> i Then        '如果副摄像头列表ID和主摄像头的ID相等则不创建
                     SecDeviceTxt(j) = New ImageText.ImageText
-                    SecDeviceTxt(j).ControlType = 1
+                    SecDeviceTxt(j).ControlType = IdControl
                     SecDeviceTxt(j).id = DeviceTxt(c).id
                     SecDeviceTxt(j).txt = DeviceTxt(c).txt
                     SecDeviceTxt(j).ClickEvent = AddressOf ChangeSecondDev
@@ -614,7 +614,7 @@ Partial Public Class ShowPiece
                 ' The secondary list is rebuilt after the swap and excludes the new main camera.
                 If DeviceTxt(j).id <> myMainCam.id Then        '如果副摄像头列表ID和主摄像头的ID相等则不创建
                     SecDeviceTxt(index) = New ImageText.ImageText
-                    SecDeviceTxt(index).ControlType = 1
+                    SecDeviceTxt(index).ControlType = IdControl
                     SecDeviceTxt(index).id = DeviceTxt(j).id
                     SecDeviceTxt(index).txt = DeviceTxt(j).txt
                     SecDeviceTxt(index).ClickEvent = AddressOf ChangeSecondDev

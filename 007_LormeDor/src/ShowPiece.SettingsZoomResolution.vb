@@ -63,7 +63,7 @@ Partial Public Class ShowPiece
         Else
             ImageText曝光.bmp = My.Resources.Setting_AutoExposure_Normal
         End If
-        ImageText曝光.ControlType = 2
+        ImageText曝光.ControlType = TxtControl
         ImageText曝光.txt = "自动曝光"
         ImageText曝光.ClickEvent = AddressOf setPanelClickEvent
         RemoveHandler ImageText曝光.MouseEnter, AddressOf Panel1_MouseEnter
@@ -78,7 +78,7 @@ Partial Public Class ShowPiece
             ImageText对焦.bmp = My.Resources.Setting_AutoExposure_Normal
         End If
         ImageText对焦.txt = "自动对焦"
-        ImageText对焦.ControlType = 2
+        ImageText对焦.ControlType = TxtControl
         ImageText对焦.ClickEvent = AddressOf setPanelClickEvent
         RemoveHandler ImageText对焦.MouseEnter, AddressOf Panel1_MouseEnter
         RemoveHandler ImageText对焦.MouseLeave, AddressOf Panel1_MouseLeave
@@ -87,7 +87,7 @@ Partial Public Class ShowPiece
 
         ImageText自定目录.bmp = My.Resources.Setting_Directory_Normal
         ImageText自定目录.txt = "自定义目录"
-        ImageText自定目录.ControlType = 2
+        ImageText自定目录.ControlType = TxtControl
         ImageText自定目录.ClickEvent = AddressOf setPanelClickEvent
         RemoveHandler ImageText自定目录.MouseEnter, AddressOf Panel1_MouseEnter
         RemoveHandler ImageText自定目录.MouseLeave, AddressOf Panel1_MouseLeave
@@ -101,7 +101,7 @@ Partial Public Class ShowPiece
             ImageText冻结视频.bmp = My.Resources.Setting_VideoFreeze_Play_Normal
             ImageText冻结视频.txt = "解除视频冻结"
         End If
-        ImageText冻结视频.ControlType = 2
+        ImageText冻结视频.ControlType = TxtControl
         ImageText冻结视频.ClickEvent = AddressOf setPanelClickEvent
         RemoveHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
         RemoveHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
@@ -110,7 +110,7 @@ Partial Public Class ShowPiece
 
         ImageText设备列表.bmp = My.Resources.Setting_DeviceList_Normal
         ImageText设备列表.txt = "设备列表"
-        ImageText设备列表.ControlType = 2
+        ImageText设备列表.ControlType = TxtControl
         ImageText设备列表.ClickEvent = AddressOf setPanelClickEvent
         RemoveHandler ImageText设备列表.MouseEnter, AddressOf Panel1_MouseEnter
         RemoveHandler ImageText设备列表.MouseLeave, AddressOf Panel1_MouseLeave
@@ -119,7 +119,7 @@ Partial Public Class ShowPiece
 
         ImageText产品信息.bmp = My.Resources.Setting_Copyright_Normal
         ImageText产品信息.txt = "产品信息"
-        ImageText产品信息.ControlType = 2
+        ImageText产品信息.ControlType = TxtControl
         ImageText产品信息.ClickEvent = AddressOf setPanelClickEvent
         RemoveHandler ImageText产品信息.MouseEnter, AddressOf Panel1_MouseEnter
         RemoveHandler ImageText产品信息.MouseLeave, AddressOf Panel1_MouseLeave

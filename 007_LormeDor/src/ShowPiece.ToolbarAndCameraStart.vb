@@ -469,7 +469,7 @@ Partial Public Class ShowPiece
                     Dim s1 As String = ""
                     s1 = System.Text.Encoding.GetEncoding("gb2312").GetString(b, 0, Array.IndexOf(b, CByte(0)))
                     DeviceTxt(i) = New ImageText.ImageText
-                    DeviceTxt(i).ControlType = 1
+                    DeviceTxt(i).ControlType = IdControl
                     DeviceTxt(i).id = i
                     DeviceTxt(i).txt = s1
                     DeviceTxt(i).ClickEvent = New System.EventHandler(AddressOf ChangeMainDev)
@@ -494,7 +494,7 @@ Partial Public Class ShowPiece
                     Dim s1 As String = ""
                     s1 = System.Text.Encoding.GetEncoding("gb2312").GetString(b, 0, Array.IndexOf(b, CByte(0)))
                     DeviceTxt(i) = New ImageText.ImageText
-                    DeviceTxt(i).ControlType = 1
+                    DeviceTxt(i).ControlType = IdControl
                     DeviceTxt(i).id = i
                     DeviceTxt(i).txt = s1
                     DeviceTxt(i).ClickEvent = New System.EventHandler(AddressOf ChangeMainDev)
@@ -507,7 +507,7 @@ Partial Public Class ShowPiece
                     Panel设备列表.Controls.Add(DeviceTxt(i))
                     If i > 0 Then
                         SecDeviceTxt(i - 1) = New ImageText.ImageText
-                        SecDeviceTxt(i - 1).ControlType = 1
+                        SecDeviceTxt(i - 1).ControlType = IdControl
                         SecDeviceTxt(i - 1).id = i
                         SecDeviceTxt(i - 1).txt = s1
                         SecDeviceTxt(i - 1).ClickEvent = New System.EventHandler(AddressOf ChangeSecondDev)
