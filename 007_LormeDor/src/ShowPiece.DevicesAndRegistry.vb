@@ -195,7 +195,6 @@ Partial Public Class ShowPiece
             End If
         Next
         Panel设备列表.Height = c * 40 + 8
-        SecCamId = SecCamId
         fm = GetCamFormat(SecCamId)     '获取格式 默认分辨率设置 先获取MJPEG 再获取YUY2支持的格式
         k = 1
         ' Same mapping as for the main camera. An unlisted value keeps k at 1 and leaves

@@ -159,32 +159,30 @@ Partial Public Class ShowPiece
 
 
     Private Sub AssignObjLinWidth(ByVal LW As Byte)
-        Dim temp As Byte
-        temp = LW
         ' The first tool whose chageBackColor is True takes the value. The click handlers keep at
         ' most one flag True. If no tool is selected, nothing changes.
         If 画笔对象1.chageBackColor = True Then
-            画笔对象1.线宽 = temp
+            画笔对象1.线宽 = LW
             Exit Sub
         End If
         If 画笔对象2.chageBackColor = True Then
-            画笔对象2.线宽 = temp
+            画笔对象2.线宽 = LW
             Exit Sub
         End If
         If 画笔对象3.chageBackColor = True Then
-            画笔对象3.线宽 = temp
+            画笔对象3.线宽 = LW
             Exit Sub
         End If
         If 荧光笔对象.chageBackColor = True Then
-            荧光笔对象.线宽 = temp
+            荧光笔对象.线宽 = LW
             Exit Sub
         End If
         If 橡皮刷对象.chageBackColor = True Then
-            橡皮刷对象.线宽 = temp
+            橡皮刷对象.线宽 = LW
             Exit Sub
         End If
         If 图形对象.chageBackColor = True Then
-            图形对象.线宽 = temp
+            图形对象.线宽 = LW
             Exit Sub
         End If
     End Sub
@@ -193,10 +191,8 @@ Partial Public Class ShowPiece
     ''' Only the three pens accept a line type. For any other selected tool the call does nothing.
     ''' </summary>
     Private Sub AssignObjLinType(ByVal LT As Byte)
-        Dim temp As Byte
-        temp = LT
         If 画笔对象1.chageBackColor = True Then
-            画笔对象1.线型 = temp
+            画笔对象1.线型 = LT
             ' The line type also sets the pen's shape (1 to 4) and its icon. Any other value
             ' changes 线型 only, leaving 形状 and the icon as they were.
             Select Case LT
@@ -218,7 +214,7 @@ Partial Public Class ShowPiece
             Exit Sub
         End If
         If 画笔对象2.chageBackColor = True Then
-            画笔对象2.线型 = temp
+            画笔对象2.线型 = LT
             Select Case LT
                 Case 1
                     PictureBox画笔2.BackgroundImage = My.Resources.PenLine_Normal_0
@@ -238,7 +234,7 @@ Partial Public Class ShowPiece
             Exit Sub
         End If
         If 画笔对象3.chageBackColor = True Then
-            画笔对象3.线型 = temp
+            画笔对象3.线型 = LT
             Select Case LT
                 Case 1
                     PictureBox画笔3.BackgroundImage = My.Resources.PenLine_Normal_0
@@ -264,10 +260,8 @@ Partial Public Class ShowPiece
     ''' outside the eight listed names leaves the colour unchanged.
     ''' </summary>
     Private Sub AssignObjColor(ByVal mColor As String)
-        Dim temp As String
-        temp = mColor
         If 画笔对象1.chageBackColor = True Then
-            Select Case temp
+            Select Case mColor
                 Case "白色"
                     画笔对象1.颜色 = Color.White
                 Case "黄色"
@@ -288,7 +282,7 @@ Partial Public Class ShowPiece
             Exit Sub
         End If
         If 画笔对象2.chageBackColor = True Then
-            Select Case temp
+            Select Case mColor
                 Case "白色"
                     画笔对象2.颜色 = Color.White
                 Case "黄色"
@@ -309,7 +303,7 @@ Partial Public Class ShowPiece
             Exit Sub
         End If
         If 画笔对象3.chageBackColor = True Then
-            Select Case temp
+            Select Case mColor
                 Case "白色"
                     画笔对象3.颜色 = Color.White
                 Case "黄色"
@@ -330,7 +324,7 @@ Partial Public Class ShowPiece
             Exit Sub
         End If
         If 荧光笔对象.chageBackColor = True Then
-            Select Case temp
+            Select Case mColor
                 Case "白色"
                     荧光笔对象.颜色 = Color.White
                 Case "黄色"
@@ -351,7 +345,7 @@ Partial Public Class ShowPiece
             Exit Sub
         End If
         If 图形对象.chageBackColor = True Then
-            Select Case temp
+            Select Case mColor
                 Case "白色"
                     图形对象.颜色 = Color.White
                 Case "黄色"
@@ -379,26 +373,24 @@ Partial Public Class ShowPiece
     ''' 0–255 range.
     ''' </summary>
     Private Sub AssignObjTransp(ByVal tran As Integer)
-        Dim temp As Integer
-        temp = tran
         If 画笔对象1.chageBackColor = True Then
-            画笔对象1.透明度 = temp
+            画笔对象1.透明度 = tran
             Exit Sub
         End If
         If 画笔对象2.chageBackColor = True Then
-            画笔对象2.透明度 = temp
+            画笔对象2.透明度 = tran
             Exit Sub
         End If
         If 画笔对象3.chageBackColor = True Then
-            画笔对象3.透明度 = temp
+            画笔对象3.透明度 = tran
             Exit Sub
         End If
         If 荧光笔对象.chageBackColor = True Then
-            荧光笔对象.透明度 = temp
+            荧光笔对象.透明度 = tran
             Exit Sub
         End If
         If 图形对象.chageBackColor = True Then
-            图形对象.透明度 = temp
+            图形对象.透明度 = tran
             Exit Sub
         End If
     End Sub
@@ -708,9 +700,7 @@ Partial Public Class ShowPiece
     ''' were.
     ''' </summary>
     Private Sub check_geometric(ByVal geo As Byte)
-        Dim temp As Byte
-        temp = geo
-        Select Case temp
+        Select Case geo
             Case shape.三角
                 PictureBox三角.BackColor = Color.LightGreen
                 PictureBox圆形.BackColor = Color.Transparent

@@ -599,14 +599,13 @@ Partial Public Class ShowPiece
             ' bm holds a copy of the camera buffer at imgptr, read with a stride of three bytes
             ' per pixel; in states 1 and 3 the frame is read with width and height swapped.
             ' Anything that must outlive this callback is taken with Clone.
-            xxptr = imgptr '将摄像头传送过来的地址赋值
             If Not isLockVideo Then
-                If (xxptr <> IntPtr.Zero) Then
+                If (imgptr <> IntPtr.Zero) Then
                     If shapeState = 0 Then gr_All.Clear(Color.FromArgb(50, 50, 50))
                     If RoateCount = 0 Or RoateCount = 2 Then
-                        If shapeState = 0 Then bm = FrameBitmap(ImgWidth, ImgHeight, xxptr, bm)
+                        If shapeState = 0 Then bm = FrameBitmap(ImgWidth, ImgHeight, imgptr, bm)
                     ElseIf (RoateCount = 1 Or RoateCount = 3) Then
-                        If shapeState = 0 Then bm = FrameBitmap(ImgHeight, ImgWidth, xxptr, bm)
+                        If shapeState = 0 Then bm = FrameBitmap(ImgHeight, ImgWidth, imgptr, bm)
                     End If
 
                     ' This is a one-shot request. The copy is handed to a new thread so this

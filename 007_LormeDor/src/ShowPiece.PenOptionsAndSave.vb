@@ -779,9 +779,8 @@ Partial Public Class ShowPiece
         showimg.Show()
 
 
-        Dim imgName As String, oimg As Bitmap
+        Dim imgName As String
         imgName = ""
-        oimg = GetBmp
 
         ' An empty SavePath defaults to MyIMG beside the executable, and that value is kept for
         ' later saves.

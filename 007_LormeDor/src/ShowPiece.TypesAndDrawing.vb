@@ -283,7 +283,6 @@ Partial Public Class ShowPiece
                 End Using
             ElseIf (mshape = shape.三角) And (左键按下) Then
                 shapeState = 0
-                Dim pa() As Point
                 If bm_缓存 IsNot Nothing Then
                     bm_缓存.Dispose()
                 End If
@@ -294,10 +293,9 @@ Partial Public Class ShowPiece
                 三角点(0) = New Point(p1.X, p2.Y)
                 三角点(1) = New Point(CInt((p2.X - p1.X) / 2) + p1.X, p1.Y)
                 三角点(2) = New Point(p2.X, p2.Y)
-                pa = 三角点
                 Using g As Graphics = Graphics.FromImage(bm_缓存)
                     g.SmoothingMode = SmoothingMode.AntiAlias
-                    g.DrawPolygon(myPen, pa)
+                    g.DrawPolygon(myPen, 三角点)
                     g.Dispose()
                 End Using
             ElseIf (mshape = shape.矩形) And (左键按下) Then
@@ -439,18 +437,17 @@ Partial Public Class ShowPiece
     ''' </summary>
     Private Sub 副头处理(ByVal imgptr As IntPtr, ByVal size As Integer)
         goflag2 = False
-        ptr2 = imgptr
 
         ' With a zero pointer no new bitmap is made and the previous S_bm is drawn again.
-        If Not (ptr2 = 0) Then     '如果是回调后 大小重新变化了，就应该重新初始化
+        If Not (imgptr = 0) Then     '如果是回调后 大小重新变化了，就应该重新初始化
             '先不要考虑变化的问题，变化才重新申请需要消耗比较大的cpu不可能每次一回调
             '4. 将图片放入画图缓存
             If (RoateCount2 = 0) Or (RoateCount2 = 2) Then
                 ' S_bm takes a copy of the frame buffer. Odd RoateCount2 values swap width and
                 ' height.
-                S_bm = FrameBitmap(mySecCam.width, mySecCam.height, ptr2, S_bm)
+                S_bm = FrameBitmap(mySecCam.width, mySecCam.height, imgptr, S_bm)
             ElseIf (RoateCount2 = 1) Or (RoateCount2 = 3) Then
-                S_bm = FrameBitmap(mySecCam.height, mySecCam.width, ptr2, S_bm)
+                S_bm = FrameBitmap(mySecCam.height, mySecCam.width, imgptr, S_bm)
             End If
         End If
         '5. 将图片画在窗体上, 不能用Invalidate(),只能用此画法,前面判定

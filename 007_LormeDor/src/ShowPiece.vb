@@ -227,7 +227,6 @@ Partial Public Class ShowPiece
 #End Region
 
 #Region "插入图像"
-    Private xxptr As IntPtr
     Dim bm As Bitmap
     Dim count As Integer
     Dim RoateFlag As Integer
@@ -271,7 +270,6 @@ Partial Public Class ShowPiece
 
     Private frame_num2 As Integer
     Private S_bm As Bitmap
-    Private ptr2 As IntPtr
     Private secShow_W As Integer
     Private secShow_H As Integer
     Private sec_Top As Integer
