@@ -606,25 +606,25 @@ Partial Public Class ShowPiece
     ''' </summary>
     Private Sub PanelSetInit()
 
-        Dim mincas As Integer
-        Dim maxx As Integer
-        Dim sss As Integer
+        Dim rangeMin As Integer
+        Dim rangeMax As Integer
+        Dim rangeStep As Integer
         If Config.亮度值 > 99 Then
             ' ''凡是大于99的值都是没有设值的初始值''
-            CAM_ProGetA(0, mincas, maxx, sss, 亮度默认值, 0, 0)
-            HTrackBar亮度.minValue = mincas
-            HTrackBar亮度.maxValue = maxx
+            CAM_ProGetA(0, rangeMin, rangeMax, rangeStep, 亮度默认值, 0, 0)
+            HTrackBar亮度.minValue = rangeMin
+            HTrackBar亮度.maxValue = rangeMax
             Config.亮度值 = 亮度默认值
             HTrackBar亮度.setValue(Config.亮度值)
             Label亮度.Text = Config.亮度值
         Else
             ' ''进行判断，值是否在区间内''
-            CAM_ProGetA(0, mincas, maxx, sss, 亮度默认值, 0, 0)
-            HTrackBar亮度.minValue = mincas
-            HTrackBar亮度.maxValue = maxx
+            CAM_ProGetA(0, rangeMin, rangeMax, rangeStep, 亮度默认值, 0, 0)
+            HTrackBar亮度.minValue = rangeMin
+            HTrackBar亮度.maxValue = rangeMax
             ' Or evaluates both comparisons. This works here because neither side has side
             ' effects.
-            If Config.亮度值 < mincas Or Config.亮度值 > maxx Then Config.亮度值 = 亮度默认值
+            If Config.亮度值 < rangeMin Or Config.亮度值 > rangeMax Then Config.亮度值 = 亮度默认值
             '如果默认值不在区间也需要进行调整
             HTrackBar亮度.setValue(Config.亮度值)
             CAM_ProSetA(0, Config.亮度值, 2)
@@ -634,9 +634,9 @@ Partial Public Class ShowPiece
         If Config.对比度值 > 99 Then
             ' ''凡是大于99的值都是没有设值的初始值''
             ' ''进行判断，值是否在区间内''
-            CAM_ProGetA(1, mincas, maxx, sss, 对比默认值, 0, 0)
-            HTrackBar对比度.minValue = mincas
-            HTrackBar对比度.maxValue = maxx
+            CAM_ProGetA(1, rangeMin, rangeMax, rangeStep, 对比默认值, 0, 0)
+            HTrackBar对比度.minValue = rangeMin
+            HTrackBar对比度.maxValue = rangeMax
 
             Config.对比度值 = 对比默认值
             HTrackBar对比度.setValue(Config.对比度值)
@@ -644,10 +644,10 @@ Partial Public Class ShowPiece
         Else
             ' ''凡是大于99的值都是没有设值的初始值''
             ' ''进行判断，值是否在区间内''
-            CAM_ProGetA(1, mincas, maxx, sss, 对比默认值, 0, 0)
-            HTrackBar对比度.minValue = mincas
-            HTrackBar对比度.maxValue = maxx
-            If Config.对比度值 < mincas Or Config.对比度值 > maxx Then Config.对比度值 = 对比默认值
+            CAM_ProGetA(1, rangeMin, rangeMax, rangeStep, 对比默认值, 0, 0)
+            HTrackBar对比度.minValue = rangeMin
+            HTrackBar对比度.maxValue = rangeMax
+            If Config.对比度值 < rangeMin Or Config.对比度值 > rangeMax Then Config.对比度值 = 对比默认值
             CAM_ProSetA(1, Config.对比度值, 2)
             '如果默认值不在区间也需要进行调整
             HTrackBar对比度.setValue(Config.对比度值)
@@ -658,9 +658,9 @@ Partial Public Class ShowPiece
         If Config.饱和度 > 99 Then
             ' ''凡是大于99的值都是没有设值的初始值''
             ' ''进行判断，值是否在区间内''
-            CAM_ProGetA(2, mincas, maxx, sss, 饱和默认值, 0, 0)
-            HTrackBar饱和度.minValue = mincas
-            HTrackBar饱和度.maxValue = maxx
+            CAM_ProGetA(2, rangeMin, rangeMax, rangeStep, 饱和默认值, 0, 0)
+            HTrackBar饱和度.minValue = rangeMin
+            HTrackBar饱和度.maxValue = rangeMax
 
             Config.饱和度 = 饱和默认值
             HTrackBar饱和度.setValue(Config.饱和度)
@@ -668,10 +668,10 @@ Partial Public Class ShowPiece
         Else
             ' ''凡是大于99的值都是没有设值的初始值''
             ' ''进行判断，值是否在区间内''
-            CAM_ProGetA(2, mincas, maxx, sss, 饱和默认值, 0, 0)
-            HTrackBar饱和度.minValue = mincas
-            HTrackBar饱和度.maxValue = maxx
-            If Config.饱和度 < mincas Or Config.饱和度 > maxx Then Config.饱和度 = 饱和默认值
+            CAM_ProGetA(2, rangeMin, rangeMax, rangeStep, 饱和默认值, 0, 0)
+            HTrackBar饱和度.minValue = rangeMin
+            HTrackBar饱和度.maxValue = rangeMax
+            If Config.饱和度 < rangeMin Or Config.饱和度 > rangeMax Then Config.饱和度 = 饱和默认值
             CAM_ProSetA(2, Config.饱和度, 2)
             '如果默认值不在区间也需要进行调整
             HTrackBar饱和度.setValue(Config.饱和度)
@@ -681,7 +681,7 @@ Partial Public Class ShowPiece
             If Config.曝光值 > 99 Then
                 ' ''凡是大于99的值都是没有设值的初始值''
                 ' ''进行判断，值是否在区间内''
-                CAM_CtlGetA(4, 曝光最小值, 曝光最大值, sss, 曝光默认值, 0, 0)
+                CAM_CtlGetA(4, 曝光最小值, 曝光最大值, rangeStep, 曝光默认值, 0, 0)
                 HTrackBar曝光.minValue = 曝光最小值
                 HTrackBar曝光.maxValue = 曝光最大值
                 ' When no exposure has been stored, it starts at the minimum plus 2, capped at the
@@ -695,7 +695,7 @@ Partial Public Class ShowPiece
             Else
                 ' ''凡是大于99的值都是没有设值的初始值''
                 ' ''进行判断，值是否在区间内''
-                CAM_CtlGetA(4, 曝光最小值, 曝光最大值, sss, 曝光默认值, 0, 0)
+                CAM_CtlGetA(4, 曝光最小值, 曝光最大值, rangeStep, 曝光默认值, 0, 0)
                 HTrackBar曝光.minValue = 曝光最小值
                 HTrackBar曝光.maxValue = 曝光最大值
                 If Config.曝光值 < 曝光最小值 Or Config.曝光值 > 曝光最大值 Then
@@ -707,7 +707,7 @@ Partial Public Class ShowPiece
             End If
         Else
             ' With auto exposure on, the slider shows the camera default and nothing is written.
-            CAM_CtlGetA(4, 曝光最小值, 曝光最大值, sss, 曝光默认值, 0, 0)
+            CAM_CtlGetA(4, 曝光最小值, 曝光最大值, rangeStep, 曝光默认值, 0, 0)
             HTrackBar曝光.minValue = 曝光最小值
             HTrackBar曝光.maxValue = 曝光最大值
             Config.曝光值 = 曝光默认值
