@@ -6,7 +6,7 @@ Partial Public Class ShowPiece
                 ByVal e As System.EventArgs)    '主摄像头菜单是否选中
         Dim i As Integer
         Dim j As Integer
-        Dim H As Integer
+        Dim maxWidth As Integer
         Dim k As Integer
         Dim c As Integer
         Dim u As Integer
@@ -99,13 +99,13 @@ Partial Public Class ShowPiece
         ' The largest size is judged by width alone, the first entry wins on equal widths, and the
         ' height comes from the same index. Widths 640, 1920, 1280 give u = 1. Both arrays must be
         ' non-empty and of equal length, or the index reads fail.
-        H = mImgWidth(0)
+        maxWidth = mImgWidth(0)
         u = 0
 
         '找出主摄像头分辨率里最大的分辨率
         For k = 0 To mImgWidth.Length - 1
-            If H < mImgWidth(k) Then
-                H = mImgWidth(k)
+            If maxWidth < mImgWidth(k) Then
+                maxWidth = mImgWidth(k)
                 u = k
             End If
         Next
