@@ -143,14 +143,14 @@ Partial Public Class ShowPiece
             End If
             Dim Width As Integer = ImgWidth * 放大倍数 / 100
             Dim Height As Integer = ImgHeight * 放大倍数 / 100
-            Dim Y1 As Integer = ((x - 起始X) * ImgWidth) / Width
-            Dim X1 As Integer = ((y - 起始Y) * ImgHeight) / Height
-            If Y1 < 0 Then Y1 = 0
-            If Y1 > ImgWidth - 1 Then Y1 = ImgWidth - 1
+            Dim X1 As Integer = ((x - 起始X) * ImgWidth) / Width
+            Dim Y1 As Integer = ((y - 起始Y) * ImgHeight) / Height
             If X1 < 0 Then X1 = 0
-            If X1 > ImgHeight - 1 Then X1 = ImgHeight - 1
-            x = Y1
-            y = X1
+            If X1 > ImgWidth - 1 Then X1 = ImgWidth - 1
+            If Y1 < 0 Then Y1 = 0
+            If Y1 > ImgHeight - 1 Then Y1 = ImgHeight - 1
+            x = X1
+            y = Y1
         ElseIf ((方向 = 1) Or (方向 = 3)) Then
             Dim 起始X, 起始Y As Integer
             If 图片起始X < 0 Then
@@ -165,14 +165,14 @@ Partial Public Class ShowPiece
             End If
             Dim Width As Integer = ImgHeight * 放大倍数 / 100
             Dim Height As Integer = ImgWidth * 放大倍数 / 100
-            Dim Y1 As Integer = ((x - 起始X) * ImgHeight) / Width
-            Dim X1 As Integer = ((y - 起始Y) * ImgWidth) / Height
-            If Y1 < 0 Then Y1 = 0
-            If Y1 > ImgHeight - 1 Then Y1 = ImgHeight - 1
+            Dim X1 As Integer = ((x - 起始X) * ImgHeight) / Width
+            Dim Y1 As Integer = ((y - 起始Y) * ImgWidth) / Height
             If X1 < 0 Then X1 = 0
-            If X1 > ImgWidth - 1 Then X1 = ImgWidth - 1
-            x = Y1
-            y = X1
+            If X1 > ImgHeight - 1 Then X1 = ImgHeight - 1
+            If Y1 < 0 Then Y1 = 0
+            If Y1 > ImgWidth - 1 Then Y1 = ImgWidth - 1
+            x = X1
+            y = Y1
         End If
     End Sub
 
