@@ -24,10 +24,10 @@ Partial Public Class ShowPiece
         ' The sender text must hold a "*", or Substring gets a length of -1 and throws. The
         ' PixelString entries look like "1600 * 1200": the "*" is at index 5, so the width part is
         ' "1600 " and the height part is " 1200", and CInt accepts the surrounding spaces.
-        Dim li As String = sender.ToString
-        Dim ox As Integer = li.LastIndexOf("*")
-        myMainCam.width = CInt(li.Substring(0, (li.LastIndexOf("*"))))
-        myMainCam.height = CInt(li.Substring(ox + 1, li.Length - ox - 1))
+        Dim sizeText As String = sender.ToString
+        Dim starIndex As Integer = sizeText.LastIndexOf("*")
+        myMainCam.width = CInt(sizeText.Substring(0, (sizeText.LastIndexOf("*"))))
+        myMainCam.height = CInt(sizeText.Substring(starIndex + 1, sizeText.Length - starIndex - 1))
         ' The new size is applied through Timer2切换 only while the main camera is open; otherwise
         ' it is just stored in myMainCam.
         If isOpenMainCam = True Then
