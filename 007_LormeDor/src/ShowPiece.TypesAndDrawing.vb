@@ -93,7 +93,7 @@ Partial Public Class ShowPiece
         myPen.LineJoin = Drawing2D.LineJoin.Round
     End Sub
 
-    Private Sub CamControl_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub ShowPiece_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         If ((PictureBox移动.BackColor = Color.Transparent) AndAlso (mshape = shape.任意线 Or mshape = shape.荧光笔)) Then
             shapeState = 1
         End If
@@ -104,13 +104,13 @@ Partial Public Class ShowPiece
         End If
     End Sub
 
-    Private Sub CamControl_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub ShowPiece_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         If (左键按下 And isOpenMainCam) Then
             处理鼠标移动(e)
         End If
     End Sub
 
-    Private Sub CamControl_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub ShowPiece_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
 
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
             shapeState = 0
