@@ -568,20 +568,20 @@ Partial Public Class ShowPiece
             ' A negative start value is a screen margin: the picture is drawn that many pixels in,
             ' from source pixel 0. A positive value is a crop: that many source pixels are skipped
             ' and the picture is drawn from screen pixel 0.
-            Dim mybiasX, mybiasY, dHeight, dWidth As Integer
+            Dim mybiasX, mybiasY, cropY, cropX As Integer
             If 图片起始X < 0 Then
                 mybiasX = -图片起始X
-                dWidth = 0
+                cropX = 0
             Else
                 mybiasX = 0
-                dWidth = 图片起始X
+                cropX = 图片起始X
             End If
             If 图片起始Y < 0 Then
                 mybiasY = -图片起始Y
-                dHeight = 0
+                cropY = 0
             Else
                 mybiasY = 0
-                dHeight = 图片起始Y
+                cropY = 图片起始Y
             End If
 
             If RoateCount = 0 Or RoateCount = 2 Then
@@ -625,27 +625,27 @@ Partial Public Class ShowPiece
                     End If
 
                     Try
-                        If shapeState = 0 Then gr_All.DrawImage(bm, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(dWidth, dHeight, 图片宽度, 图片高度), GraphicsUnit.Pixel)
+                        If shapeState = 0 Then gr_All.DrawImage(bm, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(cropX, cropY, 图片宽度, 图片高度), GraphicsUnit.Pixel)
                     Catch ex As Exception
                     End Try
                 End If
             End If
             If isLockVideo Then  '锁定视频*****************************
                 If shapeState = 0 Then gr_All.Clear(Color.FromArgb(50, 50, 50))
-                If shapeState = 0 Then gr_All.DrawImage(GetBmp, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(dWidth, dHeight, 图片宽度, 图片高度), GraphicsUnit.Pixel)
+                If shapeState = 0 Then gr_All.DrawImage(GetBmp, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(cropX, cropY, 图片宽度, 图片高度), GraphicsUnit.Pixel)
             End If
             If shapeState = 0 Then  '图片显示*******************************
                 Try
                     ' Source rectangles are divided by 3 because the layers are a third of the
                     ' frame, and they are scaled back up to the same screen rectangle as the
                     ' video. The draw order bm_paint, bm_缓存, ygbmp is the stacking order.
-                    gr_All.DrawImage(bm_paint, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(dWidth / 3, dHeight / 3, 图片宽度 / 3, 图片高度 / 3), GraphicsUnit.Pixel)
+                    gr_All.DrawImage(bm_paint, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(cropX / 3, cropY / 3, 图片宽度 / 3, 图片高度 / 3), GraphicsUnit.Pixel)
 
-                    gr_All.DrawImage(bm_缓存, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(dWidth / 3, dHeight / 3, 图片宽度 / 3, 图片高度 / 3), GraphicsUnit.Pixel)
+                    gr_All.DrawImage(bm_缓存, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(cropX / 3, cropY / 3, 图片宽度 / 3, 图片高度 / 3), GraphicsUnit.Pixel)
 
                 Catch ex As Exception
                 End Try
-                gr_All.DrawImage(ygbmp, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(dWidth / 3, dHeight / 3, 图片宽度 / 3, 图片高度 / 3), GraphicsUnit.Pixel)
+                gr_All.DrawImage(ygbmp, New Rectangle(mybiasX, mybiasY, 新宽度, 新高度), New Rectangle(cropX / 3, cropY / 3, 图片宽度 / 3, 图片高度 / 3), GraphicsUnit.Pixel)
             End If
             ' The paint layer is scaled up to the frame size and laid over the frame. The result
             ' replaces GetBmp, so a frozen view shows the composite from then on, and 存档 runs on
