@@ -450,7 +450,7 @@ Partial Public Class ShowPiece
     Public Sub CheckPix_OpenMainCam()
         Dim s As Integer = CAMAPI_CameraCount()
         Dim i As Integer
-        Dim height As Integer
+        Dim index As Integer
         Dim width As Integer
         Dim hh As Integer
         ' The array holds 2049 bytes, but only 2048 are offered to CAMAPI_CameraName, so the last
@@ -523,52 +523,52 @@ Partial Public Class ShowPiece
             End If
             myMainCam.id = DeviceTxt(0).id
             myMainCam.supportMode = GetCamFormat(myMainCam.id)
-            ' Here height holds a format index, not a pixel height. For mode 6, videoMode becomes
+            ' Here index holds a format index. For mode 6, videoMode becomes
             ' 0 and the index becomes 2. A mode outside 1–7 leaves the index at 1 and videoMode
             ' unchanged.
-            height = 1  ''
+            index = 1  ''
             ''检测并得到设置好的默认的视像模式'''''''''''
             Select Case myMainCam.supportMode
                 Case 1
                     myMainCam.videoMode = 1
-                    height = 1
+                    index = 1
                 Case 2
                     myMainCam.videoMode = 0
-                    height = 2
+                    index = 2
                 Case 3
                     myMainCam.videoMode = 1
-                    height = 1
+                    index = 1
                 Case 4
                     myMainCam.videoMode = 0
-                    height = 4
+                    index = 4
                 Case 5
                     myMainCam.videoMode = 1
-                    height = 1
+                    index = 1
                 Case 6
                     myMainCam.videoMode = 0
-                    height = 2
+                    index = 2
                 Case 7
                     myMainCam.videoMode = 1
-                    height = 1
+                    index = 1
 
             End Select
             ''''''添加分辨率'''''''
-            mImgWidth = GetCamPixWidths(myMainCam.id, height)
-            mImgHeight = GetCamPixHeights(myMainCam.id, height)
+            mImgWidth = GetCamPixWidths(myMainCam.id, index)
+            mImgHeight = GetCamPixHeights(myMainCam.id, index)
             ReDim PixelString(mImgWidth.Length - 1)
             '//取最大宽度的一个对应高度,防止最大的宽度的高度不存在
             width = mImgWidth(0)
-            height = 0
+            index = 0
             For i = 0 To mImgWidth.Length - 1
                 If width < mImgWidth(i) Then
                     width = mImgWidth(i)
-                    height = i
+                    index = i
                 End If
             Next i
             ' mImgHeight must be at least as long as mImgWidth, because the same index is used in
             ' both.
-            myMainCam.maxWidth = mImgWidth(height)
-            myMainCam.maxHeight = mImgHeight(height)
+            myMainCam.maxWidth = mImgWidth(index)
+            myMainCam.maxHeight = mImgHeight(index)
             myMainCam.width = myMainCam.maxWidth
             myMainCam.height = myMainCam.maxHeight
             Me.Label分辨率.Text = myMainCam.maxWidth & "*" & myMainCam.maxHeight
