@@ -104,19 +104,19 @@ Partial Public Class ShowPiece
         hxcount = CAM_EnumFormat(id, formats, names)
         Dim i As Integer
         Dim tempFor As Integer = 0
-        Dim myformatcount As Integer = 0
-        myformatcount = 0
+        Dim supportedFormats As Integer = 0
+        supportedFormats = 0
         ' CAM_EnumFormat fills formats with triples of (format, width, height), one per entry, so
         ' the 1024 slots hold up to 341 entries.
         For i = 0 To hxcount * 3 - 1 Step 3
             ' The format code value itself is added each time the code differs from the previous
             ' entry. Example: codes 1,1,2 give 3. A code of 0 is never added.
             If formats(i) <> tempFor Then
-                myformatcount += formats(i)
+                supportedFormats += formats(i)
                 tempFor = formats(i)
             End If
         Next
-        Return myformatcount
+        Return supportedFormats
     End Function
 
     Private Function GetCamPixWidths(ByVal id As Integer, ByVal format As Integer) As Integer()
