@@ -1,11 +1,11 @@
 ''' Scan's jobs beyond the single capture: watermark settings, deskew of several documents, the
 ''' second camera, wise and timing shoot, printing and the multi-page TIFF, each through the
 ''' running Scan form (see ScanRun in ScanTests.vb).
-Public Class ScanPart2Tests
+Public Class ScanJobsTests
     ''' Writes the picture the stand-in document camera shows: light pages (corner lists) with
     ''' black blocks on a dark desk, renamed into place so the camera never reads half a file.
     Private Shared Sub Scene(ByVal pages As Point()(), ByVal blocks As Rectangle())
-        Dim file = Path.Combine(Path.GetTempPath(), "doccam-scan2-scene.bmp")
+        Dim file = Path.Combine(Path.GetTempPath(), "doccam-scan-jobs-scene.bmp")
         Using b As New Bitmap(1600, 1200, Imaging.PixelFormat.Format24bppRgb), g = Graphics.FromImage(b)
             g.Clear(Color.FromArgb(58, 58, 58))
             For Each p In pages
