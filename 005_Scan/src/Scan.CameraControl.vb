@@ -461,7 +461,7 @@ Partial Public Class Scan
         图片起始Y = (图片起始Y * 100) / 放大倍数
     End Sub
 
-    Private Sub ZoomIn()
+    Private Sub ZoomOut()
         '缩小
         Dim ImgW, ImgH As Integer
         If RoateCount = 0 Or RoateCount = 2 Then
@@ -500,7 +500,7 @@ Partial Public Class Scan
         End If
     End Sub
 
-    Private Sub ZoomOut()
+    Private Sub ZoomIn()
         '放大
         Dim ImgW, ImgH As Integer
         If RoateCount = 0 Or RoateCount = 2 Then

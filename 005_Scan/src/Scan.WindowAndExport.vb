@@ -341,16 +341,16 @@ Partial Public Class Scan
 
     Private Sub Scan_MouseWheel(sender As Object, e As MouseEventArgs) Handles Panel11.MouseWheel
         ' One wheel notch has a Delta of 120. With 3 scroll lines, 120 * 3 / 150 = 2.4. Only the
-        ' sign matters: wheel up calls the same ZoomOut as the 放大 buttons. A Delta of 0 goes to
-        ' the ZoomIn branch.
+        ' sign matters: wheel up calls the same ZoomIn as the 放大 buttons. A Delta of 0 goes to
+        ' the ZoomOut branch.
         Dim NumberOfTextLinesToMove As Integer = e.Delta * SystemInformation.MouseWheelScrollLines / 150
         If (NumberOfTextLinesToMove > 0) Then
             If Not JoinInMainCam Then
-                ZoomOut()
+                ZoomIn()
             End If
         Else
             If Not JoinInMainCam Then
-                ZoomIn()
+                ZoomOut()
             End If
         End If
     End Sub
@@ -377,7 +377,7 @@ Partial Public Class Scan
         If isOpenMainCam Then
 
             If Not JoinInMainCam Then
-                ZoomIn()
+                ZoomOut()
             End If
         End If
     End Sub
@@ -386,7 +386,7 @@ Partial Public Class Scan
         If isOpenMainCam Then
 
             If Not JoinInMainCam Then
-                ZoomOut()
+                ZoomIn()
             End If
         End If
     End Sub
@@ -408,7 +408,7 @@ Partial Public Class Scan
         If isOpenMainCam Then
 
             If Not JoinInMainCam Then
-                ZoomIn()
+                ZoomOut()
             End If
         End If
     End Sub
@@ -417,7 +417,7 @@ Partial Public Class Scan
         If isOpenMainCam Then
 
             If Not JoinInMainCam Then
-                ZoomOut()
+                ZoomIn()
             End If
         End If
     End Sub
