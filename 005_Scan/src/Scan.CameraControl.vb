@@ -536,8 +536,8 @@ Partial Public Class Scan
         End If
     End Sub
 
-    Private Sub RoatL()
-        '向左旋转        
+    Private Sub RotateRight()
+        '向右旋转        
         RoateCount += 1
         ' RoateCount cycles 0 to 3. The angle is 90 times the count.
         If RoateCount > 3 Then
@@ -570,10 +570,10 @@ Partial Public Class Scan
         图片起始Y = ImgX + CInt(ImgH / 2)
     End Sub
 
-    Private Sub RoatR()
-        '向右旋转
+    Private Sub RotateLeft()
+        '向左旋转
         RoateCount -= 1
-        ' Turning right steps the count down, wrapping 0 to 3.
+        ' Turning left steps the count down, wrapping 0 to 3.
         If RoateCount < 0 Then
             RoateCount = 3
         End If

@@ -356,19 +356,19 @@ Partial Public Class Scan
     End Sub
 
     ''' <summary>
-    ''' The 左旋 buttons call RoatR and the 右旋 buttons call RoatL. Both toolbars must stay wired the
+    ''' The 左旋 buttons call RotateLeft and the 右旋 buttons call RotateRight. Both toolbars must stay wired the
     ''' same way.
     ''' </summary>
     Private Sub ToolStripButton左旋_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton左旋.Click
         If isOpenMainCam Then
-            RoatR()
+            RotateLeft()
         End If
 
     End Sub
 
     Private Sub ToolStripButton右旋_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton右旋.Click
         If isOpenMainCam Then
-            RoatL()
+            RotateRight()
         End If
 
     End Sub
@@ -394,13 +394,13 @@ Partial Public Class Scan
 
     Private Sub ToolStripButton左旋1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton左旋1.Click
         If isOpenMainCam Then
-            RoatR()
+            RotateLeft()
         End If
     End Sub
 
     Private Sub ToolStripButton右旋1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton右旋1.Click
         If isOpenMainCam Then
-            RoatL()
+            RotateRight()
         End If
     End Sub
 
