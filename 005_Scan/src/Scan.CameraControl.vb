@@ -675,10 +675,10 @@ Partial Public Class Scan
             Next
             If isWiseShoot Then
                 For i = 0 To 1
-                    xxxbuf(i * 4) = w - (return_val2(i * 4) * 裁边间隔)
-                    xxxbuf(i * 4 + 1) = return_val2(i * 4 + 1) * 裁边间隔
-                    xxxbuf(i * 4 + 2) = w - (return_val2(i * 4 + 2) * 裁边间隔)
-                    xxxbuf(i * 4 + 3) = return_val2(i * 4 + 3) * 裁边间隔
+                    wiseShootCorners(i * 4) = w - (return_val2(i * 4) * 裁边间隔)
+                    wiseShootCorners(i * 4 + 1) = return_val2(i * 4 + 1) * 裁边间隔
+                    wiseShootCorners(i * 4 + 2) = w - (return_val2(i * 4 + 2) * 裁边间隔)
+                    wiseShootCorners(i * 4 + 3) = return_val2(i * 4 + 3) * 裁边间隔
                 Next
             End If
 

@@ -10,7 +10,7 @@ Partial Public Class Scan
     ''' </summary>
     Private Sub 主头处理(ByVal imgptr As IntPtr, ByVal size As Integer)
         goflag = False
-        xxptr = imgptr
+        framePtr = imgptr
         If Me.WindowState = FormWindowState.Minimized Then
             goflag = True
             Exit Sub
@@ -62,20 +62,20 @@ Partial Public Class Scan
             显示宽度 = ImgHeight * 放大倍数 / 100
             显示高度 = ImgWidth * 放大倍数 / 100
         End If
-        If xxptr <> 0 Then
+        If framePtr <> 0 Then
 
             gr_All.Clear(Color.FromArgb(250, 250, 250))
 
             If Config.是否纠偏 Then
-                jiupian(xxptr, 图片宽度, 图片高度)
+                jiupian(framePtr, 图片宽度, 图片高度)
             End If
             If bm IsNot Nothing Then bm.Dispose()
             If (RoateCount = 0 Or RoateCount = 2) Then
                 ' FrameBitmap copies the camera buffer (stride width*3), so the picture does not
                 ' change when the next frame overwrites the buffer.
-                bm = FrameBitmap(ImgWidth, ImgHeight, xxptr)
+                bm = FrameBitmap(ImgWidth, ImgHeight, framePtr)
             ElseIf (RoateCount = 1 Or RoateCount = 3) Then
-                bm = FrameBitmap(ImgHeight, ImgWidth, xxptr)
+                bm = FrameBitmap(ImgHeight, ImgWidth, framePtr)
             End If
             ' A main-camera capture is skipped while a joined shot is pending. The
             ' secondary-camera handler clears isJoinTakePhoto.
@@ -86,7 +86,7 @@ Partial Public Class Scan
                     Graph2.DrawImage(bm, 0, 0)
                     Graph2.Dispose()
                     If (Me.ComboBox颜色格式.SelectedIndex <> 0) Then
-                        Call getbuf(mainBuf, xxptr, ImgWidth, ImgHeight)
+                        Call getbuf(mainBuf, framePtr, ImgWidth, ImgHeight)
                     End If
                     If Not isCut Then
                         拍照()
@@ -101,7 +101,7 @@ Partial Public Class Scan
                             dd = 1
                         End If
                         If insertBuf Is Nothing Then ReDim insertBuf(3672 * 2856 * 3)
-                        insert_800to1000(xxptr, insertBuf, 图片宽度, 图片高度, dd)
+                        insert_800to1000(framePtr, insertBuf, 图片宽度, 图片高度, dd)
                         If (RoateCount = 0 Or RoateCount = 2) Then
                             ' Stride is width*3 for 24bpp: 3672*3 = 11016, and in the rotated case
                             ' 2856*3 = 8568.
@@ -112,12 +112,12 @@ Partial Public Class Scan
                         End If
                     Else
                         If (RoateCount = 0 Or RoateCount = 2) Then
-                            GetBmp = FrameBitmap(ImgWidth, ImgHeight, xxptr)
+                            GetBmp = FrameBitmap(ImgWidth, ImgHeight, framePtr)
                         ElseIf (RoateCount = 1 Or RoateCount = 3) Then
-                            GetBmp = FrameBitmap(ImgHeight, ImgWidth, xxptr)
+                            GetBmp = FrameBitmap(ImgHeight, ImgWidth, framePtr)
                         End If
                         If (Me.ComboBox颜色格式.SelectedIndex <> 0) Then
-                            Call getbuf(mainBuf, xxptr, ImgWidth, ImgHeight)
+                            Call getbuf(mainBuf, framePtr, ImgWidth, ImgHeight)
                         End If
                     End If
                     If Not isCut Then
@@ -130,7 +130,7 @@ Partial Public Class Scan
                     Graph2.DrawImage(bm, 0, 0)
                     Graph2.Dispose()
                     If (Me.ComboBox颜色格式.SelectedIndex <> 0) Then
-                        Call getbuf(mainBuf, xxptr, ImgWidth, ImgHeight)
+                        Call getbuf(mainBuf, framePtr, ImgWidth, ImgHeight)
                     End If
                     If Not isCut Then
                         拍照()
@@ -146,7 +146,7 @@ Partial Public Class Scan
                     Graph2.DrawImage(bm, 0, 0)
                     Graph2.Dispose()
                     If (Me.ComboBox颜色格式.SelectedIndex <> 0) Then
-                        Call getbuf(mainBuf, xxptr, ImgWidth, ImgHeight)
+                        Call getbuf(mainBuf, framePtr, ImgWidth, ImgHeight)
                     End If
                     Dim t As New Thread(AddressOf CutBitmap)
                     t.Start()
@@ -158,7 +158,7 @@ Partial Public Class Scan
             ' copies the next frame into mainBuf, and clearing the flag lets the timer examine it.
             If startWiseShoot Then
                 ReDim mainBuf(ImgHeight * ImgWidth * 3)
-                Call getbuf(mainBuf, xxptr, ImgWidth, ImgHeight)
+                Call getbuf(mainBuf, framePtr, ImgWidth, ImgHeight)
                 startWiseShoot = False
             End If
 

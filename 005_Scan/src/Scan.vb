@@ -85,7 +85,7 @@ Partial Public Class Scan
     Private ImgWidth As Integer
     Private ImgHeight As Integer
     Private 放大倍数 As Integer
-    Private xxptr As IntPtr
+    Private framePtr As IntPtr
     Private bm As Bitmap
     Private S_bm As Bitmap
     Private bm_All As Bitmap
@@ -112,7 +112,7 @@ Partial Public Class Scan
     Private 裁边间隔 As Integer
     Private return_val(39) As Integer
     Private return_val2(39) As Integer
-    Private xxxbuf(7) As Integer
+    Private wiseShootCorners(7) As Integer
     Private jiupian_buf_tmp() As Byte
 
     '智能连拍
