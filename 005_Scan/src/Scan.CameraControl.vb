@@ -328,8 +328,7 @@ Partial Public Class Scan
     End Sub
 
     Private Function GetCamCount() As Integer
-        Dim cc As Integer = CAM_GetDevCount()
-        Return cc
+        Return CAM_GetDevCount()
     End Function
     Private Function GetCamFormat(ByVal id As Integer) As Integer
         Dim formatCount As Integer, i As Integer
@@ -648,14 +647,12 @@ Partial Public Class Scan
         ' Keeping the delegate in a field keeps it alive as long as the form holds it.
         callback = New CamCallFunc(AddressOf callback_do)
         bufo = getbuf(ImgWidth * ImgHeight * 3 - 1)
-        Dim ret As Integer = previewDeviceA(id, myMainCam.videoMode, ImgWidth, ImgHeight, callback)
-        Return ret
+        Return previewDeviceA(id, myMainCam.videoMode, ImgWidth, ImgHeight, callback)
     End Function
     Private Function OpenCamera2(ByVal id As Integer, ByVal format As Integer, ByVal w As Integer, ByVal h As Integer) As Integer
         callback2 = New CamCallFunc(AddressOf callback_do2)
         bufo2 = getbuf2(w * h * 3)
-        Dim ret As Integer = previewDeviceB(mySecCam.id, mySecCam.videoMode, w, h, callback2)
-        Return ret
+        Return previewDeviceB(mySecCam.id, mySecCam.videoMode, w, h, callback2)
     End Function
 
     Private Sub jiupian(ByVal ptr As IntPtr, ByVal w As Integer, ByVal h As Integer)

@@ -423,7 +423,6 @@ Partial Public Class Scan
                         v1 = v2
                     End If
 
-                    Dim img As Bitmap = secIMG
                     Dim v3 As Bitmap = New Bitmap(Me.CAM1_img.Width, Me.CAM1_img.Height)
                     Dim gr As Graphics = Graphics.FromImage(v3)
                     gr.DrawImage(Me.CAM1_img, 0, 0)
@@ -441,7 +440,7 @@ Partial Public Class Scan
                     Else
                         topPlus = 0
                     End If
-                    gr.DrawImage(img, CInt((Me.Config.secCamLeft - Me.Panel11.Left - leftPlus) * v1), CInt((Me.Config.secCamTop - Me.Panel11.Top - topPlus) * v1))
+                    gr.DrawImage(secIMG, CInt((Me.Config.secCamLeft - Me.Panel11.Left - leftPlus) * v1), CInt((Me.Config.secCamTop - Me.Panel11.Top - topPlus) * v1))
                     gr.Dispose()
                     ' The frame has already been drawn into v3, so the old frame is disposed
                     ' before CAM1_img is replaced.

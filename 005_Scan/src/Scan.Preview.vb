@@ -459,13 +459,12 @@ Partial Public Class Scan
         ' While Timer3切换 is enabled, frames are neither processed nor drawn.
         If Timer3切换.Enabled = False Then
 
-            Dim xxptr2 As IntPtr = imgptr
-            If xxptr2 <> 0 Then
-                S_bm = FrameBitmap(mySecCam.width, mySecCam.height, xxptr2)
+            If imgptr <> 0 Then
+                S_bm = FrameBitmap(mySecCam.width, mySecCam.height, imgptr)
                 If isJoinTakePhoto Then
                     '===拍照指令下发
                     ReDim secBuf(mySecCam.height * mySecCam.width * 3)
-                    Call getbuf(secBuf, xxptr2, mySecCam.width, mySecCam.height)
+                    Call getbuf(secBuf, imgptr, mySecCam.width, mySecCam.height)
                     ' Color index 1 gives grayscale. Index 2 gives grayscale, then an Otsu
                     ' threshold over the whole frame, then black and white. Any other index keeps
                     ' the color copy.
@@ -496,7 +495,7 @@ Partial Public Class Scan
                     isGetSecBmp = False
                     '===拍照指令下发
                     ReDim secBuf(mySecCam.height * mySecCam.width * 3)
-                    Call getbuf(secBuf, xxptr2, mySecCam.width, mySecCam.height)
+                    Call getbuf(secBuf, imgptr, mySecCam.width, mySecCam.height)
                     ' The saved copy is handled by SecCamTakePhoto on a separate thread. secBuf is
                     ' filled first so the thread has the raw pixels.
                     Dim t As New Thread(AddressOf SecCamTakePhoto)
@@ -629,8 +628,7 @@ Partial Public Class Scan
         PrintDocument1.DocumentName = imgpath
         PrintDialog1.Document = PrintDocument1
         ' StandardPrintController prints without showing the progress dialog.
-        Dim sc As New System.Drawing.Printing.StandardPrintController()
-        PrintDocument1.PrintController = sc
+        PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController()
         PrintDocument1.Print()
     End Sub
 End Class

@@ -577,9 +577,8 @@ Partial Public Class Scan
         For i = 0 To allCamCount - 1
             CAMAPI_CameraName(i, CameraName, 2048)
             Dim str As String = ""
-            Dim bytestr As Byte() = CameraName
             ' The whole 2049-byte buffer is decoded as gb2312, not just the bytes the name uses.
-            str = System.Text.Encoding.GetEncoding("gb2312").GetString(bytestr)
+            str = System.Text.Encoding.GetEncoding("gb2312").GetString(CameraName)
             ComboBox主摄像头.Items.Add(str)
         Next
 
@@ -747,8 +746,7 @@ Partial Public Class Scan
                     For j As Integer = 0 To nowCamCount - 1
                         CAMAPI_CameraName(j, CameraName, 2048)
                         Dim str As String = ""
-                        Dim bytestr As Byte() = CameraName
-                        str = System.Text.Encoding.GetEncoding("gb2312").GetString(bytestr)
+                        str = System.Text.Encoding.GetEncoding("gb2312").GetString(CameraName)
                         ComboBox主摄像头.Items.Add(str)
 
                         ComboBox副摄像头.Items.Add(str)

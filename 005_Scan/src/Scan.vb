@@ -254,10 +254,9 @@ Partial Public Class Scan
         ' The JPEG must be on disk before pdf_addPage is given its path. It is deleted only after
         ' pdf_save has run.
         xbm.Save(tem.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
-        Dim temstr As String = tem
         ' Both paths go out as GB2312 bytes, so a character that code page lacks is replaced and
         ' the path no longer matches the real file.
-        Dim bytebufffff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(temstr & ChrW(0))
+        Dim bytebufffff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(tem & ChrW(0))
         pdf_addPage(bytebufffff)
         Dim bytebuff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(savePdfPath & ChrW(0))
         pdf_save(bytebuff)
