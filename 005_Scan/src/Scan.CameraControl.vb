@@ -70,10 +70,10 @@ Partial Public Class Scan
 
     Sub CheckPix_ChangeMainCam()  '检查摄像头分辨率 
         ' Nothing changes when no camera is present.
-        Dim MainCOUNT As Integer = CAMAPI_CameraCount()
-        If MainCOUNT > 0 Then
-            Dim Last_Main As Integer = myMainCam.id
-            ' The new id is set before the PID read so the chosen device is queried. Last_Main
+        Dim camCount As Integer = CAMAPI_CameraCount()
+        If camCount > 0 Then
+            Dim lastMainId As Integer = myMainCam.id
+            ' The new id is set before the PID read so the chosen device is queried. lastMainId
             ' allows the rollback below.
             myMainCam.id = ComboBox主摄像头.SelectedIndex
             Dim PID(7) As Byte
@@ -91,7 +91,7 @@ Partial Public Class Scan
             ElseIf PID(0) = 48 And PID(1) = 99 And PID(2) = 52 And PID(3) = 53 And PID(4) = 54 And PID(5) = 51 And PID(6) = 54 And PID(7) = 54 Then     '0c456366
             ElseIf PID(0) = 48 And PID(1) = 99 And PID(2) = 52 And PID(3) = 53 And PID(4) = 54 And PID(5) = 51 And PID(6) = 52 And PID(7) = 48 Then     '0c456340
             Else
-                myMainCam.id = Last_Main
+                myMainCam.id = lastMainId
                 ' Setting SelectedIndex re-raises the main-camera handler. With the secondary
                 ' camera open, it exits because the index equals myMainCam.id.
                 ComboBox主摄像头.SelectedIndex = myMainCam.id
@@ -130,17 +130,17 @@ Partial Public Class Scan
             mImgWidth = GetCamPixWidths(myMainCam.id, format)
             mImgHeight = GetCamPixHeights(myMainCam.id, format)
 
-            Dim Numtemp As Integer = mImgWidth(0)
-            Dim Temp_num_yuanzi As Integer = 0
+            Dim widest As Integer = mImgWidth(0)
+            Dim sizeIndex As Integer = 0
             ' Strict less-than keeps the first index of the largest width when widths tie.
             For i As Integer = 0 To mImgWidth.Length - 1
-                If Numtemp < mImgWidth(i) Then
-                    Numtemp = mImgWidth(i)
-                    Temp_num_yuanzi = i
+                If widest < mImgWidth(i) Then
+                    widest = mImgWidth(i)
+                    sizeIndex = i
                 End If
             Next
-            myMainCam.maxWidth = mImgWidth(Temp_num_yuanzi)
-            myMainCam.maxHeight = mImgHeight(Temp_num_yuanzi)
+            myMainCam.maxWidth = mImgWidth(sizeIndex)
+            myMainCam.maxHeight = mImgHeight(sizeIndex)
             myMainCam.width = myMainCam.maxWidth
             myMainCam.height = myMainCam.maxHeight
 
@@ -150,7 +150,7 @@ Partial Public Class Scan
             ' mode found above.
             For i As Integer = 0 To mImgWidth.Length - 1
                 If mImgWidth(i) = 800 Then
-                    Temp_num_yuanzi = i
+                    sizeIndex = i
                     Exit For
                 End If
             Next
@@ -163,11 +163,11 @@ Partial Public Class Scan
 
                 For i As Integer = 0 To mImgWidth.Length - 1
                     If mImgWidth(i) = 1024 Then
-                        Temp_num_yuanzi = i
+                        sizeIndex = i
                         Exit For
                     End If
                 Next
-                ComboBox主头分辨率.SelectedIndex = Temp_num_yuanzi + 1
+                ComboBox主头分辨率.SelectedIndex = sizeIndex + 1
             Else
                 For i As Integer = 0 To mImgWidth.Length - 1
                     ComboBox主头分辨率.Items.Add(mImgWidth(i) & "*" & mImgHeight(i))
@@ -175,11 +175,11 @@ Partial Public Class Scan
 
                 For i As Integer = 0 To mImgWidth.Length - 1
                     If mImgWidth(i) = 1024 Then
-                        Temp_num_yuanzi = i
+                        sizeIndex = i
                         Exit For
                     End If
                 Next
-                ComboBox主头分辨率.SelectedIndex = Temp_num_yuanzi
+                ComboBox主头分辨率.SelectedIndex = sizeIndex
             End If
 
         End If
@@ -259,13 +259,13 @@ Partial Public Class Scan
         ' The secondary window is scaled by the same factor that fits the main frame into Panel11.
         ' Main 2048*1536 in a 1024*600 panel gives max(2.56, 2.0) = 2.56, so a 640*480 secondary
         ' becomes 250*187.
-        Dim ceshi1 As Double = myMainCam.height / Panel11.Height
-        Dim ceshi2 As Double = myMainCam.width / Panel11.Width
-        If ceshi1 < ceshi2 Then
-            ceshi1 = ceshi2
+        Dim scale As Double = myMainCam.height / Panel11.Height
+        Dim widthScale As Double = myMainCam.width / Panel11.Width
+        If scale < widthScale Then
+            scale = widthScale
         End If
-        Panel10.Width = mySecCam.width / ceshi1
-        Panel10.Height = mySecCam.height / ceshi1
+        Panel10.Width = mySecCam.width / scale
+        Panel10.Height = mySecCam.height / scale
 
         ' Each clamp leaves a 10-pixel margin and recomputes the other side to keep the secondary
         ' aspect ratio.

@@ -256,8 +256,8 @@ Partial Public Class Scan
         xbm.Save(tem.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
         ' Both paths go out as GB2312 bytes, so a character that code page lacks is replaced and
         ' the path no longer matches the real file.
-        Dim bytebufffff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(tem & ChrW(0))
-        pdf_addPage(bytebufffff)
+        Dim pageBytes As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(tem & ChrW(0))
+        pdf_addPage(pageBytes)
         Dim bytebuff As Byte() = System.Text.Encoding.GetEncoding("gb2312").GetBytes(savePdfPath & ChrW(0))
         pdf_save(bytebuff)
         System.IO.File.Delete(tem)
