@@ -142,7 +142,7 @@ Partial Public Class Scan
     ''' Deletes the files of the selected thumbnails and drops them from the list. The thumbnail
     ''' images after a removed one move down, so each item keeps its own picture.
     ''' </summary>
-    Private Sub 删除ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 删除ToolStripMenuItem.Click
+    Private Sub 删除ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 删除ToolStripMenuItem.Click
         While ListView1.SelectedItems.Count > 0
             Dim item As ListViewItem = ListView1.SelectedItems(0)
             If File.Exists(TextBox文件目录.Text & "\" & item.Text) Then

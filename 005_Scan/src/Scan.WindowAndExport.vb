@@ -97,7 +97,7 @@ Partial Public Class Scan
             Next
         End If
         If Not CheckBox保留素材.Checked Then
-            删除ToolStripMenuItem1_Click(Nothing, Nothing)
+            删除ToolStripMenuItem_Click(Nothing, Nothing)
         End If
     End Sub
 
@@ -142,10 +142,10 @@ Partial Public Class Scan
                 tifPathList.Add(TextBox文件目录.Text & "\" & item.Text)
             End If
         Next
-        Dim pdfFileName As String
+        Dim tifFileName As String
         If tifPathList.Count > 0 Then
-            pdfFileName = Format(Now, "yyyyMMddHHmmss")
-            path = path & pdfFileName & ".tiff"
+            tifFileName = Format(Now, "yyyyMMddHHmmss")
+            path = path & tifFileName & ".tiff"
             Me.SaveMultipage(tifPathList, path)
             ShellExecute(0, Nothing, path, Nothing, Nothing, 4)
         Else
@@ -162,7 +162,7 @@ Partial Public Class Scan
     Public Function SaveMultipage(ByVal pathList As List(Of String), ByVal location As String) As Boolean
         Dim loop1 As Integer = 0
         Try
-            Dim imgCodecInfox As ImageCodecInfo = getCodecForstring()
+            Dim imgCodecInfox As ImageCodecInfo = GetTiffCodec()
             If pathList.Count = 1 Then
                 Dim bit As Bitmap = Bitmap.FromFile(pathList(0).Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Dim ens As New EncoderParameters(1)
@@ -200,7 +200,7 @@ Partial Public Class Scan
     ''' Returns the last installed encoder whose MIME type is image/tiff, or Nothing if none has
     ''' that type.
     ''' </summary>
-    Public Function getCodecForstring() As Imaging.ImageCodecInfo
+    Public Function GetTiffCodec() As Imaging.ImageCodecInfo
         Dim codec As Imaging.ImageCodecInfo
         Dim codecs As Imaging.ImageCodecInfo() = Imaging.ImageCodecInfo.GetImageEncoders()
         Dim result As Imaging.ImageCodecInfo = Nothing
@@ -444,7 +444,7 @@ Partial Public Class Scan
     ''' Esc (key value 27) in full screen runs the same restore steps as 退出全屏, so change both
     ''' together. The saved bounds are only set by 全屏, so Esc does nothing outside full screen.
     ''' </summary>
-    Private Sub frmDefineBank_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Scan_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyValue = 27 And Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
             Me.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
             Me.Top = ScanFormTop
