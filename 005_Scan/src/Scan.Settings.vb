@@ -109,7 +109,7 @@ Partial Public Class Scan
         Dim path As String
         path = My.Application.Info.DirectoryPath + "\MyIMG"
         TextBox文件目录.Text = path
-        ReadRegistry2(path)
+        ReadSavePath(path)
         ReadRegistry()
     End Sub
 
@@ -131,7 +131,7 @@ Partial Public Class Scan
         Config.是否添加时间 = mWaterMark.isAddTime
 
         WriteRegistry()
-        WriteRegistry2()
+        WriteSavePath()
     End Sub
 
 
@@ -448,7 +448,7 @@ Partial Public Class Scan
     ''' is re-created if it is gone. CreateDirectory does nothing for a folder that already exists.
     ''' Always returns True.
     ''' </summary>
-    Public Function ReadRegistry2(ByVal savefolder As String) As Boolean
+    Public Function ReadSavePath(ByVal savefolder As String) As Boolean
         Dim objReg As Microsoft.Win32.RegistryKey
         Dim objRegCB As Microsoft.Win32.RegistryKey
         objRegCB = My.Computer.Registry.CurrentUser
@@ -538,11 +538,11 @@ Partial Public Class Scan
         Return True
     End Function
 
-    Public Function WriteRegistry2() As Boolean
+    Public Function WriteSavePath() As Boolean
         Dim objReg As Microsoft.Win32.RegistryKey
         Dim objRegCB As Microsoft.Win32.RegistryKey
         objRegCB = My.Computer.Registry.CurrentUser
-        ' Expects the key that ReadRegistry2 creates. ConfigInit must run first.
+        ' Expects the key that ReadSavePath creates. ConfigInit must run first.
         objReg = objRegCB.OpenSubKey("ljbpathconfig", True)
         objReg.SetValue("savepath", TextBox文件目录.Text)
         Return True
