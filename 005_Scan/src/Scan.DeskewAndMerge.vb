@@ -488,7 +488,7 @@ Partial Public Class Scan
     Private Sub Button定时连拍_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button定时连拍.Click
         If Not isWiseShoot Then
             TimingShot.Show()
-            control_disaenable()
+            control_disable()
         End If
     End Sub
     Private Sub Timer连拍_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer连拍.Tick

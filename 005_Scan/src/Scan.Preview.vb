@@ -526,7 +526,7 @@ Partial Public Class Scan
         isWiseShoot = True
         ' ReDim takes an upper bound, so the array holds ImgWidth*ImgHeight*3 + 1 bytes.
         ReDim vsBuf(ImgWidth * ImgHeight * 3)
-        control_disaenable()
+        control_disable()
     End Sub
     Private Sub Timer智能连拍_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer智能连拍.Tick
         ' The timer is stopped during the check so ticks cannot overlap, and it is restarted at
@@ -578,7 +578,7 @@ Partial Public Class Scan
         Timer智能连拍.Enabled = True
     End Sub
 
-    Public Sub control_disaenable()
+    Public Sub control_disable()
         ComboBox主摄像头.Enabled = False
         ComboBox主头分辨率.Enabled = False
         ComboBox文件类型.Enabled = False
