@@ -445,7 +445,7 @@ Partial Public Class Scan
     ''' together. The saved bounds are only set by 全屏, so Esc does nothing outside full screen.
     ''' </summary>
     Private Sub Scan_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyValue = 27 And Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
+        If e.KeyValue = Keys.Escape And Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None Then
             Me.FormBorderStyle = Windows.Forms.FormBorderStyle.Sizable
             Me.Top = ScanFormTop
             Me.Left = ScanFormLeft
