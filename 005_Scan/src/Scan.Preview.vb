@@ -24,28 +24,28 @@ Partial Public Class Scan
         End If
         '=====设置整体显示的位置及大小====
 
-        Dim sourceX, sourceY As Integer
-        ' A negative 图片起始X shifts the image right inside the panel, so sourceX becomes the panel X
-        ' where drawing starts. A positive value crops instead, so sourceY becomes the first image
+        Dim destX, srcX As Integer
+        ' A negative 图片起始X shifts the image right inside the panel, so destX becomes the panel X
+        ' where drawing starts. A positive value crops instead, so srcX becomes the first image
         ' column. Example: -50 draws at panel x 50 from column 0, while 120 draws at x 0 from
         ' column 120.
         If 图片起始X < 0 Then
-            sourceX = -图片起始X
-            sourceY = 0
+            destX = -图片起始X
+            srcX = 0
         Else
-            sourceX = 0
-            sourceY = 图片起始X
+            destX = 0
+            srcX = 图片起始X
         End If
 
-        Dim sourceX1, sourceY1 As Integer
-        ' Same split for the vertical offset. sourceX1 is the panel Y and sourceY1 is the first
+        Dim destY, srcY As Integer
+        ' Same split for the vertical offset. destY is the panel Y and srcY is the first
         ' image row.
         If 图片起始Y < 0 Then
-            sourceX1 = -图片起始Y
-            sourceY1 = 0
+            destY = -图片起始Y
+            srcY = 0
         Else
-            sourceX1 = 0
-            sourceY1 = 图片起始Y
+            destY = 0
+            srcY = 图片起始Y
         End If
 
         Dim 显示宽度, 显示高度 As Integer
@@ -163,7 +163,7 @@ Partial Public Class Scan
             End If
 
             If bm IsNot Nothing Then
-                gr_All.DrawImage(bm, New Rectangle(sourceX, sourceX1, 显示宽度, 显示高度), New Rectangle(sourceY, sourceY1, 图片宽度, 图片高度), GraphicsUnit.Pixel)
+                gr_All.DrawImage(bm, New Rectangle(destX, destY, 显示宽度, 显示高度), New Rectangle(srcX, srcY, 图片宽度, 图片高度), GraphicsUnit.Pixel)
             End If
 
             If Not isCut Then
@@ -209,7 +209,7 @@ Partial Public Class Scan
         If (isCut) Then
             ' The crop overlay is kept at a quarter of image size, so its source rectangle is the
             ' display source divided by 4.
-            gr_All.DrawImage(bm_缓存, New Rectangle(sourceX, sourceX1, 显示宽度, 显示高度), New Rectangle(sourceY / 4, sourceY1 / 4, 图片宽度 / 4, 图片高度 / 4), GraphicsUnit.Pixel)
+            gr_All.DrawImage(bm_缓存, New Rectangle(destX, destY, 显示宽度, 显示高度), New Rectangle(srcX / 4, srcY / 4, 图片宽度 / 4, 图片高度 / 4), GraphicsUnit.Pixel)
         End If
         ' Overlay text stays visible for 3000 ms after 临时文字时间.
         If (GetTickCount - 临时文字时间) < 3000 Then
