@@ -30,7 +30,7 @@ Partial Public Class Scan
     Dim 图片宽度 As Integer
     Dim 图片高度 As Integer
     Dim GetBmp As Bitmap
-    Dim re(3) As Integer
+    Dim cropCorners(3) As Integer
     Dim iScans As Integer
     Dim mainBuf() As Byte
     Dim insertBuf() As Byte
@@ -39,7 +39,7 @@ Partial Public Class Scan
 
 
     ''' <summary>
-    ''' Takes a shot of the area whose two corners are held in re(0..3) as x0, y0, x1, y1 in frame
+    ''' Takes a shot of the area whose two corners are held in cropCorners(0..3) as x0, y0, x1, y1 in frame
     ''' pixels. It then converts the color, crops, adds a watermark, and either saves the crop or
     ''' feeds it to the merge pair.
     ''' </summary>
@@ -49,10 +49,10 @@ Partial Public Class Scan
         Dim area(3) As Integer
 
 
-        area(0) = Me.re(0)
-        area(1) = Me.re(1)
-        area(2) = Me.re(2)
-        area(3) = Me.re(3)
+        area(0) = Me.cropCorners(0)
+        area(1) = Me.cropCorners(1)
+        area(2) = Me.cropCorners(2)
+        area(3) = Me.cropCorners(3)
         Dim left As Integer
         Dim top As Integer
         Dim tempInt As Integer
@@ -60,7 +60,7 @@ Partial Public Class Scan
         Dim cropheight As Integer
 
         ' Swapping the corners lets the area be dragged in any direction. If the corners coincide,
-        ' the span becomes 32 px. For example, re = (300, 50, 100, 250) gives left 100, top 50,
+        ' the span becomes 32 px. For example, cropCorners = (300, 50, 100, 250) gives left 100, top 50,
         ' and a size of 200 × 200.
         If area(2) < area(0) Then
             tempInt = area(0)

@@ -427,12 +427,12 @@ Partial Public Class Scan
             坐标变换(x1, y1, RoateCount)
             坐标变换(x2, y2, RoateCount)
 
-            ' re keeps the selection in full-resolution image pixels. The overlay below is drawn
+            ' cropCorners keeps the selection in full-resolution image pixels. The overlay below is drawn
             ' at 1/4 scale.
-            re(0) = x1
-            re(1) = y1
-            re(2) = x2
-            re(3) = y2
+            cropCorners(0) = x1
+            cropCorners(1) = y1
+            cropCorners(2) = x2
+            cropCorners(3) = y2
 
             Dim 缓存起始点, 缓存结束点 As Point
             缓存起始点 = New Point(x1 / 4, y1 / 4)
