@@ -350,51 +350,51 @@ Partial Public Class Scan
     End Function
 
     Private Function GetCamPixWidths(ByVal id As Integer, ByVal format As Integer) As Integer()
-        Dim formatCount As Integer, i As Integer, I2, I3 As Integer
+        Dim formatCount As Integer, i As Integer, count, n As Integer
         Dim DevNames(1023) As Byte
         Dim formats(1023) As Integer
         formatCount = CAM_EnumFormat(id, formats, DevNames)
 
-        I2 = 0
+        count = 0
         ' A count pass sizes the array exactly before the fill pass. Widths and heights come from
         ' separate enumerations and line up by index only if the device reports the same order
         ' both times.
         For i = 0 To formatCount * 3 - 1 Step 3
             If formats(i) = format Then
-                I2 += 1
+                count += 1
             End If
         Next
         ' When no triple matches the format, this builds an empty array, and the read of
         ' mImgWidth(0) in CheckPix_ChangeMainCam throws.
-        Dim PixW(I2 - 1) As Integer
-        I3 = 0
+        Dim PixW(count - 1) As Integer
+        n = 0
         For i = 0 To formatCount * 3 - 1 Step 3
             If formats(i) = format Then
-                PixW(I3) = formats(i + 1)
-                I3 += 1
+                PixW(n) = formats(i + 1)
+                n += 1
             End If
         Next
         Return PixW
     End Function
 
     Private Function GetCamPixHeights(ByVal id As Integer, ByVal format As Integer) As Integer()
-        Dim formatCount As Integer, i As Integer, I2, I3 As Integer
+        Dim formatCount As Integer, i As Integer, count, n As Integer
         Dim DevNames(1023) As Byte
         Dim formats(1023) As Integer
         formatCount = CAM_EnumFormat(id, formats, DevNames)
 
-        I2 = 0
+        count = 0
         For i = 0 To formatCount * 3 - 1 Step 3
             If formats(i) = format Then
-                I2 += 1
+                count += 1
             End If
         Next
-        Dim PixH(I2 - 1) As Integer
-        I3 = 0
+        Dim PixH(count - 1) As Integer
+        n = 0
         For i = 0 To formatCount * 3 - 1 Step 3
             If formats(i) = format Then
-                PixH(I3) = formats(i + 2)
-                I3 += 1
+                PixH(n) = formats(i + 2)
+                n += 1
             End If
         Next
         Return PixH

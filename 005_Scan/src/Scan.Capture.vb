@@ -196,11 +196,11 @@ Partial Public Class Scan
             ElseIf Config.命名方式 = 3 Then
                 ' All barcodes found are joined in the order returned, and characters not allowed
                 ' in file names are replaced.
-                Dim barre As New ArrayList()
-                FullScanPage(barre, CAM1_img, Me.iScans)
-                If barre.Count > 0 Then
-                    For Each constr In barre
-                        Str1 = Str1 + constr
+                Dim codes As New ArrayList()
+                FullScanPage(codes, CAM1_img, Me.iScans)
+                If codes.Count > 0 Then
+                    For Each code In codes
+                        Str1 = Str1 + code
                     Next
                     Str1 = ToFileNamePart(Str1)
                     ' The first shot of a barcode keeps the bare name. Repeats of the same barcode
@@ -324,7 +324,7 @@ Partial Public Class Scan
     ''' </summary>
     Private Sub 拍照()
         Dim cropbmp As Bitmap
-        Dim woBmp As Bitmap
+        Dim bwBmp As Bitmap
         If Me.isOpenMainCam = True Then
             Me.CAM1_img = Me.GetBmp
             If Me.ComboBox颜色格式.SelectedIndex = 1 Then
@@ -375,13 +375,13 @@ Partial Public Class Scan
 
                                 Dim xb As Integer = otsu(Me.insertBuf, 3672, 2856, 0, 0, 3672, 2856)
                                 toBlackWhite(Me.insertBuf, 3672, 2856, xb)
-                                woBmp = FrameBitmap(3672, 2856, getptr(Me.insertBuf))
+                                bwBmp = FrameBitmap(3672, 2856, getptr(Me.insertBuf))
                             End If
                             If Me.RoateCount = 1 Or Me.RoateCount = 3 Then
                                 toGray(Me.insertBuf, 2856, 3672)
                                 Dim xb As Integer = otsu(Me.insertBuf, 2856, 3672, 0, 0, 2856, 3672)
                                 toBlackWhite(Me.insertBuf, 2856, 3672, xb)
-                                woBmp = FrameBitmap(2856, 3672, getptr(Me.insertBuf))
+                                bwBmp = FrameBitmap(2856, 3672, getptr(Me.insertBuf))
                             End If
 
                         Else
@@ -389,42 +389,42 @@ Partial Public Class Scan
 
                             Dim xb As Integer = otsu(Me.mainBuf, Me.图片宽度, Me.图片高度, 0, 0, Me.图片宽度, Me.图片高度)
                             toBlackWhite(Me.mainBuf, Me.图片宽度, Me.图片高度, xb)
-                            woBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
+                            bwBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                         End If
                     Else
                         toGray(Me.mainBuf, Me.图片宽度, Me.图片高度)
 
                         Dim xb As Integer = otsu(Me.mainBuf, Me.图片宽度, Me.图片高度, 0, 0, Me.图片宽度, Me.图片高度)
                         toBlackWhite(Me.mainBuf, Me.图片宽度, Me.图片高度, xb)
-                        woBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
+                        bwBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                     End If
                 Else
                     toGray(Me.mainBuf, Me.图片宽度, Me.图片高度)
 
                     Dim xb As Integer = otsu(Me.mainBuf, Me.图片宽度, Me.图片高度, 0, 0, Me.图片宽度, Me.图片高度)
                     toBlackWhite(Me.mainBuf, Me.图片宽度, Me.图片高度, xb)
-                    woBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
+                    bwBmp = FrameBitmap(Me.图片宽度, Me.图片高度, getptr(Me.mainBuf))
                 End If
-                If Not woBmp Is Nothing Then
-                    ' woBmp stays Nothing in the 3264 branch when RoateCount is outside 0 to 3. In
+                If Not bwBmp Is Nothing Then
+                    ' bwBmp stays Nothing in the 3264 branch when RoateCount is outside 0 to 3. In
                     ' that case CAM1_img keeps the frame from GetBmp.
-                    Me.CAM1_img = woBmp.Clone
+                    Me.CAM1_img = bwBmp.Clone
                 End If
 
             End If
             If Me.JoinInMainCam = True Then
                 If Me.CheckBox打开副摄像头.Checked = True Then
-                    ' v1 converts panel pixels to camera pixels using the larger of the two
+                    ' scale converts panel pixels to camera pixels using the larger of the two
                     ' ratios. For a 3264 × 2448 frame in an 816 × 600 panel, the ratios are 4.08
-                    ' and 4, so v1 is 4.08 and a point 100 px into the panel lands at 408.
-                    Dim v1 As Double = CDbl(Me.myMainCam.height) / CDbl(Me.Panel11.Height)
-                    Dim v2 As Double = CDbl(Me.myMainCam.width) / CDbl(Me.Panel11.Width)
-                    If v1 < v2 Then
-                        v1 = v2
+                    ' and 4, so scale is 4.08 and a point 100 px into the panel lands at 408.
+                    Dim scale As Double = CDbl(Me.myMainCam.height) / CDbl(Me.Panel11.Height)
+                    Dim widthScale As Double = CDbl(Me.myMainCam.width) / CDbl(Me.Panel11.Width)
+                    If scale < widthScale Then
+                        scale = widthScale
                     End If
 
-                    Dim v3 As Bitmap = New Bitmap(Me.CAM1_img.Width, Me.CAM1_img.Height)
-                    Dim gr As Graphics = Graphics.FromImage(v3)
+                    Dim joined As Bitmap = New Bitmap(Me.CAM1_img.Width, Me.CAM1_img.Height)
+                    Dim gr As Graphics = Graphics.FromImage(joined)
                     gr.DrawImage(Me.CAM1_img, 0, 0)
                     Dim leftPlus As Integer
                     Dim topPlus As Integer
@@ -440,12 +440,12 @@ Partial Public Class Scan
                     Else
                         topPlus = 0
                     End If
-                    gr.DrawImage(secIMG, CInt((Me.Config.secCamLeft - Me.Panel11.Left - leftPlus) * v1), CInt((Me.Config.secCamTop - Me.Panel11.Top - topPlus) * v1))
+                    gr.DrawImage(secIMG, CInt((Me.Config.secCamLeft - Me.Panel11.Left - leftPlus) * scale), CInt((Me.Config.secCamTop - Me.Panel11.Top - topPlus) * scale))
                     gr.Dispose()
-                    ' The frame has already been drawn into v3, so the old frame is disposed
+                    ' The frame has already been drawn into joined, so the old frame is disposed
                     ' before CAM1_img is replaced.
                     Me.CAM1_img.Dispose()
-                    Me.CAM1_img = v3
+                    Me.CAM1_img = joined
                     ' A shot with the overlay goes straight to followUpPro and never passes
                     ' through 纠偏拍照.
                     followUpPro()
@@ -550,11 +550,11 @@ Partial Public Class Scan
             ElseIf Config.命名方式 = 2 Then
                 Str1 = Format(Now, "yyyyMMddHHmmss")
             ElseIf Config.命名方式 = 3 Then
-                Dim barre As New ArrayList()
-                FullScanPage(barre, CAM1_img, Me.iScans)
-                If barre.Count > 0 Then
-                    For Each constr In barre
-                        Str1 = Str1 + constr
+                Dim codes As New ArrayList()
+                FullScanPage(codes, CAM1_img, Me.iScans)
+                If codes.Count > 0 Then
+                    For Each code In codes
+                        Str1 = Str1 + code
                     Next
                     Str1 = ToFileNamePart(Str1)
                     If Not Str1 = Me.BarString Then

@@ -499,14 +499,14 @@ Partial Public Class Scan
                 ' Uses the larger of the two main-camera/Panel11 ratios, so the overlay shares the
                 ' main preview's scale. A 2592x1944 main camera in 800x600 gives 3.24, and a
                 ' 640x480 secondary becomes 198x148.
-                Dim bb1, bb2 As Double
-                bb1 = myMainCam.height / Panel11.Height
-                bb2 = myMainCam.width / Panel11.Width
-                If bb1 < bb2 Then
-                    bb1 = bb2
+                Dim scale, widthScale As Double
+                scale = myMainCam.height / Panel11.Height
+                widthScale = myMainCam.width / Panel11.Width
+                If scale < widthScale Then
+                    scale = widthScale
                 End If
-                Panel10.Width = mySecCam.width / bb1
-                Panel10.Height = mySecCam.height / bb1
+                Panel10.Width = mySecCam.width / scale
+                Panel10.Height = mySecCam.height / scale
                 Panel10.Visible = True
 
             Else
@@ -812,16 +812,16 @@ Partial Public Class Scan
                 Dim i As Integer
                 If rr = 0 Then
                     isOpenSecCam = True
-                    Dim bb1, bb2 As Double
+                    Dim scale, widthScale As Double
                     ' Scales by the main camera's maximum size, unlike the checkbox handler, which
                     ' uses its current size.
-                    bb1 = myMainCam.maxHeight / Panel11.Height
-                    bb2 = myMainCam.maxWidth / Panel11.Width
-                    If bb1 < bb2 Then
-                        bb1 = bb2
+                    scale = myMainCam.maxHeight / Panel11.Height
+                    widthScale = myMainCam.maxWidth / Panel11.Width
+                    If scale < widthScale Then
+                        scale = widthScale
                     End If
-                    Panel10.Width = mySecCam.width / bb1
-                    Panel10.Height = mySecCam.height / bb1
+                    Panel10.Width = mySecCam.width / scale
+                    Panel10.Height = mySecCam.height / scale
                 Else
                     '原来分辨率可能不行，重设
                     Dim bt As Integer = 0
