@@ -339,7 +339,7 @@ Partial Public Class Scan
         End If
     End Sub
 
-    Private Sub Scan_MouseWheel(sender As Object, e As MouseEventArgs) Handles Panel11.MouseWheel
+    Private Sub Panel11_MouseWheel(sender As Object, e As MouseEventArgs) Handles Panel11.MouseWheel
         ' One wheel notch has a Delta of 120. With 3 scroll lines, 120 * 3 / 150 = 2.4. Only the
         ' sign matters: wheel up calls the same ZoomIn as the 放大 buttons. A Delta of 0 goes to
         ' the ZoomOut branch.
