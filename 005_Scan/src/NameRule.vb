@@ -49,7 +49,7 @@ Public Class NameRule
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim i, m, num, p As Integer
-        Dim fname, fftail, leftname As String
+        Dim numberText, fftail, leftname As String
         Scan.Config.命名方式 = NameType
         ' Rescanning only on a changed prefix lets the running number continue after files already
         ' using it.
@@ -70,8 +70,8 @@ Public Class NameRule
                         If leftname = TextBox命名.Text Then
                             ' Example: for abc_0012.jpg p is 4, the part after the underscore is
                             ' 0012 and num is 12. A file whose part there is no number is skipped.
-                            fname = Mid(System.IO.Path.GetFileNameWithoutExtension(filearray(i).Name), p + 1)
-                            If Integer.TryParse(fname, num) AndAlso num > m Then
+                            numberText = Mid(System.IO.Path.GetFileNameWithoutExtension(filearray(i).Name), p + 1)
+                            If Integer.TryParse(numberText, num) AndAlso num > m Then
                                 m = num
                             End If
                         End If

@@ -265,8 +265,8 @@ Partial Public Class Scan
                             ' after the underscore. For "Doc_0012.jpg": xuhao = 4, prefix "Doc",
                             ' number part "0012", sh = 12. A file whose part there is no number
                             ' is skipped.
-                            Dim kk As String = Mid(Path.GetFileNameWithoutExtension(FilesInfo(cir).Name), xuhao + 1)
-                            If Integer.TryParse(kk, sh) AndAlso sh > CurrentNumber Then
+                            Dim numberText As String = Mid(Path.GetFileNameWithoutExtension(FilesInfo(cir).Name), xuhao + 1)
+                            If Integer.TryParse(numberText, sh) AndAlso sh > CurrentNumber Then
                                 CurrentNumber = sh
                             End If
                         End If
