@@ -90,12 +90,12 @@ Public Class BoardTests
     Public Sub SaveFolderIsWrittenToTheRegistryWhenThereIsNone()
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKey("ljbpathconfig")
         Dim folder = Path.Combine(dir, "MyIMG")
-        Assert.True(f.ReadRegistry2(folder))
+        Assert.True(f.ReadSavePath(folder))
         Assert.True(Directory.Exists(folder))
         Assert.Equal(folder, Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ljbpathconfig").GetValue("savepath"))
         ' A key without values gets the folder too.
         Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ljbpathconfig", True).DeleteValue("savepath")
-        f.ReadRegistry2(dir)
+        f.ReadSavePath(dir)
         Assert.Equal(dir, Member("SavePath"))
         Assert.Equal(dir, Microsoft.Win32.Registry.CurrentUser.OpenSubKey("ljbpathconfig").GetValue("savepath"))
     End Sub

@@ -1476,14 +1476,14 @@ Public Class Board
         MsgBox(SavePath & " \ " & mySavePath, MsgBoxStyle.OkOnly, "保存成功")
     End Sub
     ''' <summary>
-    ''' SavePath starts as MyIMG beside the executable. ReadRegistry2 then replaces it with the
+    ''' SavePath starts as MyIMG beside the executable. ReadSavePath then replaces it with the
     ''' stored folder when there is one.
     ''' </summary>
     Private Sub GetSavePath()
         Dim CurrentPath As String
         CurrentPath = My.Application.Info.DirectoryPath & "\MyIMG"
         SavePath = CurrentPath
-        ReadRegistry2(CurrentPath)
+        ReadSavePath(CurrentPath)
     End Sub
 
     ''' <summary>
@@ -1492,7 +1492,7 @@ Public Class Board
     ''' With a key that has no values, savefolder is written. In every case the folder is created
     ''' when Dir does not find it, and the result is always True.
     ''' </summary>
-    Public Function ReadRegistry2(ByVal savefolder As String) As Boolean
+    Public Function ReadSavePath(ByVal savefolder As String) As Boolean
         Dim userKey As Microsoft.Win32.RegistryKey
         userKey = My.Computer.Registry.CurrentUser
         Dim pathKey As Microsoft.Win32.RegistryKey

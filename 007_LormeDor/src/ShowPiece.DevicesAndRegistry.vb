@@ -295,10 +295,10 @@ Partial Public Class ShowPiece
 
     Public Sub ConfigInit()         '初始化配置
         ' SavePath gets the default first so it holds a value before the registry is read.
-        ' ReadRegistry2 replaces it with the stored path when one exists.
+        ' ReadSavePath replaces it with the stored path when one exists.
         Dim defaultPath As String = My.Application.Info.DirectoryPath & "\MyIMG"
         SavePath = defaultPath
-        ReadRegistry2(defaultPath)     '从注册表读取保存路径
+        ReadSavePath(defaultPath)     '从注册表读取保存路径
         ReadRegistry()                          '读取注册表的配置
     End Sub
     ''' <summary>
@@ -307,7 +307,7 @@ Partial Public Class ShowPiece
     ''' </summary>
     Public Sub SaveConfig()         '保存所有配置
         WriteRegistry()                         '保存配置到注册表
-        WriteRegistry2()                        '保存保存路径到注册表
+        WriteSavePath()                        '保存保存路径到注册表
     End Sub
 
     Public Function ReadRegistry() As Boolean       '从注册表读取配置
@@ -419,7 +419,7 @@ Partial Public Class ShowPiece
 
     End Function
 
-    Public Function ReadRegistry2(ByVal savefolder As String) As Boolean    '从注册表读取保存路径
+    Public Function ReadSavePath(ByVal savefolder As String) As Boolean    '从注册表读取保存路径
         Dim lm As Microsoft.Win32.RegistryKey
         Dim lmSub As Microsoft.Win32.RegistryKey
         lm = My.Computer.Registry.CurrentUser
@@ -458,11 +458,11 @@ Partial Public Class ShowPiece
         Return True
     End Function
 
-    Public Function WriteRegistry2() As Boolean     '保存保存路径到注册表
+    Public Function WriteSavePath() As Boolean     '保存保存路径到注册表
         Dim lm As Microsoft.Win32.RegistryKey
         Dim lmSub As Microsoft.Win32.RegistryKey
         lm = My.Computer.Registry.CurrentUser
-        ' This needs the key created by ReadRegistry2. If the key is absent, lmSub is Nothing and
+        ' This needs the key created by ReadSavePath. If the key is absent, lmSub is Nothing and
         ' SetValue throws.
         lmSub = lm.OpenSubKey("ljbpathconfig", True)
         lmSub.SetValue("savepath", SavePath)
