@@ -11,7 +11,7 @@ Public Class ImageVSformTests
         f.Show()
         p.ClickEvent = Sub(s, e) Exit Sub
         p.OpenImgEvent = Sub(s, e) Exit Sub
-        p.LinksgeEvent = Sub(s, e) Exit Sub
+        p.LinkageEvent = Sub(s, e) Exit Sub
         Return p
     End Function
 
@@ -226,7 +226,7 @@ Public Class ImageVSformTests
         Assert.Equal(Color.Red.ToArgb(), Px(p, 215, 135))
 
         Dim sent As Object = Nothing
-        p.LinksgeEvent = Sub(s, e) sent = s
+        p.LinkageEvent = Sub(s, e) sent = s
         p.SetIsLinkage(True)
         Mouse(p, "MouseDown", 150, 100)
         Mouse(p, "MouseMove", 140, 103)

@@ -325,7 +325,7 @@ Public Class imageVSform
     End Sub
     Public ClickEvent As EventHandler
     Public OpenImgEvent As EventHandler
-    Public LinksgeEvent As EventHandler
+    Public LinkageEvent As EventHandler
     Private Sub imageVSform_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDoubleClick
         ' Double-click is ignored in paint mode, so drawing never opens the file dialog.
         If mIsPaint Then
@@ -455,7 +455,7 @@ Public Class imageVSform
 
     ''' <summary>
     ''' Without paint mode a drag pans the picture by the pointer's move; when linked, the move
-    ''' goes to the host as "dx*dy" through LinksgeEvent, which pans every pane. In paint mode the
+    ''' goes to the host as "dx*dy" through LinkageEvent, which pans every pane. In paint mode the
     ''' shape codes are 1 freehand, 2 line, 3 dashed line, 4 arrow, 5 triangle, 6 circle around the
     ''' press point, 7 rectangle, 8 highlighter, 9 eraser (clears the strokes along the path).
     ''' </summary>
@@ -467,7 +467,7 @@ Public Class imageVSform
             mBmpObject.F_x = e.X
             mBmpObject.F_y = e.Y
             If isLinkage Then
-                LinksgeEvent.Invoke(dx & "*" & dy, Nothing)
+                LinkageEvent.Invoke(dx & "*" & dy, Nothing)
             Else
                 Linkage(dx, dy)
             End If

@@ -164,7 +164,7 @@ Partial Public Class ImageVSImage
             '添加事件处理函数
             ImgForm(i).ClickEvent = New EventHandler(AddressOf ImgFormClick)
             ImgForm(i).OpenImgEvent = New EventHandler(AddressOf OpenImgNotice)
-            ImgForm(i).LinksgeEvent = New EventHandler(AddressOf Linkage)
+            ImgForm(i).LinkageEvent = New EventHandler(AddressOf Linkage)
 
             Controls.Add(ImgForm(i))
         Next
@@ -376,7 +376,7 @@ Partial Public Class ImageVSImage
 
                 ImgForm(i).ClickEvent = New EventHandler(AddressOf ImgFormClick)
                 ImgForm(i).OpenImgEvent = New EventHandler(AddressOf OpenImgNotice)
-                ImgForm(i).LinksgeEvent = New EventHandler(AddressOf Linkage)
+                ImgForm(i).LinkageEvent = New EventHandler(AddressOf Linkage)
 
                 Controls.Add(ImgForm(i))
             Next

@@ -13,7 +13,7 @@ Public Class Browser
         ImageList1.ClickUpEvent = AddressOf Ignore
         ImageVSform1.ClickEvent = AddressOf Ignore
         ImageVSform1.OpenImgEvent = AddressOf Ignore
-        ImageVSform1.LinksgeEvent = AddressOf Ignore
+        ImageVSform1.LinkageEvent = AddressOf Ignore
     End Sub
 
     ' full_path is "我的电脑\" followed by the folder's path
