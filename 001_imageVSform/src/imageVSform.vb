@@ -188,8 +188,8 @@ Public Class imageVSform
     End Function
     Public Function 放大() As Integer
         If mBmpObject.BMP IsNot Nothing Then
-            Dim Left As Integer = mBmpObject.showWidth
-            Dim Top As Integer = mBmpObject.showHeight
+            Dim oldWidth As Integer = mBmpObject.showWidth
+            Dim oldHeight As Integer = mBmpObject.showHeight
             If mBmpObject.showWidth = mBmpObject.BMP.Width * 2 Then
                 Return 1
             End If
@@ -203,8 +203,8 @@ Public Class imageVSform
             End If
             ' Shift the offset by half the growth so the picture's centre stays put. For example,
             ' width 200 to 300 moves mLeft 50 to the left.
-            mBmpObject.mTop = mBmpObject.mTop - CInt((mBmpObject.showHeight - Top) / 2)
-            mBmpObject.mLeft = mBmpObject.mLeft - CInt((mBmpObject.showWidth - Left) / 2)
+            mBmpObject.mTop = mBmpObject.mTop - CInt((mBmpObject.showHeight - oldHeight) / 2)
+            mBmpObject.mLeft = mBmpObject.mLeft - CInt((mBmpObject.showWidth - oldWidth) / 2)
             画布刷新()
         End If
         Return 1
@@ -212,8 +212,8 @@ Public Class imageVSform
 
     Public Function 缩小() As Integer
         If mBmpObject.BMP IsNot Nothing Then
-            Dim Left As Integer = mBmpObject.showWidth
-            Dim Top As Integer = mBmpObject.showHeight
+            Dim oldWidth As Integer = mBmpObject.showWidth
+            Dim oldHeight As Integer = mBmpObject.showHeight
             If mBmpObject.showWidth = mBmpObject.BMP.Width / 15 Then
                 Return 1
             End If
@@ -225,8 +225,8 @@ Public Class imageVSform
                 mBmpObject.showWidth = mBmpObject.BMP.Width / 15
                 mBmpObject.showHeight = mBmpObject.BMP.Height / 15
             End If
-            mBmpObject.mTop = mBmpObject.mTop - CInt((mBmpObject.showHeight - Top) / 2)
-            mBmpObject.mLeft = mBmpObject.mLeft - CInt((mBmpObject.showWidth - Left) / 2)
+            mBmpObject.mTop = mBmpObject.mTop - CInt((mBmpObject.showHeight - oldHeight) / 2)
+            mBmpObject.mLeft = mBmpObject.mLeft - CInt((mBmpObject.showWidth - oldWidth) / 2)
             画布刷新()
         End If
         Return 1
