@@ -12,8 +12,8 @@ Public Class imageVSform
         Dim mTop As Integer
         Dim mLeft As Integer
         Dim BMP As Bitmap
-        Dim F_x As Integer
-        Dim F_y As Integer
+        Dim lastX As Integer
+        Dim lastY As Integer
         Dim isMouseIn As Boolean
         Dim pBmp As Bitmap
     End Structure
@@ -426,15 +426,15 @@ Public Class imageVSform
     End Sub
 
     ''' <summary>
-    ''' A left press starts a drag: F_x/F_y keep the last pointer position for panning, startPoint
+    ''' A left press starts a drag: lastX/lastY keep the last pointer position for panning, startPoint
     ''' and endPoint the stroke. In paint mode Lpen is built here from the settings of SetPainting;
     ''' freehand (1) and highlighter (8) collect LinePath, which Timer1 draws until MouseUp.
     ''' </summary>
     Private Sub imageVSform_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
         isDown = True
-        mBmpObject.F_x = e.X
-        mBmpObject.F_y = e.Y
+        mBmpObject.lastX = e.X
+        mBmpObject.lastY = e.Y
         startPoint = e.Location
         endPoint = e.Location
         If mIsPaint Then
@@ -462,10 +462,10 @@ Public Class imageVSform
     Private Sub imageVSform_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If Not isDown Then Exit Sub
         If Not mIsPaint Then
-            Dim dx As Integer = e.X - mBmpObject.F_x
-            Dim dy As Integer = e.Y - mBmpObject.F_y
-            mBmpObject.F_x = e.X
-            mBmpObject.F_y = e.Y
+            Dim dx As Integer = e.X - mBmpObject.lastX
+            Dim dy As Integer = e.Y - mBmpObject.lastY
+            mBmpObject.lastX = e.X
+            mBmpObject.lastY = e.Y
             If isLinkage Then
                 LinkageEvent.Invoke(dx & "*" & dy, Nothing)
             Else
