@@ -98,9 +98,9 @@ Public Class imageVSform
         ' transparent overlay is created instead.
         If mBmpObject.pBmp IsNot Nothing Then
             Dim bmp As New Bitmap(Me.Width, Me.Height)
-            Dim g01 As Graphics = Graphics.FromImage(bmp)
-            g01.DrawImage(mBmpObject.pBmp, 0, 0, Me.Width, Me.Height)
-            g01.Dispose()
+            Dim gOverlay As Graphics = Graphics.FromImage(bmp)
+            gOverlay.DrawImage(mBmpObject.pBmp, 0, 0, Me.Width, Me.Height)
+            gOverlay.Dispose()
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             mBmpObject.pBmp = bmp
 
@@ -239,11 +239,11 @@ Public Class imageVSform
             ' copied into a new height-by-width bitmap, the old one is disposed, and the result is
             ' refitted.
             mBmpObject.BMP.RotateFlip(RotateFlipType.Rotate270FlipNone)
-            Dim g01 As Graphics = Graphics.FromImage(bmp)
-            g01.DrawImage(mBmpObject.BMP, 0, 0, height, width)
+            Dim g As Graphics = Graphics.FromImage(bmp)
+            g.DrawImage(mBmpObject.BMP, 0, 0, height, width)
             mBmpObject.BMP.Dispose()
             mBmpObject.BMP = bmp
-            g01.Dispose()
+            g.Dispose()
             适合大小()
         End If
         Return 1
@@ -254,11 +254,11 @@ Public Class imageVSform
             Dim bmp As New Bitmap(height, width)
             ' Rotate90FlipNone is a quarter turn clockwise. The dimensions swap just as in 左旋转.
             mBmpObject.BMP.RotateFlip(RotateFlipType.Rotate90FlipNone)
-            Dim g01 As Graphics = Graphics.FromImage(bmp)
-            g01.DrawImage(mBmpObject.BMP, 0, 0, height, width)
+            Dim g As Graphics = Graphics.FromImage(bmp)
+            g.DrawImage(mBmpObject.BMP, 0, 0, height, width)
             mBmpObject.BMP.Dispose()
             mBmpObject.BMP = bmp
-            g01.Dispose()
+            g.Dispose()
             适合大小()
         End If
         Return 1
@@ -278,12 +278,12 @@ Public Class imageVSform
             ' The overlay is cleared before the neighbouring picture loads, so strokes are never
             ' carried onto another picture.
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
-            Dim f01 As New FileStream(FolderPath + "\" + imagePath(recPosition), FileMode.Open, FileAccess.Read)
-            mBmpObject.BMP = LoadPicture(f01)
+            Dim fs As New FileStream(FolderPath + "\" + imagePath(recPosition), FileMode.Open, FileAccess.Read)
+            mBmpObject.BMP = LoadPicture(fs)
             适合大小()
             画布刷新()
-            f01.Flush()
-            f01.Close()
+            fs.Flush()
+            fs.Close()
         End If
         Return 1
     End Function
@@ -299,12 +299,12 @@ Public Class imageVSform
             End If
 
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
-            Dim f01 As New FileStream(FolderPath + "\" + imagePath(recPosition), FileMode.Open, FileAccess.Read)
-            mBmpObject.BMP = LoadPicture(f01)
+            Dim fs As New FileStream(FolderPath + "\" + imagePath(recPosition), FileMode.Open, FileAccess.Read)
+            mBmpObject.BMP = LoadPicture(fs)
             适合大小()
             画布刷新()
-            f01.Flush()
-            f01.Close()
+            fs.Flush()
+            fs.Close()
         End If
         Return 1
     End Function
@@ -370,17 +370,17 @@ Public Class imageVSform
                 End If
             Next
             mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
-            Dim f01 As New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read)
+            Dim fs As New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read)
             Try
-                mBmpObject.BMP = LoadPicture(f01)
+                mBmpObject.BMP = LoadPicture(fs)
             Catch ex As ArgumentException
                 ' Not a picture (All files): the stream is closed and the shown picture stays.
-                f01.Close()
+                fs.Close()
                 Exit Sub
             End Try
             适合大小()
-            f01.Flush()
-            f01.Close()
+            fs.Flush()
+            fs.Close()
             pBmp_init()
             ' The host must assign OpenImgEvent and ClickEvent before use, since both are invoked
             ' without a check. The sender passed is ID as a string.
@@ -394,7 +394,7 @@ Public Class imageVSform
     Public Sub Linkage(ByVal x As Integer, ByVal y As Integer)
         ' This needs 显示区域缓冲 to exist already. It is first created in Load and replaced on every
         ' 画布刷新.
-        Dim G4 As Graphics = Graphics.FromImage(显示区域缓冲)
+        Dim G As Graphics = Graphics.FromImage(显示区域缓冲)
         mBmpObject.mLeft = mBmpObject.mLeft + x
         mBmpObject.mTop = mBmpObject.mTop + y
         ' Clamp the pan so at least 100 pixels of the picture stay inside the panel on every side.
@@ -411,18 +411,18 @@ Public Class imageVSform
         If mBmpObject.mTop > 显示区域缓冲.Height - 100 Then
             mBmpObject.mTop = 显示区域缓冲.Height - 100
         End If
-        G4.Clear(Color.LightGray)
+        G.Clear(Color.LightGray)
         If mBmpObject.BMP IsNot Nothing Then
-            G4.DrawImage(mBmpObject.BMP, mBmpObject.mLeft, mBmpObject.mTop, mBmpObject.showWidth, mBmpObject.showHeight)
+            G.DrawImage(mBmpObject.BMP, mBmpObject.mLeft, mBmpObject.mTop, mBmpObject.showWidth, mBmpObject.showHeight)
         End If
         If mBmpObject.pBmp IsNot Nothing Then
-            G4.DrawImage(mBmpObject.pBmp, 0, 0, Me.Width, Me.Height)
+            G.DrawImage(mBmpObject.pBmp, 0, 0, Me.Width, Me.Height)
         End If
         If isSelect Then
-            G4.DrawRectangle(New Pen(Color.Red, 2), New Rectangle(0, 0, Me.Width - 2, Me.Height - 2))
+            G.DrawRectangle(New Pen(Color.Red, 2), New Rectangle(0, 0, Me.Width - 2, Me.Height - 2))
         End If
         Me.CreateGraphics.DrawImage(显示区域缓冲, 0, 0)
-        G4.Dispose()
+        G.Dispose()
     End Sub
 
     ''' <summary>
@@ -519,15 +519,15 @@ Public Class imageVSform
             ' Shape 8 strokes are committed to glitterBmp and all other shapes to pBmp. bufBmp is
             ' then replaced with a fresh transparent bitmap so the next stroke starts empty.
             If myshape = 8 Then
-                Using g0 As Graphics = Graphics.FromImage(glitterBmp)
-                    g0.DrawImage(bufBmp, 0, 0)
-                    g0.Dispose()
+                Using g As Graphics = Graphics.FromImage(glitterBmp)
+                    g.DrawImage(bufBmp, 0, 0)
+                    g.Dispose()
                 End Using
             Else
                 If mBmpObject.pBmp IsNot Nothing Then
-                    Using g0 As Graphics = Graphics.FromImage(mBmpObject.pBmp)
-                        g0.DrawImage(bufBmp, 0, 0)
-                        g0.Dispose()
+                    Using g As Graphics = Graphics.FromImage(mBmpObject.pBmp)
+                        g.DrawImage(bufBmp, 0, 0)
+                        g.Dispose()
                     End Using
                 End If
             End If
@@ -548,18 +548,18 @@ Public Class imageVSform
         ' The timer fires every 50 ms and redraws the whole LinePath with Lpen each tick. Shape 1
         ' draws into bufBmp, and shape 8 draws directly into glitterBmp.
         If myshape = 1 Then
-            Using g0 As Graphics = Graphics.FromImage(bufBmp)
-                g0.SmoothingMode = SmoothingMode.AntiAlias
-                g0.DrawPath(Lpen, LinePath)
-                g0.Dispose()
+            Using g As Graphics = Graphics.FromImage(bufBmp)
+                g.SmoothingMode = SmoothingMode.AntiAlias
+                g.DrawPath(Lpen, LinePath)
+                g.Dispose()
             End Using
             Me.CreateGraphics.DrawImage(bufBmp, 0, 0)
         End If
         If myshape = 8 Then
-            Using g0 As Graphics = Graphics.FromImage(glitterBmp)
-                g0.SmoothingMode = SmoothingMode.AntiAlias
-                g0.DrawPath(Lpen, LinePath)
-                g0.Dispose()
+            Using g As Graphics = Graphics.FromImage(glitterBmp)
+                g.SmoothingMode = SmoothingMode.AntiAlias
+                g.DrawPath(Lpen, LinePath)
+                g.Dispose()
                 Me.CreateGraphics.DrawImage(glitterBmp, 0, 0)
             End Using
         End If
@@ -568,10 +568,10 @@ Public Class imageVSform
     Private Sub imageVSform_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         ' With a delta of 120 and 3 scroll lines this gives 120 * 3 / 150 = 2. A positive value
         ' zooms out and a negative one zooms in.
-        Dim numScrolls1 As Integer = e.Delta * SystemInformation.MouseWheelScrollLines / 150
+        Dim numScrolls As Integer = e.Delta * SystemInformation.MouseWheelScrollLines / 150
         ' The pointer in the pane's own coordinates, wherever the pane and its form stand.
         Dim pointer As Point = Me.PointToClient(Cursor.Position)
-        If numScrolls1 > 0 Then
+        If numScrolls > 0 Then
             If pointer.X > 0 And pointer.X < Me.Width And pointer.Y > 0 And pointer.Y < Me.Height Then
                 缩小()
             End If
