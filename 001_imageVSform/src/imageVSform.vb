@@ -101,7 +101,6 @@ Public Class imageVSform
             Dim gOverlay As Graphics = Graphics.FromImage(bmp)
             gOverlay.DrawImage(mBmpObject.pBmp, 0, 0, Me.Width, Me.Height)
             gOverlay.Dispose()
-            mBmpObject.pBmp = New Bitmap(Me.Width, Me.Height, PixelFormat.Format32bppPArgb)
             mBmpObject.pBmp = bmp
 
             Dim bmp2 As New Bitmap(Me.Width, Me.Height)
@@ -515,7 +514,6 @@ Public Class imageVSform
             ' 透明度 is a percentage and must stay within 0 to 100, or Color.FromArgb throws. For
             ' example, 50 gives 255 * 50 / 100 = 127.5, which rounds to even and becomes 128.
             Dim myc As Color = Color.FromArgb(255 * 透明度 / 100, 颜色)
-            Dim pctr As New Pen(myc, 线宽)
             ' Shape 8 strokes are committed to glitterBmp and all other shapes to pBmp. bufBmp is
             ' then replaced with a fresh transparent bitmap so the next stroke starts empty.
             If myshape = 8 Then
