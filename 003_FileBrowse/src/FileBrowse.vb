@@ -118,7 +118,7 @@ Public Class FileBrowse
     End Sub
 
     '加载控件
-    Private Sub UserControl1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FileBrowse_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim d() As String             '驱动盘符
         Dim i As Integer
         Dim mynode As TreeNode
