@@ -8,7 +8,7 @@ Public Class FileBrowse
     Private isRun As Boolean = False
     Private nodeStr() As String
     Private mSelectPath As String
-    Private myTreeNode, myTreeNode2 As TreeNode
+    Private desktopNode, computerNode As TreeNode
 
     ' 获取节点
     Public Sub GetNode(ByVal tc As TreeNodeCollection)
@@ -66,8 +66,8 @@ Public Class FileBrowse
     ' 折叠节点
     Public Sub CollapseNode()
         Dim i As Integer
-        For i = 0 To myTreeNode2.Nodes.Count - 1
-            myTreeNode2.Nodes(i).Collapse()
+        For i = 0 To computerNode.Nodes.Count - 1
+            computerNode.Nodes(i).Collapse()
         Next
     End Sub
 
@@ -119,35 +119,35 @@ Public Class FileBrowse
 
     '加载控件
     Private Sub FileBrowse_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim d() As String             '驱动盘符
+        Dim drives() As String             '驱动盘符
         Dim i As Integer
-        Dim mynode As TreeNode
+        Dim driveNode As TreeNode
 
         TreeView1.Nodes.Clear()
         '加入根节点-----桌面
-        myTreeNode = New TreeNode("桌面")
-        myTreeNode.SelectedImageIndex = 0
-        myTreeNode.ImageIndex = 0
-        TreeView1.Nodes.Add(myTreeNode)     '添加到树节点
+        desktopNode = New TreeNode("桌面")
+        desktopNode.SelectedImageIndex = 0
+        desktopNode.ImageIndex = 0
+        TreeView1.Nodes.Add(desktopNode)     '添加到树节点
         '------------------------------------------
 
         '加入根节点-----我的电脑
-        myTreeNode2 = New TreeNode("我的电脑")
-        myTreeNode2.SelectedImageIndex = 1
-        myTreeNode2.ImageIndex = 1
-        TreeView1.Nodes.Add(myTreeNode2)     '添加到树节点
+        computerNode = New TreeNode("我的电脑")
+        computerNode.SelectedImageIndex = 1
+        computerNode.ImageIndex = 1
+        TreeView1.Nodes.Add(computerNode)     '添加到树节点
         '------------------------------------------
 
         '获取驱动盘
-        d = Environment.GetLogicalDrives
-        myTreeNode2.Nodes.Clear()
-        For i = 0 To d.Length - 1      '枚举所有驱动盘
+        drives = Environment.GetLogicalDrives
+        computerNode.Nodes.Clear()
+        For i = 0 To drives.Length - 1      '枚举所有驱动盘
             ' The trailing separator is dropped ("C:\" becomes "C:", the root "/" becomes "") so FullPath
             ' joins without a doubled separator and matches the segments of a split path.
-            mynode = New TreeNode(d(i).Substring(0, d(i).Length - 1))
-            mynode.SelectedImageIndex = 2
-            mynode.ImageIndex = 2
-            myTreeNode2.Nodes.Add(mynode)       '添加到我的电脑结点下
+            driveNode = New TreeNode(drives(i).Substring(0, drives(i).Length - 1))
+            driveNode.SelectedImageIndex = 2
+            driveNode.ImageIndex = 2
+            computerNode.Nodes.Add(driveNode)       '添加到我的电脑结点下
         Next
         '-------------------------
 
