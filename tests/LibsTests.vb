@@ -351,7 +351,7 @@ Public Class FileBrowseTests
         Assert.NotNull(Find(root.Nodes, "tmp"))                ' the root's folders are listed
 
         Dim raised = 0
-        fb.evn = Sub(s, e) raised += 1
+        fb.SelectEvent = Sub(s, e) raised += 1
         Dim node = root
         For Each part In dir.Split("/"c).Skip(1)
             tree.SelectedNode = node

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Threading
 Public Class FileBrowse
-    Public evn As EventHandler                  '处理事件
+    Public SelectEvent As EventHandler                  '处理事件
     Public full_path As String = ""             '节点全路径
     Private addNodeStr As String = ""
     Private rCount As Integer = 0
@@ -112,8 +112,8 @@ Public Class FileBrowse
         ' This path keeps the "我的电脑\" prefix, unlike the path used for disk access.
         full_path = Me.TreeView1.SelectedNode.FullPath
         '触发事件
-        If Not evn Is Nothing Then
-            evn(sender, e)
+        If Not SelectEvent Is Nothing Then
+            SelectEvent(sender, e)
         End If
     End Sub
 

@@ -6,7 +6,7 @@ Public Class Browser
     Private mFolder As String
 
     Private Sub Browser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        FileBrowse1.evn = AddressOf FolderChosen
+        FileBrowse1.SelectEvent = AddressOf FolderChosen
         ImageList1.ClickEvent = AddressOf PictureClicked
         ImageList1.InitEvent = AddressOf Ignore
         ImageList1.DeleteEvent = AddressOf Ignore
