@@ -16,7 +16,7 @@ Public Class FileBrowse
         For Each item In tc
             Dim hit As Boolean = False
             If isRun = True Then
-                If item.Text.ToString = nodeStr(rCount) Then
+                If item.Text = nodeStr(rCount) Then
                     hit = True
                     ' Children of a matched node are loaded before the recursion below, so the
                     ' next segment can be found among them; nodes that already have children keep
@@ -45,7 +45,7 @@ Public Class FileBrowse
         For Each item In tc
             Dim hit As Boolean = False
             If isRun = True Then
-                If item.Text.ToString = nodeStr(rCount) Then
+                If item.Text = nodeStr(rCount) Then
                     hit = True
                     '展开节点
                     item.Expand()
