@@ -670,9 +670,9 @@ errorLoad:        '图片失败处理流程
         StartIndex = 0
         isLoadOver = True
         For k = 0 To pImgList.Count - 1
-            pImageObj(k).x1 = 8 * (k + 1) + 区域宽度 * k
+            pImageObj(k).x1 = space * (k + 1) + 区域宽度 * k
             pImageObj(k).y1 = 3
-            pImageObj(k).x2 = 108 * (k + 1)
+            pImageObj(k).x2 = (space + 区域宽度) * (k + 1)
             pImageObj(k).y2 = 128
             pImageObj(k).bmp = pImgList(k).bmp
             pImageObj(k).path = pImgList(k).path
@@ -825,9 +825,9 @@ errorLoad:        '图片失败处理流程
         StartIndex = 0
         isLoadOver = True
         For k = 0 To pImgList.Count - 1
-            pImageObj(k).x1 = 8 * (k + 1) + 区域宽度 * k
+            pImageObj(k).x1 = space * (k + 1) + 区域宽度 * k
             pImageObj(k).y1 = 3
-            pImageObj(k).x2 = 108 * (k + 1)
+            pImageObj(k).x2 = (space + 区域宽度) * (k + 1)
             pImageObj(k).y2 = 128
             pImageObj(k).bmp = pImgList(k).bmp
             pImageObj(k).path = pImgList(k).path
@@ -874,9 +874,9 @@ errorLoad:        '图片失败处理流程
         StartIndex = 0
         isLoadOver = True
         For k = 0 To pImgList.Count - 1
-            pImageObj(k).x1 = 8 * (k + 1) + 区域宽度 * k
+            pImageObj(k).x1 = space * (k + 1) + 区域宽度 * k
             pImageObj(k).y1 = 3
-            pImageObj(k).x2 = 108 * (k + 1)
+            pImageObj(k).x2 = (space + 区域宽度) * (k + 1)
             pImageObj(k).y2 = 128
             pImageObj(k).bmp = pImgList(k).bmp
             pImageObj(k).path = pImgList(k).path
@@ -915,9 +915,9 @@ errorLoad:        '图片失败处理流程
             myFileStream.Close()
             myBitMap.Dispose()
             myBitMap = Nothing
-            pImageObj(0).x1 = 8
+            pImageObj(0).x1 = space
             pImageObj(0).y1 = 3
-            pImageObj(0).x2 = 108
+            pImageObj(0).x2 = space + 区域宽度
             pImageObj(0).y2 = 128
             pImageObj(0).bmp = smallBmp
             pImageObj(0).path = mpath
@@ -950,9 +950,9 @@ errorLoad:        '图片失败处理流程
             myFileStream.Close()
             myBitMap.Dispose()
             myBitMap = Nothing
-            pImageObj(0).x1 = 8
+            pImageObj(0).x1 = space
             pImageObj(0).y1 = 3
-            pImageObj(0).x2 = 108
+            pImageObj(0).x2 = space + 区域宽度
             pImageObj(0).y2 = 128
             pImageObj(0).bmp = smallBmp
             pImageObj(0).path = mpath
@@ -1004,9 +1004,9 @@ errorLoad:        '图片失败处理流程
 
             For k = 0 To pImgList.Count - 1
                 Dim t As Integer = k + 1
-                pImageObj(t).x1 = 8 * (t + 1) + 区域宽度 * t
+                pImageObj(t).x1 = space * (t + 1) + 区域宽度 * t
                 pImageObj(t).y1 = 3
-                pImageObj(t).x2 = 108 * (t + 1)
+                pImageObj(t).x2 = (space + 区域宽度) * (t + 1)
                 pImageObj(t).y2 = 128
                 pImageObj(t).bmp = pImgList(k).bmp
                 pImageObj(t).path = pImgList(k).path
