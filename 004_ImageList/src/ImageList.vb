@@ -389,14 +389,14 @@ errorLoad:        '图片失败处理流程
 
                     g.DrawImage(pImageObj(m).bmp, ImageLeft, ImageTop, pImageObj(m).bmp.Width, pImageObj(m).bmp.Height)
                     '获取名字长度
-                    Dim len As Integer = pImageObj(m).path.ToString.Length '第i张图片名字长度
+                    Dim len As Integer = pImageObj(m).path.Length '第i张图片名字长度
                     Dim pslenTemp = strcount                              '单行可以容纳的字符长度
                     Dim lenTemp As String = ""
 
                     ' The name is cut into chunks of strcount characters, each ending with a line
                     ' break. A 25-character name with strcount 15 gives lines of 15 and 10.
                     For i = 1 To len Step pslenTemp '增量为pslenTemp 如果小于len的话 一定会有划线部分
-                        lenTemp = lenTemp & Mid(pImageObj(m).path.ToString, i, pslenTemp) & vbCrLf
+                        lenTemp = lenTemp & Mid(pImageObj(m).path, i, pslenTemp) & vbCrLf
                     Next
 
                     Dim slsct As SolidBrush = New SolidBrush(Color.Black)
@@ -931,7 +931,6 @@ errorLoad:        '图片失败处理流程
 
             pImgCount = 1
             pImgList.Clear()
-            ReDim pImageObj(0 To 0)
             ReDim pImageObj(0 To 0)
             Dim myFileStream As New FileStream(FolderPath & "\" & mpath, FileMode.Open, FileAccess.Read)
             Dim myBitMap As Bitmap = Bitmap.FromStream(myFileStream, False)
