@@ -390,21 +390,20 @@ errorLoad:        '图片失败处理流程
                     g.DrawImage(pImageObj(m).bmp, ImageLeft, ImageTop, pImageObj(m).bmp.Width, pImageObj(m).bmp.Height)
                     '获取名字长度
                     Dim len As Integer = pImageObj(m).path.Length '第i张图片名字长度
-                    Dim pslenTemp = strcount                              '单行可以容纳的字符长度
-                    Dim lenTemp As String = ""
+                    Dim caption As String = ""
 
                     ' The name is cut into chunks of strcount characters, each ending with a line
                     ' break. A 25-character name with strcount 15 gives lines of 15 and 10.
-                    For i = 1 To len Step pslenTemp '增量为pslenTemp 如果小于len的话 一定会有划线部分
-                        lenTemp = lenTemp & Mid(pImageObj(m).path, i, pslenTemp) & vbCrLf
+                    For i = 1 To len Step strcount '增量为strcount 如果小于len的话 一定会有划线部分
+                        caption = caption & Mid(pImageObj(m).path, i, strcount) & vbCrLf
                     Next
 
-                    Dim slsct As SolidBrush = New SolidBrush(Color.Black)
-                    Dim ft0 As Font = New System.Drawing.Font("宋体", 9) '字体是中文宋体
-                    Dim pstrwidth As Integer = TextRenderer.MeasureText(lenTemp, ft0).Width
-                    Dim pstrheight As Integer = TextRenderer.MeasureText(lenTemp, ft0).Height            '文字的高度
+                    Dim textBrush As SolidBrush = New SolidBrush(Color.Black)
+                    Dim captionFont As Font = New System.Drawing.Font("宋体", 9) '字体是中文宋体
+                    Dim pstrwidth As Integer = TextRenderer.MeasureText(caption, captionFont).Width
+                    Dim pstrheight As Integer = TextRenderer.MeasureText(caption, captionFont).Height            '文字的高度
                     ' The caption starts at y 80, just below the box that ends at 3 + 75 = 78.
-                    g.DrawString(lenTemp, ft0, slsct, pImageObj(m).x1 + CInt((区域宽度 - pstrwidth) / 2) + GrapLeft, 80)
+                    g.DrawString(caption, captionFont, textBrush, pImageObj(m).x1 + CInt((区域宽度 - pstrwidth) / 2) + GrapLeft, 80)
                     '区域内文字距离此像素点的宽度和高度
                     '                           此处不矩形框了 用一个色块代替4个矩形框
                     If pImageObj(m).是否选中 Then
