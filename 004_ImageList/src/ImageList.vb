@@ -463,12 +463,12 @@ errorLoad:        '图片失败处理流程
                 pImageObj(i).是否选中 = True
                 ClickEvent.Invoke(pImageObj(i).path, Nothing)
 
-                Dim folder_path As String
-                folder_path = FolderPath & "\" & pImageObj(i).path
+                Dim filePath As String
+                filePath = FolderPath & "\" & pImageObj(i).path
 
                 ' A null verb opens the file with its default handler. Show command 3 opens it
                 ' maximized.
-                ShellExecute(0, vbNullString, folder_path, vbNullString, vbNullString, 3)
+                ShellExecute(0, vbNullString, filePath, vbNullString, vbNullString, 3)
             End If
         Next
 
@@ -478,7 +478,7 @@ errorLoad:        '图片失败处理流程
 
     Private Sub ImageList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         If isLoad Then
-            Dim i As Integer, flg As Boolean
+            Dim i As Integer, hit As Boolean
             If isCtrlDown Then
                 If e.Button = MouseButtons.Left Then
                     For i = StartIndex To endcount
@@ -508,15 +508,15 @@ errorLoad:        '图片失败处理流程
                 End If
             End If
             If e.Button = MouseButtons.Left Then
-                flg = False
+                hit = False
                 For i = StartIndex To endcount
                     If (e.X > pImageObj(i).mLeft And e.X < pImageObj(i).mRight And e.Y > 3 And e.Y < 128) Then
-                        flg = True
+                        hit = True
                         Exit For
                     End If
                 Next
                 ' A press outside every cell starts a drag frame, not a click.
-                If Not flg Then
+                If Not hit Then
                     IsNotImageDown = True
                 End If
                 fx = e.X : fy = e.Y
@@ -526,11 +526,11 @@ errorLoad:        '图片失败处理流程
             ' Clicking anywhere while the rename box is open commits the typed name, the same way
             ' Enter does; an unchanged name leaves the file as it is.
             If isRename Then                                '取消重命名
-                Dim temp As String = pImageObj(renameIndex).path
+                Dim oldName As String = pImageObj(renameIndex).path
                 TextBox1.Visible = False
                 isRename = False
                 Try
-                    If temp <> TextBox1.Text & renameSuffix Then Rename(FolderPath & "\" & temp, FolderPath & "\" & TextBox1.Text & renameSuffix)
+                    If oldName <> TextBox1.Text & renameSuffix Then Rename(FolderPath & "\" & oldName, FolderPath & "\" & TextBox1.Text & renameSuffix)
                     pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
                 Catch ex As Exception
                     MsgBox(ex.Message)
@@ -697,10 +697,10 @@ errorLoad:        '图片失败处理流程
         Dim i As Integer
         For i = StartIndex To endcount
             If pImageObj(i).是否选中 = True Then
-                Dim folder_path As String
-                folder_path = FolderPath & "\" & pImageObj(i).path
+                Dim filePath As String
+                filePath = FolderPath & "\" & pImageObj(i).path
 
-                ShellExecute(0, vbNullString, folder_path, vbNullString, vbNullString, 3)
+                ShellExecute(0, vbNullString, filePath, vbNullString, vbNullString, 3)
                 Exit For
             End If
         Next
@@ -759,12 +759,12 @@ errorLoad:        '图片失败处理流程
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         If e.KeyCode = Keys.Enter AndAlso isRename Then
             '此时回车，就用文本框中的文字加上后缀作为新文件名，并重命名文件
-            Dim temp As String = pImageObj(renameIndex).path
+            Dim oldName As String = pImageObj(renameIndex).path
             TextBox1.Visible = False
             isRename = False
             ' The stored name changes only once the file is renamed on disk; a failure is shown.
             Try
-                If temp <> TextBox1.Text & renameSuffix Then Rename(FolderPath & "\" & temp, FolderPath & "\" & TextBox1.Text & renameSuffix)
+                If oldName <> TextBox1.Text & renameSuffix Then Rename(FolderPath & "\" & oldName, FolderPath & "\" & TextBox1.Text & renameSuffix)
                 pImageObj(renameIndex).path = TextBox1.Text & renameSuffix
             Catch ex As Exception
                 MsgBox(ex.Message)
