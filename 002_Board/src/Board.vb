@@ -365,6 +365,16 @@ Public Class Board
 
     End Sub
 
+    ''' <summary>
+    ''' Joins the cursor handlers to an option control once, however often its panel repaints.
+    ''' </summary>
+    Private Sub JoinHover(ByVal c As Control)
+        RemoveHandler c.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler c.MouseLeave, AddressOf Panel1_MouseLeave
+        AddHandler c.MouseEnter, AddressOf Panel1_MouseEnter
+        AddHandler c.MouseLeave, AddressOf Panel1_MouseLeave
+    End Sub
+
     Private Sub Panel1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
 
@@ -899,46 +909,28 @@ Public Class Board
         LineWidth1.LinWidth = 1
         LineWidth1.NormalRefresh()
         LineWidth1.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler LineWidth1.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth1.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth1.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth1.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth1)
 
         LineWidth2.LinWidth = 3
         LineWidth2.NormalRefresh()
         LineWidth2.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler LineWidth2.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth2.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth2.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth2.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth2)
         LineWidth3.LinWidth = 5
         LineWidth3.NormalRefresh()
         LineWidth3.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler LineWidth3.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth3.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth3.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth3.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth3)
         LineWidth4.LinWidth = 10
         LineWidth4.NormalRefresh()
         LineWidth4.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler LineWidth4.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth4.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth4.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth4.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth4)
         LineWidth5.LinWidth = 20
         LineWidth5.NormalRefresh()
         LineWidth5.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler LineWidth5.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth5.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth5.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth5.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth5)
         LineWidth6.LinWidth = 30
         LineWidth6.NormalRefresh()
         LineWidth6.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler LineWidth6.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth6.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth6.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth6.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth6)
     End Sub
     Private Sub Panel线宽_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel线宽.Paint
         showLineWidthPanel()
@@ -1026,34 +1018,22 @@ Public Class Board
         LineType1.mStr = "直线"
         LineType1.NormalRefresh()
         LineType1.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
-        RemoveHandler LineType1.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineType1.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineType1.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineType1.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineType1)
         LineType2.LinType = 2
         LineType2.mStr = "虚线"
         LineType2.NormalRefresh()
         LineType2.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
-        RemoveHandler LineType2.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineType2.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineType2.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineType2.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineType2)
         LineType3.LinType = 3
         LineType3.mStr = "箭头"
         LineType3.NormalRefresh()
         LineType3.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
-        RemoveHandler LineType3.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineType3.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineType3.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineType3.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineType3)
         LineType4.LinType = 4
         LineType4.mStr = "任意线"
         LineType4.NormalRefresh()
         LineType4.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
-        RemoveHandler LineType4.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineType4.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineType4)
 
     End Sub
     Private Sub PictureBox线型_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox线型.Paint
@@ -1244,60 +1224,36 @@ Public Class Board
         MColor1.NormalRefresh()
 
         MColor1.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler MColor1.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor1.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor1.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor1.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor1)
 
         MColor2.myColor = "黄色"
         MColor2.NormalRefresh()
         MColor2.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler MColor2.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor2.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor2.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor2.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor2)
         MColor3.myColor = "洋红"
         MColor3.NormalRefresh()
         MColor3.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler MColor3.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor3.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor3.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor3.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor3)
         MColor4.myColor = "青色"
         MColor4.NormalRefresh()
         MColor4.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler MColor4.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor4.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor4.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor4.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor4)
         MColor5.myColor = "蓝色"
         MColor5.NormalRefresh()
         MColor5.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler MColor5.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor5.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor5.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor5.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor5)
         MColor6.myColor = "绿色"
         MColor6.NormalRefresh()
         MColor6.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler MColor6.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor6.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor6.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor6.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor6)
         MColor7.myColor = "红色"
         MColor7.NormalRefresh()
         MColor7.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler MColor7.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor7.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor7.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor7.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor7)
         MColor8.myColor = "黑色"
         MColor8.NormalRefresh()
         MColor8.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler MColor8.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor8.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor8.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor8.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor8)
     End Sub
     Private Sub Panel颜色_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel颜色.Paint
         showColorPanel()
@@ -1340,10 +1296,7 @@ Public Class Board
         VTrackBar1.maxValue = 100
 
 
-        RemoveHandler VTrackBar1.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler VTrackBar1.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler VTrackBar1.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler VTrackBar1.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(VTrackBar1)
         Dim myColor As Color
         Dim nowTran As Integer
         If 画笔对象1.chageBackColor Then

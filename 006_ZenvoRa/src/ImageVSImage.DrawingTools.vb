@@ -386,52 +386,34 @@ Partial Public Class ImageVSImage
         Me.LineWidth1.LinWidth = 1
         Me.LineWidth1.NormalRefresh()
         Me.LineWidth1.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler Me.LineWidth1.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineWidth1.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineWidth1.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineWidth1.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineWidth1)
 
         Me.LineWidth2.LinWidth = 3
         Me.LineWidth2.NormalRefresh()
         Me.LineWidth2.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler Me.LineWidth2.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineWidth2.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineWidth2.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineWidth2.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineWidth2)
 
         Me.LineWidth3.LinWidth = 5
         Me.LineWidth3.NormalRefresh()
         Me.LineWidth3.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler Me.LineWidth3.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineWidth3.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineWidth3.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineWidth3.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineWidth3)
 
         Me.LineWidth4.LinWidth = 10
         Me.LineWidth4.NormalRefresh()
         Me.LineWidth4.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler Me.LineWidth4.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineWidth4.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineWidth4.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineWidth4.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineWidth4)
 
 
         Me.LineWidth5.LinWidth = 20
         Me.LineWidth5.NormalRefresh()
         Me.LineWidth5.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler Me.LineWidth5.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineWidth5.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineWidth5.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineWidth5.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineWidth5)
 
 
         Me.LineWidth6.LinWidth = 30
         Me.LineWidth6.NormalRefresh()
         Me.LineWidth6.ClickEvent = New System.EventHandler(AddressOf LineWidthClick)
-        RemoveHandler Me.LineWidth6.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineWidth6.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineWidth6.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineWidth6.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineWidth6)
 
     End Sub
 
@@ -525,37 +507,25 @@ Partial Public Class ImageVSImage
         Me.LineType1.mStr = "直线"
         Me.LineType1.NormalRefresh()
         Me.LineType1.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
-        RemoveHandler Me.LineType1.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineType1.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineType1.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineType1.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineType1)
 
         Me.LineType2.LinType = 2
         Me.LineType2.mStr = "虚线"
         Me.LineType2.NormalRefresh()
         Me.LineType2.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
-        RemoveHandler Me.LineType2.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineType2.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineType2.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineType2.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineType2)
 
         Me.LineType3.LinType = 3
         Me.LineType3.mStr = "箭头"
         Me.LineType3.NormalRefresh()
         Me.LineType3.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
-        RemoveHandler Me.LineType3.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineType3.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineType3.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineType3.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineType3)
 
         Me.LineType4.LinType = 4
         Me.LineType4.mStr = "任意线"
         Me.LineType4.NormalRefresh()
         Me.LineType4.ClickEvent = New System.EventHandler(AddressOf LineTypeClick)
-        RemoveHandler Me.LineType4.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.LineType4.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.LineType4.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.LineType4.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(LineType4)
 
     End Sub
 
@@ -749,66 +719,42 @@ Partial Public Class ImageVSImage
         Me.MColor1.myColor = "白色"
         Me.MColor1.NormalRefresh()
         Me.MColor1.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler Me.MColor1.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.MColor1.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.MColor1.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.MColor1.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(MColor1)
 
         Me.MColor2.myColor = "黄色"
         Me.MColor2.NormalRefresh()
         Me.MColor2.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler Me.MColor2.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.MColor2.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.MColor2.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.MColor2.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(MColor2)
 
         Me.MColor3.myColor = "洋红"
         Me.MColor3.NormalRefresh()
         Me.MColor3.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler Me.MColor3.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.MColor3.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.MColor3.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.MColor3.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(MColor3)
 
         Me.MColor4.myColor = "青色"
         Me.MColor4.NormalRefresh()
         Me.MColor4.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler Me.MColor4.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.MColor4.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.MColor4.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.MColor4.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(MColor4)
 
         Me.MColor5.myColor = "蓝色"
         Me.MColor5.NormalRefresh()
         Me.MColor5.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler Me.MColor5.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.MColor5.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.MColor5.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.MColor5.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(MColor5)
 
         Me.MColor6.myColor = "绿色"
         Me.MColor6.NormalRefresh()
         Me.MColor6.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler Me.MColor6.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.MColor6.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.MColor6.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.MColor6.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(MColor6)
 
         Me.MColor7.myColor = "红色"
         Me.MColor7.NormalRefresh()
         Me.MColor7.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler Me.MColor7.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.MColor7.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.MColor7.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.MColor7.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(MColor7)
 
         Me.MColor8.myColor = "黑色"
         Me.MColor8.NormalRefresh()
         Me.MColor8.ClickEvent = New System.EventHandler(AddressOf ColorClick)
-        RemoveHandler Me.MColor8.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        AddHandler Me.MColor8.MouseEnter, AddressOf Me.Panel14_MouseEnter
-        RemoveHandler Me.MColor8.MouseLeave, AddressOf Me.Panel14_MouseLeave
-        AddHandler Me.MColor8.MouseLeave, AddressOf Me.Panel14_MouseLeave
+        JoinHover(MColor8)
 
     End Sub
 
@@ -858,10 +804,7 @@ Partial Public Class ImageVSImage
         VTrackBar1.Refresh()
         VTrackBar1.minValue = 0
         VTrackBar1.maxValue = 100
-        RemoveHandler VTrackBar1.MouseEnter, AddressOf Panel14_MouseEnter
-        RemoveHandler VTrackBar1.MouseLeave, AddressOf Panel14_MouseLeave
-        AddHandler VTrackBar1.MouseEnter, AddressOf Panel14_MouseEnter
-        AddHandler VTrackBar1.MouseLeave, AddressOf Panel14_MouseLeave
+        JoinHover(VTrackBar1)
         Dim mObject As pObject = Get_Object()
         If Not mObject.chageBackColor Or mObject.形状 = shape.橡皮刷 Then
             mObject.颜色 = System.Drawing.Color.Black

@@ -313,6 +313,16 @@ Partial Public Class ImageVSImage
         ' On leaving a control, the cursor is rebuilt for the selected tool.
         ChangCursor(Get_Object)
     End Sub
+
+    ''' <summary>
+    ''' Joins the cursor handlers to an option control once, however often its panel repaints.
+    ''' </summary>
+    Private Sub JoinHover(ByVal c As Control)
+        RemoveHandler c.MouseEnter, AddressOf Panel14_MouseEnter
+        RemoveHandler c.MouseLeave, AddressOf Panel14_MouseLeave
+        AddHandler c.MouseEnter, AddressOf Panel14_MouseEnter
+        AddHandler c.MouseLeave, AddressOf Panel14_MouseLeave
+    End Sub
     ''' <summary>
     ''' A left click on the toolbar or these panels closes the open option panels.
     ''' </summary>

@@ -121,6 +121,16 @@ Partial Public Class ShowPiece
     End Sub
 
     ''' <summary>
+    ''' Joins the cursor handlers to an option control once, however often its panel repaints.
+    ''' </summary>
+    Private Sub JoinHover(ByVal c As Control)
+        RemoveHandler c.MouseEnter, AddressOf Panel1_MouseEnter
+        RemoveHandler c.MouseLeave, AddressOf Panel1_MouseLeave
+        AddHandler c.MouseEnter, AddressOf Panel1_MouseEnter
+        AddHandler c.MouseLeave, AddressOf Panel1_MouseLeave
+    End Sub
+
+    ''' <summary>
     ''' Settings are saved on every close, whatever caused it.
     ''' </summary>
     Private Sub ShowPiece_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

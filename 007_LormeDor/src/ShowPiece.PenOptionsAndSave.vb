@@ -189,60 +189,42 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineWidth1.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
-        RemoveHandler LineWidth1.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth1.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth1.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth1.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth1)
 
         LineWidth2.LinWidth = 3
         LineWidth2.NormalRefresh()
         '赋值单击事件
         LineWidth2.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
-        RemoveHandler LineWidth2.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth2.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth2.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth2.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth2)
 
         LineWidth3.LinWidth = 5
         LineWidth3.NormalRefresh()
         '赋值单击事件
         LineWidth3.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
-        RemoveHandler LineWidth3.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth3.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth3.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth3.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth3)
 
         LineWidth4.LinWidth = 10
         LineWidth4.NormalRefresh()
         '赋值单击事件
         LineWidth4.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
-        RemoveHandler LineWidth4.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth4.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth4.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth4.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth4)
 
         LineWidth5.LinWidth = 20
         LineWidth5.NormalRefresh()
         '赋值单击事件
         LineWidth5.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
-        RemoveHandler LineWidth5.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth5.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth5.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth5.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth5)
 
         LineWidth6.LinWidth = 30
         LineWidth6.NormalRefresh()
         '赋值单击事件
         LineWidth6.ClickEvent = AddressOf LineWidthClick
         '赋值鼠标移动事件
-        RemoveHandler LineWidth6.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineWidth6.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineWidth6.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineWidth6.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineWidth6)
 
     End Sub
 
@@ -328,10 +310,7 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineType1.ClickEvent = AddressOf LineTypeClick
         '赋值鼠标移动事件
-        RemoveHandler LineType1.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineType1.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineType1.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineType1.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineType1)
 
         LineType2.LinType = 2
         LineType2.mStr = "虚线"
@@ -339,10 +318,7 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineType2.ClickEvent = AddressOf LineTypeClick
         '赋值鼠标移动事件
-        RemoveHandler LineType2.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineType2.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineType2.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineType2.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineType2)
 
         LineType3.LinType = 3
         LineType3.mStr = "箭头"
@@ -350,10 +326,7 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineType3.ClickEvent = AddressOf LineTypeClick
         '赋值鼠标移动事件
-        RemoveHandler LineType3.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineType3.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineType3.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineType3.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineType3)
 
 
         LineType4.LinType = 4
@@ -362,10 +335,7 @@ Partial Public Class ShowPiece
         '赋值单击事件
         LineType4.ClickEvent = AddressOf LineTypeClick
         '赋值鼠标移动事件
-        RemoveHandler LineType4.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler LineType4.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler LineType4.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(LineType4)
 
     End Sub
     Private Sub PictureBox线型_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox线型.Paint
@@ -529,80 +499,56 @@ Partial Public Class ShowPiece
         '赋值单击事件
         MColor1.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
-        RemoveHandler MColor1.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor1.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor1.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor1.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor1)
 
         MColor2.myColor = "黄色"
         MColor2.NormalRefresh()
         '赋值单击事件
         MColor2.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
-        RemoveHandler MColor2.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor2.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor2.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor2.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor2)
 
         MColor3.myColor = "洋红"
         MColor3.NormalRefresh()
         '赋值单击事件
         MColor3.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
-        RemoveHandler MColor3.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor3.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor3.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor3.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor3)
 
         MColor4.myColor = "青色"
         MColor4.NormalRefresh()
         '赋值单击事件
         MColor4.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
-        RemoveHandler MColor4.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor4.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor4.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor4.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor4)
 
         MColor5.myColor = "蓝色"
         MColor5.NormalRefresh()
         '赋值单击事件
         MColor5.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
-        RemoveHandler MColor5.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor5.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor5.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor5.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor5)
 
         MColor6.myColor = "绿色"
         MColor6.NormalRefresh()
         '赋值单击事件
         MColor6.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
-        RemoveHandler MColor6.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor6.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor6.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor6.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor6)
 
         MColor7.myColor = "红色"
         MColor7.NormalRefresh()
         '赋值单击事件
         MColor7.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
-        RemoveHandler MColor7.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor7.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor7.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor7.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor7)
 
         MColor8.myColor = "黑色"
         MColor8.NormalRefresh()
         '赋值单击事件
         MColor8.ClickEvent = AddressOf ColorClick
         '赋值鼠标移动事件
-        RemoveHandler MColor8.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler MColor8.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler MColor8.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler MColor8.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(MColor8)
 
 
     End Sub
@@ -645,10 +591,7 @@ Partial Public Class ShowPiece
         VTrackBar1.minValue = 0
         VTrackBar1.maxValue = 100
         '加入移动事件
-        RemoveHandler VTrackBar1.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler VTrackBar1.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler VTrackBar1.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler VTrackBar1.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(VTrackBar1)
 
         Dim tColor As Color, t As Integer
         If 画笔对象1.chageBackColor = True Then

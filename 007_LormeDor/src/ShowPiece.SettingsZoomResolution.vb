@@ -9,32 +9,20 @@ Partial Public Class ShowPiece
         ' does not fight the user's drag.
         If HTrackBar亮度.isScroll = False Then
             HTrackBar亮度.setValue(Config.亮度值)
-            RemoveHandler HTrackBar亮度.MouseEnter, AddressOf Panel1_MouseEnter
-            RemoveHandler HTrackBar亮度.MouseLeave, AddressOf Panel1_MouseLeave
-            AddHandler HTrackBar亮度.MouseEnter, AddressOf Panel1_MouseEnter
-            AddHandler HTrackBar亮度.MouseLeave, AddressOf Panel1_MouseLeave
+            JoinHover(HTrackBar亮度)
         End If
         If HTrackBar对比度.isScroll = False Then
             HTrackBar对比度.setValue(Config.对比度值)
-            RemoveHandler HTrackBar对比度.MouseEnter, AddressOf Panel1_MouseEnter
-            RemoveHandler HTrackBar对比度.MouseLeave, AddressOf Panel1_MouseLeave
-            AddHandler HTrackBar对比度.MouseEnter, AddressOf Panel1_MouseEnter
-            AddHandler HTrackBar对比度.MouseLeave, AddressOf Panel1_MouseLeave
+            JoinHover(HTrackBar对比度)
         End If
         If HTrackBar饱和度.isScroll = False Then
             HTrackBar饱和度.setValue(Config.饱和度)
-            RemoveHandler HTrackBar饱和度.MouseEnter, AddressOf Panel1_MouseEnter
-            RemoveHandler HTrackBar饱和度.MouseLeave, AddressOf Panel1_MouseLeave
-            AddHandler HTrackBar饱和度.MouseEnter, AddressOf Panel1_MouseEnter
-            AddHandler HTrackBar饱和度.MouseLeave, AddressOf Panel1_MouseLeave
+            JoinHover(HTrackBar饱和度)
         End If
 
         If HTrackBar曝光.isScroll = False Then
             HTrackBar曝光.setValue(Config.曝光值)
-            RemoveHandler HTrackBar曝光.MouseEnter, AddressOf Panel1_MouseEnter
-            RemoveHandler HTrackBar曝光.MouseLeave, AddressOf Panel1_MouseLeave
-            AddHandler HTrackBar曝光.MouseEnter, AddressOf Panel1_MouseEnter
-            AddHandler HTrackBar曝光.MouseLeave, AddressOf Panel1_MouseLeave
+            JoinHover(HTrackBar曝光)
         End If
         ' The focus slider is forced back to 50 on a 0..100 range on every paint where it is not
         ' being dragged.
@@ -42,10 +30,7 @@ Partial Public Class ShowPiece
             HTrackBar对焦.minValue = 0
             HTrackBar对焦.maxValue = 100
             HTrackBar对焦.setValue(50)
-            RemoveHandler HTrackBar对焦.MouseEnter, AddressOf Panel1_MouseEnter
-            RemoveHandler HTrackBar对焦.MouseLeave, AddressOf Panel1_MouseLeave
-            AddHandler HTrackBar对焦.MouseEnter, AddressOf Panel1_MouseEnter
-            AddHandler HTrackBar对焦.MouseLeave, AddressOf Panel1_MouseLeave
+            JoinHover(HTrackBar对焦)
         End If
         ' The toggle icons and captions are rebuilt from Config and isLockVideo on each paint.
         refeshImageText()
@@ -66,10 +51,7 @@ Partial Public Class ShowPiece
         ImageText曝光.ControlType = TxtControl
         ImageText曝光.txt = "自动曝光"
         ImageText曝光.ClickEvent = AddressOf setPanelClickEvent
-        RemoveHandler ImageText曝光.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler ImageText曝光.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler ImageText曝光.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler ImageText曝光.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(ImageText曝光)
 
         ' The focus toggle reuses the auto exposure bitmaps for its on and off states.
         If Config.是否自动对焦 = False Then
@@ -80,19 +62,13 @@ Partial Public Class ShowPiece
         ImageText对焦.txt = "自动对焦"
         ImageText对焦.ControlType = TxtControl
         ImageText对焦.ClickEvent = AddressOf setPanelClickEvent
-        RemoveHandler ImageText对焦.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler ImageText对焦.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler ImageText对焦.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler ImageText对焦.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(ImageText对焦)
 
         ImageText自定目录.bmp = My.Resources.Setting_Directory_Normal
         ImageText自定目录.txt = "自定义目录"
         ImageText自定目录.ControlType = TxtControl
         ImageText自定目录.ClickEvent = AddressOf setPanelClickEvent
-        RemoveHandler ImageText自定目录.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler ImageText自定目录.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler ImageText自定目录.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler ImageText自定目录.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(ImageText自定目录)
 
         If isLockVideo = False Then
             ImageText冻结视频.bmp = My.Resources.Setting_VideoFreeze_Pause_Normal
@@ -103,28 +79,19 @@ Partial Public Class ShowPiece
         End If
         ImageText冻结视频.ControlType = TxtControl
         ImageText冻结视频.ClickEvent = AddressOf setPanelClickEvent
-        RemoveHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(ImageText冻结视频)
 
         ImageText设备列表.bmp = My.Resources.Setting_DeviceList_Normal
         ImageText设备列表.txt = "设备列表"
         ImageText设备列表.ControlType = TxtControl
         ImageText设备列表.ClickEvent = AddressOf setPanelClickEvent
-        RemoveHandler ImageText设备列表.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler ImageText设备列表.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler ImageText设备列表.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler ImageText设备列表.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(ImageText设备列表)
 
         ImageText产品信息.bmp = My.Resources.Setting_Copyright_Normal
         ImageText产品信息.txt = "产品信息"
         ImageText产品信息.ControlType = TxtControl
         ImageText产品信息.ClickEvent = AddressOf setPanelClickEvent
-        RemoveHandler ImageText产品信息.MouseEnter, AddressOf Panel1_MouseEnter
-        RemoveHandler ImageText产品信息.MouseLeave, AddressOf Panel1_MouseLeave
-        AddHandler ImageText产品信息.MouseEnter, AddressOf Panel1_MouseEnter
-        AddHandler ImageText产品信息.MouseLeave, AddressOf Panel1_MouseLeave
+        JoinHover(ImageText产品信息)
 
     End Sub
 
@@ -178,10 +145,7 @@ Partial Public Class ShowPiece
                     lockGetBm = True
                 End If
                 ImageText冻结视频.ClickEvent = AddressOf setPanelClickEvent
-                RemoveHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
-                RemoveHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
-                AddHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
-                AddHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
+                JoinHover(ImageText冻结视频)
 
             Case "解除视频冻结"
                 If isLockVideo = True Then
@@ -191,10 +155,7 @@ Partial Public Class ShowPiece
 
                 End If
                 ImageText冻结视频.ClickEvent = AddressOf setPanelClickEvent
-                RemoveHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
-                RemoveHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
-                AddHandler ImageText冻结视频.MouseEnter, AddressOf Panel1_MouseEnter
-                AddHandler ImageText冻结视频.MouseLeave, AddressOf Panel1_MouseLeave
+                JoinHover(ImageText冻结视频)
 
 
             Case "设备列表"
